@@ -1,0 +1,75 @@
+Namespace yWriter5
+Partial Class frmEditor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripFontbar As System.Windows.Forms.ToolStrip
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents TableChapterSceneSelect As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cmbChapter As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbScene As System.Windows.Forms.ComboBox
+    Friend WithEvents tssStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tssSceneWordCount As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tssChaptername As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsbBold As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbItalic As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbUnderline As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmbFont As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmbFontSize As System.Windows.Forms.ToolStripComboBox
+    Public WithEvents cmbStatus As System.Windows.Forms.ComboBox
+    Public WithEvents cmbField0 As System.Windows.Forms.ComboBox
+    Public WithEvents lblField1 As System.Windows.Forms.Label
+    Public WithEvents cmbField2 As System.Windows.Forms.ComboBox
+    Public WithEvents cmbField3 As System.Windows.Forms.ComboBox
+    Public WithEvents lblField0 As System.Windows.Forms.Label
+    Public WithEvents cmbField1 As System.Windows.Forms.ComboBox
+    Public WithEvents lblField3 As System.Windows.Forms.Label
+    Public WithEvents lblField2 As System.Windows.Forms.Label
+    Public WithEvents fraDHM As System.Windows.Forms.GroupBox
+    Public WithEvents cmbHour As System.Windows.Forms.ComboBox
+    Public WithEvents txtDay As System.Windows.Forms.TextBox
+    Public WithEvents cmbMinute As System.Windows.Forms.ComboBox
+    Public WithEvents _Label7_0 As System.Windows.Forms.Label
+    Public WithEvents _Label7_1 As System.Windows.Forms.Label
+    Public WithEvents _Label7_2 As System.Windows.Forms.Label
+    Public WithEvents fraLasts As System.Windows.Forms.GroupBox
+    Public WithEvents cmbLastsHours As System.Windows.Forms.ComboBox
+    Public WithEvents txtLastsDays As System.Windows.Forms.TextBox
+    Public WithEvents cmbLastsMinutes As System.Windows.Forms.ComboBox
+    Public WithEvents _Label7_5 As System.Windows.Forms.Label
+    Public WithEvents _Label7_4 As System.Windows.Forms.Label
+    Public WithEvents _Label7_3 As System.Windows.Forms.Label
+    Public WithEvents cmbViewpoint As System.Windows.Forms.ComboBox
+    Public WithEvents cmdAddChar As System.Windows.Forms.Button
+    Public WithEvents cmdEditChar As System.Windows.Forms.Button
+    Friend WithEvents TableLayoutPanel3 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents lblGoal As System.Windows.Forms.Label
+    Public WithEvents txtOutcome As System.Windows.Forms.TextBox
+    Public WithEvents txtConflict As System.Windows.Forms.TextBox
+    Public WithEvents txtGoal As System.Windows.Forms.TextBox
+    Public WithEvents lblConflict As System.Windows.Forms.Label
+    Public WithEvents lblOutcome As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents ListCharUsed As System.Windows.Forms.ListView
+    Public WithEvents __ListChar_0_ColumnHeader_1 As System.Windows.Forms.ColumnHeader
+    Public WithEvents __ListChar_0_ColumnHeader_2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ctxListsRC As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents tsmEditListItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxRC As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents ctxCut As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ctxCopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ctxPaste As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ctxCutAsTitle As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ctxCutAsDesc As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsbSepDict As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ctxAddToDict As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ctxDictLookup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ctxThesLookup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ctxFGColour As System.Windows.Forms.ToolStripMenuItem
+End Class
+End Namespace

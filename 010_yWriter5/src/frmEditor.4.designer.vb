@@ -1,0 +1,69 @@
+Namespace yWriter5
+Partial Class frmEditor
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents ctxBGColour As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ListCharAll As System.Windows.Forms.ListView
+    Public WithEvents __ListChar_1_ColumnHeader_1 As System.Windows.Forms.ColumnHeader
+    Public WithEvents __ListChar_1_ColumnHeader_2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cmdPrev As System.Windows.Forms.Button
+    Friend WithEvents cmdSaveAndExit As System.Windows.Forms.Button
+    Friend WithEvents cmdSave As System.Windows.Forms.Button
+    Friend WithEvents cmdNext As System.Windows.Forms.Button
+    Friend WithEvents TabControl2 As System.Windows.Forms.TabControl
+    Friend WithEvents TabContent As System.Windows.Forms.TabPage
+    Friend WithEvents TabCharacters As System.Windows.Forms.TabPage
+    Friend WithEvents TabDetails As System.Windows.Forms.TabPage
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lblFullName As System.Windows.Forms.Label
+    Friend WithEvents lblViewpointChar As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents TableLayoutPanel5 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents txtCharNotes As System.Windows.Forms.RichTextBox
+    Public WithEvents txtCharDesc As System.Windows.Forms.RichTextBox
+    Friend WithEvents tabImage As System.Windows.Forms.TabPage
+    Public WithEvents Picture1 As System.Windows.Forms.PictureBox
+    Public WithEvents txtImageFile As System.Windows.Forms.TextBox
+    Public WithEvents cmdSelectImage As System.Windows.Forms.Button
+    Public WithEvents Image2 As System.Windows.Forms.PictureBox
+    Public WithEvents lblImageData As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetFontColourToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetBackgroundColourToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OpenDictionaryFolderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetParagraphIndentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents UseRightctrlForDBCSEntryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FullScreenEditorToolStripMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HideFontBarToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FullScreenEditorWithMarginsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSelectedCharID As System.Windows.Forms.Label
+    Friend WithEvents ManualToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbReadAloud As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbStopReading As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSetupSpeech As System.Windows.Forms.ToolStripButton
+    Public WithEvents fraSpecificDateTime As System.Windows.Forms.GroupBox
+    Friend WithEvents lblSpecificTime As System.Windows.Forms.Label
+    Friend WithEvents lblSpecificDate As System.Windows.Forms.Label
+    Friend WithEvents cmdSwitchDateMode1 As System.Windows.Forms.Button
+    Friend WithEvents cmdSwitchDateMode2 As System.Windows.Forms.Button
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents ClearImageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AllowTABInEditorWindowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ClearSelectedHighlightToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtTags As System.Windows.Forms.TextBox
+    Friend WithEvents TabNotes As System.Windows.Forms.TabPage
+End Class
+End Namespace
