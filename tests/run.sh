@@ -1,0 +1,8 @@
+#!/bin/bash
+# Builds every project of the solution and runs all the tests under Mono and Xvfb.
+set -euo pipefail
+cd "$(dirname "$0")/.."
+dotnet build Novel.slnx -c Release -nologo -v q
+RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+export MONO_IOMAP=all HOME="$(mktemp -d)"
+xvfb-run -a mono "$RUNNER" tests/bin/Release/Tests.dll -noshadow -parallel none
