@@ -1,5 +1,5 @@
-Imports LorreNex
-Imports LorreNex.clsShared
+Imports SJVars
+Imports SJVars.clsShared
 ''' <summary>
 ''' A chapter record that keeps its scene IDs in order. They are keyed by ID, so each scene appears
 ''' once.

@@ -1,5 +1,5 @@
-Imports LorreNex
-Imports LorreNex.clsShared
+Imports SJVars
+Imports SJVars.clsShared
 ''' <summary>
 ''' A character record read from its own settings file in the project's Data folder.
 ''' </summary>

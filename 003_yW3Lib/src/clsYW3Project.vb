@@ -3,8 +3,8 @@ Option Explicit On
 
 Imports Lorbeto
 Imports System.Reflection
-Imports LorreNex
-Imports LorreNex.clsShared
+Imports SJVars
+Imports SJVars.clsShared
 
 Public Class clsYW3Project
 

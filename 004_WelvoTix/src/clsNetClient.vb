@@ -82,8 +82,8 @@ Public Class clsNetClient
 #Region " Constructors and initializers "
     Public Sub New()
         ' CInt throws if the stored ServerPort value cannot be converted to an Integer.
-        Dim p As Integer = CInt(LorreNex.clsShared.cSettings.sGet("ServerPort", 6969))
-        Dim ip As String = LorreNex.clsShared.cSettings.sGet("ServerIP", "")
+        Dim p As Integer = CInt(SJVars.clsShared.cSettings.sGet("ServerPort", 6969))
+        Dim ip As String = SJVars.clsShared.cSettings.sGet("ServerIP", "")
         m_credential = New clsCredential(ip, p)
     End Sub
 

@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Imports Spacejock
+Imports Lorbeto
 ''' <summary>
 ''' Holds one character's details. ActorName must be set before any filename function is called,
 ''' since every path is built from it.
@@ -16,9 +16,9 @@ Public Class clsYW2Actor
 
     Private SourcePath As String
 
-    Dim cLog As Spacejock.clsLog
-    Dim cFile As Spacejock.clsFile
-    Public Sub New(ByRef LoggingClass As Spacejock.clsLog)
+    Dim cLog As Lorbeto.clsLog
+    Dim cFile As Lorbeto.clsFile
+    Public Sub New(ByRef LoggingClass As Lorbeto.clsLog)
         cLog = LoggingClass
         cFile = New clsFile(cLog)
     End Sub

@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Imports Spacejock
+Imports Lorbeto
 Public Class clsYW2Project
     Const Modulename As String = "clsYW2Project"
     Dim Chapters As Collection
@@ -12,9 +12,9 @@ Public Class clsYW2Project
     Public Field3Title As String
     Public Field4Title As String
 
-    Dim cLog As Spacejock.clsLog
-    Dim cFile As Spacejock.clsFile
-    Dim cText As Spacejock.clsText
+    Dim cLog As Lorbeto.clsLog
+    Dim cFile As Lorbeto.clsFile
+    Dim cText As Lorbeto.clsText
 
     ''' <summary>
     ''' Indices 0 to 6 exist, but the file only fills 1 to 5. The rest keep the default Date.
@@ -26,7 +26,7 @@ Public Class clsYW2Project
     Public WordTarget As Integer
     Public WordCountStart As Integer
 
-    Public Sub New(ByRef LoggingClass As Spacejock.clsLog)
+    Public Sub New(ByRef LoggingClass As Lorbeto.clsLog)
         cLog = LoggingClass
         cFile = New clsFile(cLog)
         cText = New clsText(cLog)

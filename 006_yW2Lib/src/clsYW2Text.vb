@@ -155,6 +155,9 @@ SplitText_Error:
 			' Drops the [SCENE] marker, whose length of 7 matches SCENE_SEPARATOR; if that
 			' constant changes, this number must change too.
 			BodyText = Left(BodyText, SceneStart - 1) & Mid(BodyText, SceneStart + 7)
+			' Tags are looked for only up to the next marker; the later scenes are put back before the content is cut.
+			Dim NextScenes As String = "" : Dim NextStart As Integer = InStr(BodyText, SCENE_SEPARATOR)
+			If NextStart > 0 Then NextScenes = Mid(BodyText, NextStart) : BodyText = Left(BodyText, NextStart - 1)
 			'Colour
 			ColStart = InStr(SceneStart, BodyText, "[COL:")
 			If ColStart > 0 Then
@@ -247,7 +250,7 @@ SplitText_Error:
 			FieldStart = InStr(BodyText, "[F1:")
 			If FieldStart > 0 Then
 				EndOfCommand = InStr(FieldStart, BodyText, "]")
-				ThisScene.Field1 = CInt(Val(Mid(BodyText, FieldStart + 4, EndOfCommand - (StatusStart + 4))))
+				ThisScene.Field1 = CInt(Val(Mid(BodyText, FieldStart + 4, EndOfCommand - (FieldStart + 4))))
 				BodyText = Left(BodyText, FieldStart - 1) & Mid(BodyText, EndOfCommand + 1)
 			Else
 				FieldStart = 1
@@ -261,7 +264,7 @@ SplitText_Error:
             FieldStart = InStr(BodyText, "[F2:")
             If FieldStart > 0 Then
                 EndOfCommand = InStr(FieldStart, BodyText, "]")
-                ThisScene.Field2 = CInt(Val(Mid(BodyText, FieldStart + 4, EndOfCommand - (StatusStart + 4))))
+                ThisScene.Field2 = CInt(Val(Mid(BodyText, FieldStart + 4, EndOfCommand - (FieldStart + 4))))
                 BodyText = Left(BodyText, FieldStart - 1) & Mid(BodyText, EndOfCommand + 1)
             Else
                 FieldStart = 1
@@ -273,7 +276,7 @@ SplitText_Error:
 			FieldStart = InStr(BodyText, "[F3:")
 			If FieldStart > 0 Then
 				EndOfCommand = InStr(FieldStart, BodyText, "]")
-				ThisScene.Field3 = CInt(Val(Mid(BodyText, FieldStart + 4, EndOfCommand - (StatusStart + 4))))
+				ThisScene.Field3 = CInt(Val(Mid(BodyText, FieldStart + 4, EndOfCommand - (FieldStart + 4))))
 				BodyText = Left(BodyText, FieldStart - 1) & Mid(BodyText, EndOfCommand + 1)
 			Else
 				FieldStart = 1
@@ -285,7 +288,7 @@ SplitText_Error:
             FieldStart = InStr(BodyText, "[F4:")
             If FieldStart > 0 Then
                 EndOfCommand = InStr(FieldStart, BodyText, "]")
-                ThisScene.Field4 = CInt(Val(Mid(BodyText, FieldStart + 4, EndOfCommand - (StatusStart + 4))))
+                ThisScene.Field4 = CInt(Val(Mid(BodyText, FieldStart + 4, EndOfCommand - (FieldStart + 4))))
                 BodyText = Left(BodyText, FieldStart - 1) & Mid(BodyText, EndOfCommand + 1)
             Else
                 FieldStart = 1
@@ -297,7 +300,7 @@ SplitText_Error:
             FieldStart = InStr(BodyText, "[DAY:")
 			If FieldStart > 0 Then
 				EndOfCommand = InStr(FieldStart, BodyText, "]")
-				ThisScene.Day_Renamed = CInt(Val(Mid(BodyText, FieldStart + 5, EndOfCommand - (StatusStart + 5))))
+				ThisScene.Day_Renamed = CInt(Val(Mid(BodyText, FieldStart + 5, EndOfCommand - (FieldStart + 5))))
 				BodyText = Left(BodyText, FieldStart - 1) & Mid(BodyText, EndOfCommand + 1)
 			Else
 				FieldStart = 1
@@ -306,7 +309,7 @@ SplitText_Error:
 			FieldStart = InStr(BodyText, "[HOUR:")
 			If FieldStart > 0 Then
 				EndOfCommand = InStr(FieldStart, BodyText, "]")
-				ThisScene.Hour_Renamed = CInt(Val(Mid(BodyText, FieldStart + 6, EndOfCommand - (StatusStart + 6))))
+				ThisScene.Hour_Renamed = CInt(Val(Mid(BodyText, FieldStart + 6, EndOfCommand - (FieldStart + 6))))
 				BodyText = Left(BodyText, FieldStart - 1) & Mid(BodyText, EndOfCommand + 1)
 			Else
 				FieldStart = 1
@@ -315,7 +318,7 @@ SplitText_Error:
 			FieldStart = InStr(BodyText, "[MIN:")
 			If FieldStart > 0 Then
 				EndOfCommand = InStr(FieldStart, BodyText, "]")
-				ThisScene.Minute_Renamed = CInt(Val(Mid(BodyText, FieldStart + 5, EndOfCommand - (StatusStart + 5))))
+				ThisScene.Minute_Renamed = CInt(Val(Mid(BodyText, FieldStart + 5, EndOfCommand - (FieldStart + 5))))
 				BodyText = Left(BodyText, FieldStart - 1) & Mid(BodyText, EndOfCommand + 1)
 			Else
 				FieldStart = 1
@@ -324,7 +327,7 @@ SplitText_Error:
 			FieldStart = InStr(BodyText, "[LDAY:")
 			If FieldStart > 0 Then
 				EndOfCommand = InStr(FieldStart, BodyText, "]")
-				ThisScene.LastsDays = CInt(Val(Mid(BodyText, FieldStart + 6, EndOfCommand - (StatusStart + 6))))
+				ThisScene.LastsDays = CInt(Val(Mid(BodyText, FieldStart + 6, EndOfCommand - (FieldStart + 6))))
 				BodyText = Left(BodyText, FieldStart - 1) & Mid(BodyText, EndOfCommand + 1)
 			Else
 				FieldStart = 1
@@ -333,7 +336,7 @@ SplitText_Error:
 			FieldStart = InStr(BodyText, "[LHOUR:")
 			If FieldStart > 0 Then
 				EndOfCommand = InStr(FieldStart, BodyText, "]")
-				ThisScene.LastsHours = CInt(Val(Mid(BodyText, FieldStart + 7, EndOfCommand - (StatusStart + 7))))
+				ThisScene.LastsHours = CInt(Val(Mid(BodyText, FieldStart + 7, EndOfCommand - (FieldStart + 7))))
 				BodyText = Left(BodyText, FieldStart - 1) & Mid(BodyText, EndOfCommand + 1)
 			Else
 				FieldStart = 1
@@ -342,11 +345,12 @@ SplitText_Error:
 			FieldStart = InStr(BodyText, "[LMIN:")
 			If FieldStart > 0 Then
 				EndOfCommand = InStr(FieldStart, BodyText, "]")
-				ThisScene.LastsMinutes = CInt(Val(Mid(BodyText, FieldStart + 6, EndOfCommand - (StatusStart + 6))))
+				ThisScene.LastsMinutes = CInt(Val(Mid(BodyText, FieldStart + 6, EndOfCommand - (FieldStart + 6))))
 				BodyText = Left(BodyText, FieldStart - 1) & Mid(BodyText, EndOfCommand + 1)
 			Else
 				FieldStart = 1
 			End If
+			BodyText = BodyText & NextScenes
 			'Remainder = content
 			SceneStart = InStr(BodyText, SCENE_SEPARATOR)
 			If SceneStart = 0 Then

@@ -1,4 +1,4 @@
-Imports LorreNex
+Imports SJVars
 
 ''' <summary>
 ''' A chapter record. Its scene list holds only scene IDs, keyed by the ID as a string, so each

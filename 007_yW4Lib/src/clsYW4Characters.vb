@@ -1,4 +1,4 @@
-Imports LorreNex
+Imports SJVars
 
 ''' <summary>
 ''' A character record. Its biography, description, goals and notes are held as text in the record

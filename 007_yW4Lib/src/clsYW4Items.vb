@@ -7,7 +7,7 @@ Public Class clsYW4Items
     Inherits yW4Lib.clsGenericYW4Base(Of clsYW4Item)
 
     Public Function ItemByID(ByVal ID As Integer) As clsYW4Item
-        ItemByID = Me.Item(ID)
+        ItemByID = Me.ByID(ID)
     End Function
 
     Public Function ItemByIndex(ByVal Index As Integer) As clsYW4Item

@@ -7,7 +7,7 @@ Public Class clsYW4Locations
     Inherits yW4Lib.clsGenericYW4Base(Of clsYW4Location)
 
     Public Function LocationByID(ByVal ID As Integer) As clsYW4Location
-        LocationByID = Me.Item(ID)
+        LocationByID = Me.ByID(ID)
     End Function
 
     Public Function LocationByIndex(ByVal Index As Integer) As clsYW4Location

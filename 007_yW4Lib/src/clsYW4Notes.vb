@@ -7,7 +7,7 @@ Public Class clsYW4Notes
     Inherits yW4Lib.clsGenericYW4Base(Of clsYW4Note)
 
     Public Function NoteByID(ByVal ID As Integer) As clsYW4Note
-        NoteByID = Me.Item(ID)
+        NoteByID = Me.ByID(ID)
     End Function
 
     Public Function NoteByIndex(ByVal Index As Integer) As clsYW4Note

@@ -1,6 +1,6 @@
 Imports System.IO
 Imports Lorbeto
-Imports LorreNex.clsShared
+Imports SJVars.clsShared
 
 Public Class clsYW4Project
     Private cChapters As New clsYW4Chapters
@@ -35,7 +35,7 @@ Public Class clsYW4Project
     ''' Logs this library's version so the log shows which importer read the project.
     ''' </summary>
     Public Sub New()
-        LorreNex.clsShared.cLog.AddAction(
+        SJVars.clsShared.cLog.AddAction(
         "YW4Lib.dll: " & System.Reflection.Assembly.GetExecutingAssembly().GetName().Version().ToString(), "", "")
     End Sub
 

@@ -1,6 +1,6 @@
 Imports System.Text
 Imports SJVars
-Imports Spacejock
+Imports Lorbeto
 
 Public Class clsSpell
 
@@ -339,7 +339,7 @@ EH:
         If DictAvailable = False Then
             MsgBox("To enable spell checking, follow these instructions:" & vbCrLf & _
                    "1) Download the latest 12dicts from http://prdownloads.sourceforge.net/wordlist/" & vbCrLf & _
-                   "2) Extract to " & DictPath & SEPCHAR & "Dict" & vbCrLf & _
+                   "2) Extract to " & DictPath & IO.Path.DirectorySeparatorChar & "Dict" & vbCrLf & _
                    "3) Restart this program")
         End If
 

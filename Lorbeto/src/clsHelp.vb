@@ -1,0 +1,17 @@
+' clsHelp (cHelp): opens the help file (help/index.htm beside the program, or the file given) in the desktop's viewer.
+Namespace Lorbeto
+
+    Public Class clsHelp
+
+        Public Sub ShowHelp(Optional ByVal HelpFile As String = "")
+            If HelpFile = "" Then HelpFile = IO.Path.Combine(IO.Path.Combine(Application.StartupPath, "help"), "index.htm")
+            If Not IO.File.Exists(HelpFile) Then
+                MsgBox("The help file could not be found: " & HelpFile, MsgBoxStyle.Exclamation)
+                Exit Sub
+            End If
+            clsWWW.OpenWithDesktop(HelpFile)
+        End Sub
+
+    End Class
+
+End Namespace

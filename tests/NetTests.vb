@@ -1,0 +1,36 @@
+' Test of the plain-text line channel (004) over loopback.
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Threading.Tasks
+Imports WelvoTix
+
+Public Class NetTests
+
+    <Fact>
+    Public Sub HostAndClientExchangeLinesBothWays()
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+
+        Dim host As New clsNetHost
+        Assert.True(host.StartServer(port))
+        Try
+            Dim client As New clsNetClient("127.0.0.1", port)
+            Dim join = Task.Run(Function() client.JoinServer())
+            Assert.True(host.clientConnected.WaitOne(5000))
+            ' The client's join waits for a second +OK line after the greeting.
+            host.SendString("+OK welcome")
+            Assert.True(join.Wait(5000))
+            Assert.True(join.Result)
+
+            client.SendString("PING")
+            Assert.Equal("PING", host.GetString())
+            host.SendString("PONG")
+            Assert.Equal("PONG", client.GetString())
+        Finally
+            host.StopServer()
+        End Try
+    End Sub
+
+End Class
