@@ -2,14 +2,14 @@
 ''' Each field is declared without New, so it stays Nothing until something assigns it.
 ''' </summary>
 Module modSJ
-    Public cLog As Spacejock.clsLog
-    Public cSettings As Spacejock.clsSettings
-    Public cFile As Spacejock.clsFile
-    Public cText As Spacejock.clsText
-    Public cDelay As Spacejock.clsDelay
-    Public cSubs As Spacejock.clsSubs
-    Public App As Spacejock.clsApp
-    Public cHTML As Spacejock.clsHtml
-    Public cEncrypt As Spacejock.clsEncrypt
-    Public cDecrypt As Spacejock.clsDecrypt
+    Public cLog As Lorbeto.clsLog
+    Public cSettings As Lorbeto.clsSettings
+    Public cFile As Lorbeto.clsFile
+    Public cText As Lorbeto.clsText
+    Public cDelay As Lorbeto.clsDelay
+    Public cSubs As Lorbeto.clsSubs
+    Public App As Lorbeto.clsApp
+    Public cHTML As Lorbeto.clsHtml
+    Public cEncrypt As Lorbeto.clsEncrypt
+    Public cDecrypt As Lorbeto.clsDecrypt
 End Module

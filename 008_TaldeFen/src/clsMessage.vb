@@ -1,4 +1,4 @@
-Imports LorreNex.clsShared
+Imports SJVars.clsShared
 Imports System.Text
 
 ''' <summary>

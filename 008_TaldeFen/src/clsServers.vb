@@ -65,6 +65,7 @@ Public Class clsServers
                 End If
             Next
             accumulator = Nothing
+            LoadServers = True
         Catch ex As Exception
             clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try

@@ -8,7 +8,7 @@ Public Module modSubs
     ''' ID goes straight to Item; clsServers decides whether it is an index or a key.
     ''' </summary>
     Public Function POP3Server(ByVal ID As Integer) As clsServer
-        POP3Server = cPOP3Servers.Item(ID)
+        POP3Server = cPOP3Servers(ID)
     End Function
     Public Function POP3ServerByTitle(ByVal Title As String) As clsServer
         POP3ServerByTitle = cPOP3Servers.ServerByTitle(Title)
@@ -28,7 +28,7 @@ Public Module modSubs
         SMTPServers = cSMTPServers.Servers
     End Function
     Public Function SMTPServer(ByVal ID As Integer) As clsServer
-        SMTPServer = cSMTPServers.Item(ID)
+        SMTPServer = cSMTPServers(ID)
     End Function
     Public Function SMTPServerByTitle(ByVal Title As String) As clsServer
         SMTPServerByTitle = cSMTPServers.ServerByTitle(Title)

@@ -1,0 +1,84 @@
+' Tests of 008_TaldeFen: the stored server list, parsing a message, and sending it to an aiosmtpd server on 127.0.0.1.
+Imports TaldeFen
+Imports TaldeFen.SMTPSSL
+
+Public Class MailTests
+
+    Private Shared Function MailData(name As String) As String
+        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "mail", name)
+    End Function
+
+    ' Mail text uses CRLF line ends whatever the checkout did to the file.
+    Private Shared Function ReadMail(name As String) As String
+        Return File.ReadAllText(MailData(name)).Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
+    End Function
+
+    <Fact>
+    Public Sub ServersSaveTwoServersAndLoadThemBack()
+        Dim file = Path.Combine(NewTempDir(), "MailServers.xml")
+        Dim servers As New clsServers(file)
+        Dim work As New clsServer("smtp.example.test", 587, True) With {.Title = "Work", .Username = "ann", .Password = "first secret"}
+        Dim home As New clsServer("mail.example.test", 25) With {.Title = "Home", .Username = "bob", .Password = "second secret"}
+        Assert.True(servers.AddReplace(work))
+        Assert.True(servers.AddReplace(home))
+        Assert.True(servers.SaveServers())
+        Dim text = IO.File.ReadAllText(file)
+        Assert.DoesNotContain("first secret", text)
+        Assert.DoesNotContain("second secret", text)
+
+        Dim loaded As New clsServers(file)
+        Assert.True(loaded.LoadServers())
+        Assert.Equal(2, loaded.Servers.Count)
+        Dim w = loaded(work.ID)
+        Assert.Equal(("Work", "smtp.example.test", 587, True, "ann", "first secret"), (w.Title, w.Address, w.Port, w.AuthorisationRqd, w.Username, w.Password))
+        Dim h = loaded.ServerByTitle("Home")
+        Assert.Equal((home.ID, "mail.example.test", 25, False, "bob", "second secret"), (h.ID, h.Address, h.Port, h.AuthorisationRqd, h.Username, h.Password))
+    End Sub
+
+    <Fact>
+    Public Sub CreateFromTextReadsMultipartHeadersAndParts()
+        Dim msg As New clsMessage
+        msg.CreateFromText(ReadMail("multipart.eml"), False)
+        Assert.Equal("Ann Writer <ann@example.test>", msg.From)
+        Assert.Equal("Bob Reader <bob@example.test>", msg.To_Email)
+        Assert.Equal("Chapter notes", msg.Subject)
+        ' The two parts, then the multipart container.
+        Assert.Equal(3, msg.MimePartCount)
+        Assert.Equal("text/plain", msg.MimePart(1).ContentType)
+        Assert.Equal("Here are my notes.", msg.MimePart(1).Content.Trim())
+        Assert.Equal("notes.txt", msg.MimePart(2).Filename)
+        Assert.Equal("notes.txt * ", msg.AttachmentFilenames)
+        Assert.Equal("Here are my notes.", msg.StrippedBody.Trim())
+    End Sub
+
+    <Fact>
+    Public Sub SmtpConnectAndSendEmailDeliverMessage()
+        Dim port = FreePort()
+        Dim received = Path.Combine(NewTempDir(), "received.txt")
+        Dim server = StartPython(port, $"{MailData("smtpsink.py")} {port} {received} tester ""pass word""")
+        Try
+            Dim msg As New clsMessage
+            msg.CreateFromText("From: Ann Writer <ann@example.test>" & vbCrLf & "To: bob@example.test" & vbCrLf &
+                               "Subject: Backup of my novel" & vbCrLf & vbCrLf & "The backup is attached." & vbCrLf, False)
+            Dim smtp As New clsSMTPWithSSL
+            Dim account As New clsServer("127.0.0.1", port, True) With {.Username = "tester", .Password = "pass word"}
+            Assert.True(smtp.Connect(account))
+            Assert.True(smtp.SendEmail(msg))
+            smtp.CloseConnection()
+
+            For i = 1 To 50
+                If IO.File.Exists(received) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Dim got = IO.File.ReadAllText(received)
+            Assert.Contains("MAIL FROM: ann@example.test", got)
+            Assert.Contains("RCPT TO: bob@example.test", got)
+            Assert.Contains("AUTH: True", got)
+            Assert.Contains("Subject: Backup of my novel", got)
+            Assert.Contains("The backup is attached.", got)
+        Finally
+            StopServer(server)
+        End Try
+    End Sub
+
+End Class
