@@ -161,6 +161,14 @@ namespace TalbeFen
             while (!bDone);
         }
 
+        public bool WriteXML(ref StringBuilder oSB)
+        {
+            oSB.AppendLine(OpenGroupTag);
+            foreach (clsObject oP in this) oSB.Append(oP.DataAsXML());
+            oSB.AppendLine(CloseGroupTag);
+            return true;
+        }
+
         public bool LoadDB(string Filename)
         {
             bool LoadDB = default;

@@ -7,6 +7,100 @@ Imports SJZip
 
 Public Class clsImportYW4
 
+	''' <summary>
+	''' Reads a yWriter 4 project and moves its chapters, scenes with their text, characters, locations,
+	''' items and notes into cProject, which will save beside the old file as a .yw5.
+	''' </summary>
+	Public Function ImportYW4(ByRef cProject As clsProject, ByVal ProjectFilename As String) As Boolean
+
+		Dim YW4 As New clsYW4Project
+		If Not YW4.ImportYW4(ProjectFilename) Then Return False
+
+		cProject.Clear()
+		cProject.Title = YW4.Title
+		cProject.AuthorName = YW4.AuthorName
+		cProject.DescText = YW4.DescText
+		cProject.AuthorBio = YW4.AuthorBio
+		cProject.WordTarget = YW4.WordTarget
+		cProject.WordCountStart = YW4.WordCountStart
+		cProject.WordTargetStartDate = YW4.WordTargetStartDate
+		cProject.WordTargetEndDate = YW4.WordTargetEndDate
+		cProject.EndBeginningChID = YW4.EndBeginningChID
+		cProject.EndMiddleChID = YW4.EndMiddleChID
+		For i As Integer = 1 To 4
+			If YW4.FieldTitle(i) <> "" Then cProject.FieldTitle(i) = YW4.FieldTitle(i)
+		Next
+
+		For i As Integer = 1 To YW4.CharCount
+			Dim cCh As New clsCharacter
+			TransferChar(YW4.CharByIndex(i), cCh)
+			cProject.AddChar(cCh)
+		Next
+		For i As Integer = 1 To YW4.LocationCount
+			Dim cLoc As New clsLocation
+			TransferLocation(YW4.LocationByIndex(i), cLoc)
+			cProject.AddLocation(cLoc)
+		Next
+		For i As Integer = 1 To YW4.ItemCount
+			Dim cItem As New clsItem
+			TransferItem(YW4.ItemByIndex(i), cItem)
+			cProject.AddItem(cItem)
+		Next
+		For i As Integer = 1 To YW4.ChapterCount
+			Dim cChapter As New clsChapter
+			TransferChapter(YW4.ChapterByIndex(i), cChapter)
+			cProject.AddChapter(cChapter)
+		Next
+		For i As Integer = 1 To YW4.SceneCount
+			Dim YW4Scene As clsYW4Scene = YW4.SceneByIndex(i)
+			Dim cScene As New clsScene
+			cScene.ID = YW4Scene.ID
+			cScene.Title = YW4Scene.Title
+			cScene.DescText = YW4Scene.DescText
+			cScene.Notes = YW4Scene.Notes
+			cScene.Tags = YW4Scene.Tags
+			cScene.ImageFile = YW4Scene.ImageFile
+			cScene.Unused = YW4Scene.Unused
+			cScene.ReactionScene = YW4Scene.ReactionScene
+			cScene.SubPlot = YW4Scene.SubPlot
+			cScene.Minute_Renamed = YW4Scene.Minute_Renamed
+			cScene.Hour_Renamed = YW4Scene.Hour_Renamed
+			cScene.Day_Renamed = YW4Scene.Day_Renamed
+			cScene.LastsMinutes = YW4Scene.LastsMinutes
+			cScene.LastsHours = YW4Scene.LastsHours
+			cScene.LastsDays = YW4Scene.LastsDays
+			cScene.Outcome = YW4Scene.Outcome
+			cScene.Conflict = YW4Scene.Conflict
+			cScene.Goal = YW4Scene.Goal
+			For f As Integer = 1 To 4
+				cScene.Field(f) = YW4Scene.Field(f)
+			Next
+			cScene.Status = YW4Scene.Status
+			cScene.BelongsToChID = YW4Scene.BelongsToChID
+			For n As Integer = 1 To YW4Scene.CharCount
+				cScene.AddCharByID(YW4Scene.CharIDByIndex(n))
+			Next
+			For n As Integer = 1 To YW4Scene.LocationCount
+				cScene.AddLocationByID(YW4Scene.LocationIDByIndex(n))
+			Next
+			For n As Integer = 1 To YW4Scene.ItemCount
+				cScene.AddItemByID(YW4Scene.ItemIDByIndex(n))
+			Next
+			cScene.TextRTF = YW4Scene.TextRTF
+			cProject.Scenes.AddScene(cScene)
+		Next
+
+		For Each YW4Note As clsYW4Note In YW4.Notes
+			Dim cNote As New clsNote
+			TransferNote(YW4Note, cNote)
+			cProject.AddNote(cNote)
+		Next
+
+		cProject.FileWithPath = cFile.FileWithoutExt(ProjectFilename) & ".yw5"
+		Return True
+
+	End Function
+
 
 	''' <summary>
 	''' Copies every field, keeping the old ID and sort order. A failing assignment is logged and

@@ -1589,6 +1589,10 @@ Continue_Do:
         cScenes.Clear()
         cItems.Clear()
         cNotes.Clear()
+        cBooks.Clear()
+        cParts.Clear()
+        cVars.Clear()
+        cExports.Clear()
         ClearWordLogs()
         CreateFromXML("")
 

@@ -1,5 +1,5 @@
 Imports System.Windows.Forms
-Imports LorreNex
+Imports SJVars
 
 ''' <summary>
 ''' One scene of the novel. Character, location and item IDs live in 1-based Collections keyed by
@@ -7,7 +7,7 @@ Imports LorreNex
 ''' and the plain text and counts are derived from it when first needed.
 ''' </summary>
 Public Class clsScene
-    Inherits TalbeFen.clsBase
+    Inherits clsBase
 
 #Region "Constants"
     Public Const ObjectName As String = "Scene"

@@ -1,4 +1,4 @@
-Imports TalbeFen.clsVars
+Imports yW5Lib
 
 ''' <summary>
 ''' Edits go straight into the clsVars instance passed to DisplayVar, so Cancel only hides the form
@@ -28,7 +28,7 @@ Public Class frmEditVariables
         ' Put all the variables in the class into the list
         ListVar.Items.Clear()
 
-        Dim cActualVar As clsVars.clsVar
+        Dim cActualVar As clsVar
         For Each cActualVar In cVars
             ListVar.Items.Add(cActualVar)
         Next
@@ -42,7 +42,7 @@ Public Class frmEditVariables
 
     Private Sub ListVar_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListVar.SelectedIndexChanged
 
-        Dim cActualVar As clsVars.clsVar = ListVar.SelectedItem
+        Dim cActualVar As clsVar = ListVar.SelectedItem
         If cActualVar Is Nothing Then Exit Sub
         txtVariable.Text = cActualVar.Title
         Try
@@ -74,7 +74,7 @@ Public Class frmEditVariables
         ' A blank or whitespace-only name is ignored, so pressing Okay with an empty name just
         ' closes.
         If txtVariable.Text.Trim <> "" Then
-            Dim cActualVar As clsVars.clsVar
+            Dim cActualVar As clsVar
 
             ' See if it's in the list
             For Each cActualVar In ListVar.Items
@@ -128,7 +128,7 @@ Public Class frmEditVariables
 
         Dim i As Integer
         For i = 0 To ListVar.SelectedItems.Count - 1
-            Dim cActualVar As clsVars.clsVar
+            Dim cActualVar As clsVar
             cActualVar = ListVar.SelectedItems(i)
             ' Items are removed from cVars by ID rather than from the list while looping over
             ' SelectedItems, then the list is rebuilt from cVars.

@@ -11,6 +11,13 @@ Namespace Lorbeto
             cLog = LogClass
         End Sub
 
+        ''' <summary>The path with \ turned into / where / is the separator, so Windows-style paths work.</summary>
+        Friend Shared Function NativePath(ByVal Filename As String) As String
+            If Filename Is Nothing Then Return ""
+            If IO.Path.DirectorySeparatorChar = "/"c AndAlso Filename.Contains("\") Then Return Filename.Replace("\"c, "/"c)
+            Return Filename
+        End Function
+
         Private Sub LogErr(ByVal ex As Exception, ByVal Method As Reflection.MethodBase)
             If cLog IsNot Nothing Then cLog.AddAction(ex, Method)
         End Sub
@@ -87,6 +94,7 @@ Namespace Lorbeto
         End Sub
 
         Public Function DriveType(ByVal Filename As String) As IO.DriveType
+            Filename = NativePath(Filename)
             Try
                 Return New IO.DriveInfo(IO.Path.GetPathRoot(IO.Path.GetFullPath(Filename))).DriveType
             Catch ex As Exception
@@ -103,31 +111,37 @@ Namespace Lorbeto
 #Region "Files and folders"
 
         Public Function FileExists(ByVal Filename As String) As Boolean
+            Filename = NativePath(Filename)
             Return Not String.IsNullOrEmpty(Filename) AndAlso IO.File.Exists(Filename)
         End Function
 
         Public Function FolderExists(ByVal Folder As String) As Boolean
+            Folder = NativePath(Folder)
             Return Not String.IsNullOrEmpty(Folder) AndAlso IO.Directory.Exists(Folder)
         End Function
 
         ''' <summary>The size in bytes; 0 for a missing file.</summary>
         Public Function FileSize(ByVal Filename As String) As Long
+            Filename = NativePath(Filename)
             If Not FileExists(Filename) Then Return 0
             Return New IO.FileInfo(Filename).Length
         End Function
 
         ''' <summary>The time the file was last written.</summary>
         Public Function FileDate(ByVal Filename As String) As Date
+            Filename = NativePath(Filename)
             Return IO.File.GetLastWriteTime(Filename)
         End Function
 
         ''' <summary>Creates the folder (and its parents) when missing.</summary>
         Public Sub MkMissingDir(ByVal Folder As String)
+            Folder = NativePath(Folder)
             If Not String.IsNullOrEmpty(Folder) Then IO.Directory.CreateDirectory(Folder)
         End Sub
 
         ''' <summary>Deletes the file; True when it is gone.</summary>
         Public Function EraseFile(ByVal Filename As String) As Boolean
+            Filename = NativePath(Filename)
             Try
                 If FileExists(Filename) Then
                     IO.File.SetAttributes(Filename, IO.FileAttributes.Normal)
@@ -142,6 +156,7 @@ Namespace Lorbeto
 
         ''' <summary>Deletes the files in Folder that match Pattern.</summary>
         Public Sub EraseMultiFiles(ByVal Folder As String, ByVal Pattern As String)
+            Folder = NativePath(Folder)
             If Not FolderExists(Folder) Then Exit Sub
             For Each f As String In IO.Directory.GetFiles(Folder, Pattern)
                 EraseFile(f)
@@ -150,6 +165,7 @@ Namespace Lorbeto
 
         ''' <summary>Deletes the folder with everything in it; failures are logged when LogErrors.</summary>
         Public Sub EraseFolder(ByVal Folder As String, Optional ByVal LogErrors As Boolean = True)
+            Folder = NativePath(Folder)
             Try
                 If FolderExists(Folder) Then IO.Directory.Delete(Folder, True)
             Catch ex As Exception
@@ -159,6 +175,8 @@ Namespace Lorbeto
 
         ''' <summary>Copies a file, overwriting the target; True on success.</summary>
         Public Function CopyFile(ByVal Source As String, ByVal Destination As String) As Boolean
+            Source = NativePath(Source)
+            Destination = NativePath(Destination)
             Try
                 Dim folder As String = PathOnly(Destination)
                 If folder <> "" Then MkMissingDir(folder)
@@ -172,6 +190,8 @@ Namespace Lorbeto
 
         ''' <summary>Copies the files of Source matching Pattern into Destination (created if missing), overwriting.</summary>
         Public Sub CopyFolder(ByVal Source As String, ByVal Destination As String, Optional ByVal Pattern As String = "*.*")
+            Source = NativePath(Source)
+            Destination = NativePath(Destination)
             If Not FolderExists(Source) Then Exit Sub
             MkMissingDir(Destination)
             For Each f As String In IO.Directory.GetFiles(Source, Pattern)
@@ -181,6 +201,8 @@ Namespace Lorbeto
 
         ''' <summary>Moves a folder; into an existing folder its files are moved over.</summary>
         Public Sub MoveFolder(ByVal Source As String, ByVal Destination As String)
+            Source = NativePath(Source)
+            Destination = NativePath(Destination)
             Try
                 If Not FolderExists(Destination) Then
                     IO.Directory.Move(Source, Destination)
@@ -202,6 +224,7 @@ Namespace Lorbeto
 
         ''' <summary>Adds the names (without folder) of the files in Folder matching Pattern (patterns may be joined with ;).</summary>
         Public Sub FillFiles(ByVal Folder As String, ByVal Pattern As String, ByVal Files As Collection)
+            Folder = NativePath(Folder)
             If Not FolderExists(Folder) Then Exit Sub
             For Each p As String In Pattern.Split(";"c)
                 For Each f As String In IO.Directory.GetFiles(Folder, p.Trim())
@@ -212,6 +235,7 @@ Namespace Lorbeto
 
         ''' <summary>Adds the paths, relative to Folder, of matching files in Folder and all its subfolders.</summary>
         Public Sub FillFilesRecursed(ByVal Folder As String, ByVal Pattern As String, ByVal Files As Collection)
+            Folder = NativePath(Folder)
             If Not FolderExists(Folder) Then Exit Sub
             Dim root As Integer = IO.Path.GetFullPath(Folder).TrimEnd(Seps).Length + 1
             For Each f As String In IO.Directory.GetFiles(Folder, Pattern, IO.SearchOption.AllDirectories)
@@ -221,6 +245,7 @@ Namespace Lorbeto
 
         ''' <summary>Adds the names of the subfolders of Folder.</summary>
         Public Sub FillFolders(ByVal Folder As String, ByVal Folders As Collection)
+            Folder = NativePath(Folder)
             If Not FolderExists(Folder) Then Exit Sub
             For Each d As String In IO.Directory.GetDirectories(Folder)
                 Folders.Add(IO.Path.GetFileName(d))
@@ -244,6 +269,7 @@ Namespace Lorbeto
 
         ''' <summary>Reads a text file in whatever encoding it has into Text; True on success.</summary>
         Public Function ReadTextAuto(ByVal Filename As String, ByRef Text As String, Optional ByVal LogErrors As Boolean = True) As Boolean
+            Filename = NativePath(Filename)
             Try
                 Text = DecodeAuto(IO.File.ReadAllBytes(Filename))
                 Return True
@@ -261,6 +287,7 @@ Namespace Lorbeto
 
         ''' <summary>Reads a text file into Text, in the given encoding or detected; True on success.</summary>
         Public Function ReadTextFile(ByVal Filename As String, ByRef Text As String, Optional ByVal Encoding As System.Text.Encoding = Nothing) As Boolean
+            Filename = NativePath(Filename)
             If Encoding Is Nothing Then Return ReadTextAuto(Filename, Text)
             Try
                 Text = IO.File.ReadAllText(Filename, Encoding)
@@ -286,6 +313,7 @@ Namespace Lorbeto
 
         ''' <summary>True when the file is Unicode text (a BOM, or non-ASCII bytes that are valid UTF-8).</summary>
         Public Function IsUnicodeFile(ByVal Filename As String) As Boolean
+            Filename = NativePath(Filename)
             Try
                 Dim b As Byte() = IO.File.ReadAllBytes(Filename)
                 If b.Length >= 2 AndAlso ((b(0) = &HFF AndAlso b(1) = &HFE) OrElse (b(0) = &HFE AndAlso b(1) = &HFF)) Then Return True
@@ -301,6 +329,7 @@ Namespace Lorbeto
 
         ''' <summary>A reader that detects the file's encoding (UTF-8 when it has no BOM).</summary>
         Public Function OpenAutoFile(ByVal Filename As String) As IO.StreamReader
+            Filename = NativePath(Filename)
             Return New IO.StreamReader(Filename, System.Text.Encoding.UTF8, True)
         End Function
 
@@ -309,6 +338,7 @@ Namespace Lorbeto
 #Region "Writing text"
 
         Private Function WriteWith(ByVal Filename As String, ByVal Text As String, ByVal Enc As System.Text.Encoding, ByVal Append As Boolean) As Boolean
+            Filename = NativePath(Filename)
             Try
                 Dim folder As String = PathOnly(Filename)
                 If folder <> "" Then MkMissingDir(folder)
@@ -356,6 +386,7 @@ Namespace Lorbeto
 
         ''' <summary>A writer to a new (overwritten) UTF-8 file.</summary>
         Public Function OpenOutputStream(ByVal Filename As String) As IO.StreamWriter
+            Filename = NativePath(Filename)
             Dim folder As String = PathOnly(Filename)
             If folder <> "" Then MkMissingDir(folder)
             Return New IO.StreamWriter(Filename, False, New System.Text.UTF8Encoding(False))
@@ -367,6 +398,8 @@ Namespace Lorbeto
 
         ''' <summary>Opens a file, folder or web address with the desktop's handler (xdg-open on Linux).</summary>
         Public Sub RunFile(ByVal Filename As String, Optional ByVal WorkingFolder As String = "")
+            Filename = NativePath(Filename)
+            WorkingFolder = NativePath(WorkingFolder)
             Try
                 Dim psi As ProcessStartInfo
                 If IO.Path.DirectorySeparatorChar = "/"c AndAlso Not IsMac() Then
@@ -385,6 +418,8 @@ Namespace Lorbeto
 
         ''' <summary>Runs a program or script without a window, in WorkingFolder.</summary>
         Public Sub RunFileHidden(ByVal Filename As String, Optional ByVal WorkingFolder As String = "")
+            Filename = NativePath(Filename)
+            WorkingFolder = NativePath(WorkingFolder)
             Try
                 Dim psi As New ProcessStartInfo(Filename) With {.UseShellExecute = False, .CreateNoWindow = True, .WindowStyle = ProcessWindowStyle.Hidden}
                 If IO.Path.DirectorySeparatorChar = "\"c AndAlso (Filename.EndsWith(".bat", StringComparison.OrdinalIgnoreCase) OrElse Filename.EndsWith(".cmd", StringComparison.OrdinalIgnoreCase)) Then

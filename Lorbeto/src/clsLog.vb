@@ -17,7 +17,7 @@ Namespace Lorbeto
         End Property
 
         Public Sub OverrideLogFilename(ByVal Filename As String)
-            LogFile = Filename
+            LogFile = clsFile.NativePath(Filename)
         End Sub
 
         Private Shared Function Where(ByVal Method As Reflection.MethodBase) As String

@@ -28,6 +28,7 @@ Namespace Lorbeto
             Values.Clear()
             KeyOrder.Clear()
             mvarFile = Filename
+            Filename = clsFile.NativePath(Filename)
             Try
                 If Not IO.File.Exists(Filename) Then Exit Sub
                 Dim f As New clsFile(cLog)
@@ -46,6 +47,8 @@ Namespace Lorbeto
 
         ''' <summary>Writes every setting to the file as Key=Value lines.</summary>
         Public Sub SaveSettings(ByVal Filename As String)
+            mvarFile = Filename
+            Filename = clsFile.NativePath(Filename)
             Try
                 Dim sb As New System.Text.StringBuilder
                 For Each key As String In KeyOrder
@@ -54,7 +57,6 @@ Namespace Lorbeto
                 Dim folder As String = IO.Path.GetDirectoryName(Filename)
                 If folder <> "" Then IO.Directory.CreateDirectory(folder)
                 IO.File.WriteAllText(Filename, sb.ToString(), New System.Text.UTF8Encoding(False))
-                mvarFile = Filename
             Catch ex As Exception
                 If cLog IsNot Nothing Then cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod())
             End Try
