@@ -1,5 +1,5 @@
 Imports SJVars.clsShared
-Imports Spacejock.clsLang
+Imports Lorbeto.clsLang
 Imports yW5Lib
 
 Namespace yWriter5

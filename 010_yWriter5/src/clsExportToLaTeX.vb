@@ -125,7 +125,7 @@ Public Class clsExportToLaTeX
                     If Not IsEmptyChapter(cProject, Ch) Then
                         ' Before the main matter, chapters get no heading and each scene starts on
                         ' a new page.
-                        If bFirstScene And Ch.Type = ChapterTypes.NormalChapter Then
+                        If bFirstScene And Ch.Type = ChapterTypes.ChapterNormal Then
                             If Not isEmptySection Then
                                 If bDontUnderlineChapterTitles Then
                                     SB.AppendLine("\chapter{}")

@@ -112,7 +112,7 @@ errout:
             ChapterDone = False
             ' And binds tighter than Or, so a chapter is taken when it is used and normal, or
             ' whenever SaveUnused is set.
-            If Not cChapter.Unused And cChapter.Type = ChapterTypes.NormalChapter Or SaveUnused Then
+            If Not cChapter.Unused And cChapter.Type = ChapterTypes.ChapterNormal Or SaveUnused Then
                 ' Add chapter separator
                 ChapCount += 1
                 If fRT.TextLength > 0 Then fRT.Select(fRT.TextLength - 1, 0)

@@ -11,7 +11,7 @@ Public Class clsPrintScene
 
     Public Event PrintProgress(ByVal ProgressString As String)
 
-    Private RTFToText As New Spacejock.clsRTF(cLog)
+    Private RTFToText As New Lorbeto.clsRTF(cLog)
 
 
     ''' <summary>
@@ -45,7 +45,7 @@ Public Class clsPrintScene
         Try
 
             Dim cScene As yW5Lib.clsScene = cProject.SceneByID(ScID)
-            Dim Report As New Spacejock.clsReport(cLog, cSettings, "")
+            Dim Report As New Lorbeto.clsReport(cLog, cSettings, "")
 
             LocalPrintSceneText(cProject, Report, cScene)
 
@@ -66,13 +66,13 @@ Public Class clsPrintScene
     ''' </summary>
     Public Sub PrintScenes(ByVal cProject As yW5Lib.clsProject, ByVal TextOnly As Boolean)
 
-        Dim Report As Spacejock.clsReport
+        Dim Report As Lorbeto.clsReport
         Dim ID As Integer
         Dim Ct As Integer
 
         Dim cScene As yW5Lib.clsScene
 
-        Report = New Spacejock.clsReport(cLog, cSettings, "Selected Scenes in " & cProject.Title)
+        Report = New Lorbeto.clsReport(cLog, cSettings, "Selected Scenes in " & cProject.Title)
         cSubs.BusyMouse()
 
         Ct = 0
@@ -97,7 +97,7 @@ Public Class clsPrintScene
         Next
 
         cSubs.NormalMouse()
-        Report.AddFooter(Spacejock.App.Title)
+        Report.AddFooter(Lorbeto.App.Title)
         Report.Show()
         RaiseEvent PrintProgress("Printing Complete")
 
@@ -108,13 +108,13 @@ Public Class clsPrintScene
 
     Public Sub PrintScene(ByVal cProject As yW5Lib.clsProject, ByVal ScID As Integer, ByVal TextOnly As Boolean)
 
-        Dim Report As Spacejock.clsReport
+        Dim Report As Lorbeto.clsReport
 
-        Report = New Spacejock.clsReport(cLog, cSettings, cProject.SceneByID(ScID).Title)
+        Report = New Lorbeto.clsReport(cLog, cSettings, cProject.SceneByID(ScID).Title)
         cSubs.BusyMouse()
         PrintScene(Report, cProject, ScID, TextOnly)
         cSubs.NormalMouse()
-        Report.AddFooter(Spacejock.App.Title)
+        Report.AddFooter(Lorbeto.App.Title)
         Report.Show()
         RaiseEvent PrintProgress("Printing Complete")
     End Sub
@@ -124,7 +124,7 @@ Public Class clsPrintScene
     ''' Adds the scene to a report the caller owns and shows nothing, so the caller adds the footer
     ''' and calls Show.
     ''' </summary>
-    Public Sub PrintScene(ByRef Report As Spacejock.clsReport, ByVal cProject As yW5Lib.clsProject _
+    Public Sub PrintScene(ByRef Report As Lorbeto.clsReport, ByVal cProject As yW5Lib.clsProject _
                         , ByVal ScID As Integer, ByVal TextOnly As Boolean)
 
         ' prints report w/o display
@@ -145,7 +145,7 @@ Public Class clsPrintScene
     ''' <summary>
     ''' Builds the scene's details in a one-cell table, then appends the scene text below them.
     ''' </summary>
-    Private Sub LocalPrintScene(ByVal cProject As yW5Lib.clsProject, ByVal ScID As Integer, ByRef Report As Spacejock.clsReport)
+    Private Sub LocalPrintScene(ByVal cProject As yW5Lib.clsProject, ByVal ScID As Integer, ByRef Report As Lorbeto.clsReport)
 
         ' Output prep
 
@@ -274,7 +274,7 @@ PrintSceneError:
     End Sub
 
 
-    Private Sub LocalPrintSceneText(ByVal cProject As yW5Lib.clsProject, ByRef Report As Spacejock.clsReport _
+    Private Sub LocalPrintSceneText(ByVal cProject As yW5Lib.clsProject, ByRef Report As Lorbeto.clsReport _
                              , ByRef cScene As yW5Lib.clsScene)
 
         ' Falls back to Arial 10 when the editor font settings are absent. The font goes to

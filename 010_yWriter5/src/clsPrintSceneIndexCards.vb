@@ -239,7 +239,7 @@ Public Class clsPrintSceneIndexCards
                     Else
 
                         ' print the chapter's scene
-                        If Not Chapter.Unused Or Chapter.Type = yW5Lib.ChapterTypes.EndOfBook Or ShowUnused Then
+                        If Not Chapter.Unused Or Chapter.Type = yW5Lib.ChapterTypes.ChapterNormal Or ShowUnused Then
 
                             For Sc = SceneIndex To Chapter.SceneCount
 

@@ -38,7 +38,7 @@ Public Class clsPrintSceneList
             cSubs.BusyMouse()
 
             ' print the main story description
-            Dim RList As New Spacejock.clsReport(cLog, cSettings, "Scene List from " & cProject.Title)
+            Dim RList As New Lorbeto.clsReport(cLog, cSettings, "Scene List from " & cProject.Title)
             RList.AddTitle()
             RList.AddBR(2)
 
@@ -94,7 +94,7 @@ Public Class clsPrintSceneList
             RList.CloseCell()
             RList.CloseRow()
             RList.CloseTable()
-            RList.AddFooter(Spacejock.App.Title)
+            RList.AddFooter(Lorbeto.App.Title)
 
             ' If every scene was filtered out, a message is shown instead of an empty report.
             If Printed Then

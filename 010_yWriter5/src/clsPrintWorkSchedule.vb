@@ -13,7 +13,7 @@ Public Class clsPrintWorkSchedule
 
         On Error GoTo ErrHandler
 
-        Dim cReport As New Spacejock.clsReport(SJVars.clsShared.cLog, SJVars.clsShared.cSettings, "Work Schedule")
+        Dim cReport As New Lorbeto.clsReport(SJVars.clsShared.cLog, SJVars.clsShared.cSettings, "Work Schedule")
 
         Dim cChapt As yW5Lib.clsChapter
         Dim [cChar] As yW5Lib.clsCharacter
@@ -261,7 +261,7 @@ Public Class clsPrintWorkSchedule
         cReport.CloseCell()
         cReport.CloseRow()
         cReport.CloseTable()
-        cReport.AddFooter(Spacejock.App.Title)
+        cReport.AddFooter(Lorbeto.App.Title)
         cReport.Show()
 
         RaiseEvent PrintProgress("Printing Complete")

@@ -25,13 +25,13 @@ Public Class frmEditBooksParts
         Dim PartNode As TreeNode
         For Each Book As clsBook In cProject.Books
             ' The image key "Book" or "Part" is what cmdPart_Click uses to tell books from parts.
-            Dim BookNode As TreeNode = TreeView1.Nodes.Add(Book.ID, Book.Title, "Book")
+            Dim BookNode As TreeNode = TreeView1.Nodes.Add(CStr(Book.ID), Book.Title, "Book")
             BookNode.Tag = CStr(Book.ID)
             BookNode.ContextMenuStrip = ctxMenu
             ' A part whose BelongsToBookID matches no book is never listed.
             For Each Part As clsPart In cProject.Parts
                 If Part.BelongsToBookID = Book.ID Then
-                    PartNode = BookNode.Nodes.Add(Part.ID, Part.Title, "Part")
+                    PartNode = BookNode.Nodes.Add(CStr(Part.ID), Part.Title, "Part")
                     PartNode.Tag = CStr(Part.ID)
                     PartNode.ContextMenuStrip = ctxMenu
                 End If
@@ -45,7 +45,7 @@ Public Class frmEditBooksParts
         ' The text is used as typed, so an empty box gives an empty title.
         Book.Title = txtNew.Text
         cProject.AddBook(Book)
-        Dim BookNode As TreeNode = TreeView1.Nodes.Add(Book.ID, Book.Title, "Book")
+        Dim BookNode As TreeNode = TreeView1.Nodes.Add(CStr(Book.ID), Book.Title, "Book")
         BookNode.Tag = CStr(Book.ID)
     End Sub
 
@@ -66,7 +66,7 @@ Public Class frmEditBooksParts
         Part.BelongsToBookID = Book.ID
         Part.Title = txtNew.Text
         cProject.AddPart(Part)
-        Dim PartNode As TreeNode = BookNode.Nodes.Add(Part.ID, Part.Title, "Part")
+        Dim PartNode As TreeNode = BookNode.Nodes.Add(CStr(Part.ID), Part.Title, "Part")
     End Sub
 End Class
 End Namespace

@@ -250,7 +250,7 @@ PROCERR:
         FixDates()
         For i = 0 To lblDeadlineEnd.Length - 1
             If DateValue(lblDeadlineEnd(i).Text) < DateValue(lblDeadlineStart(i).Text) Then
-                lblDeadlineEnd(i).ForeColor = clsShared.cColours.DarkRedInk
+                lblDeadlineEnd(i).ForeColor = Lorbeto.cColours.DarkRedInk
                 BadValues = True
             Else
                 lblDeadlineEnd(i).ForeColor = System.Drawing.SystemColors.WindowText
@@ -259,7 +259,7 @@ PROCERR:
 
         For i = 1 To lblDeadlineStart.Length - 1
             If DateValue(lblDeadlineStart(i).Text) < DateValue(lblDeadlineEnd(i - 1).Text) Then
-                lblDeadlineStart(i).ForeColor = clsShared.cColours.DarkRedInk
+                lblDeadlineStart(i).ForeColor = Lorbeto.cColours.DarkRedInk
                 BadValues = True
             Else
                 lblDeadlineStart(i).ForeColor = System.Drawing.SystemColors.WindowText

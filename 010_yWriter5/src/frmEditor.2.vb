@@ -5,9 +5,9 @@ Option Strict On
 Imports System.ComponentModel
 Imports SJVars.clsShared
 Imports yW5Lib
-Imports Spacejock
-Imports Spacejock.Spelling
-Imports Spacejock.cColours
+Imports Lorbeto
+Imports Lorbeto.Spelling
+Imports Lorbeto.cColours
 
 #End Region
 
@@ -32,7 +32,7 @@ Partial Friend Class frmEditor
     Private WPSPeak As Integer = 0
 
 
-    Private cRTF As New Spacejock.clsRTF(SJVars.clsShared.cLog)
+    Private cRTF As New Lorbeto.clsRTF(SJVars.clsShared.cLog)
 
     ' Off-screen copy of the text for search-and-replace speed
     Private TBHidden As New RichTextBox
@@ -111,7 +111,7 @@ Partial Friend Class frmEditor
 
 #End Region
 
-    Private WithEvents Find As Spacejock.frmFind
+    Private WithEvents Find As Lorbeto.frmFind
 
     ''' <summary>
     ''' Plain wrapper over mvarDirty with no side effects; setting it does not save anything.
@@ -157,6 +157,7 @@ Partial Friend Class frmEditor
             SetupControlArrays()
 
             cProject = ProjectClass
+            cFill = New clsFillList
 
             ' Essential for word/line count in rich-text control
             DefaultBackgroundInk = txtMain.BackColor
@@ -176,7 +177,7 @@ Partial Friend Class frmEditor
 
             ' Create the search form used to simulate tabs
             Try
-                Find = New Spacejock.frmFind(cLog, cLang)
+                Find = New Lorbeto.frmFind(cLog, cLang)
             Catch ex As Exception
                 cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
             End Try
@@ -232,13 +233,13 @@ L0:
 
     Private Sub SwitchScene()
 
-        Dim CI As Spacejock.clsComboItem
+        Dim CI As Lorbeto.clsComboItem
         Dim newID As Integer
 
         Try
 
             ' Get new Scene record ID
-            CI = CType(cmbScene.SelectedItem, Spacejock.clsComboItem)
+            CI = CType(cmbScene.SelectedItem, Lorbeto.clsComboItem)
             ' If no scene is selected, CI is Nothing; the resulting exception is caught and logged
             ' below, and no switch happens.
             newID = CInt(CI.ID)

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Threading
 
 Imports SJVars.clsShared
-Imports Spacejock
+Imports Lorbeto
 Imports yW5Lib
 
 Namespace yWriter5
@@ -448,7 +448,7 @@ ErrHandler:
         Dirty = True
     End Sub
 
-    Private Sub txtTitle_TextChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs)
+    Private Sub txtTitle_TextChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles txtTitle.TextChanged
         Try
             If SuppressComboChange Then
                 Exit Sub
@@ -461,7 +461,7 @@ ErrHandler:
         End Try
     End Sub
 
-    Private Sub txtTitle_KeyDown(ByVal eventSender As Object, ByVal eventArgs As KeyEventArgs)
+    Private Sub txtTitle_KeyDown(ByVal eventSender As Object, ByVal eventArgs As KeyEventArgs) Handles txtTitle.KeyDown
         Dirty = True
     End Sub
 

@@ -1,5 +1,5 @@
 Imports SJVars
-Imports Spacejock
+Imports Lorbeto
 Imports yW5Lib
 Imports TalbeFen
 
@@ -289,7 +289,7 @@ Partial Friend Class frmEditor
         Try
             Me.tssChaptername.Text = Chap.Title
             ' An unused or info chapter overrides the scene's own unused indicator text.
-            If Chap.Unused = True Or Chap.Type = ChapterTypes.NotUsed Then
+            If Chap.Unused = True Or Chap.Type = ChapterTypes.ChapterNotes Then
                 Me.tssChaptername.Text = Me.tssChaptername.Text & " **UNUSED/INFO** "
                 Me.lblUnusedIndicator.Text = "Scene within UNUSED/INFO Chapter"
                 SetUnusedColours()
@@ -413,9 +413,9 @@ Partial Friend Class frmEditor
             clsShared.cLog.AddAction(e, System.Reflection.MethodInfo.GetCurrentMethod)
         End Try
         Me.txtTags.Text = Scn.Tags
-        Me.txtDay.Text = Scn.Day
-        Me.cmbHour.SelectedIndex = Scn.Hour
-        Me.cmbMinute.SelectedIndex = Scn.Minute
+        Me.txtDay.Text = Scn.Day_Renamed
+        Me.cmbHour.SelectedIndex = Scn.Hour_Renamed
+        Me.cmbMinute.SelectedIndex = Scn.Minute_Renamed
         Try
             If Scn.SpecificDateMode Then
                 ShowSpecificDateFrame()
@@ -424,7 +424,7 @@ Partial Friend Class frmEditor
             Else
                 ' When day, hour and minute are all zero, the frame choice comes from the saved
                 ' setting.
-                If Scn.Day = 0 And Scn.Hour = 0 And Scn.Minute = 0 Then
+                If Scn.Day_Renamed = 0 And Scn.Hour_Renamed = 0 And Scn.Minute_Renamed = 0 Then
                     ReadDateModeSetting()
                 Else
                     ShowDHMFrame()
@@ -536,10 +536,10 @@ Partial Friend Class frmEditor
             cScene.SubPlot = True
         End If
         cScene.Tags = Me.txtTags.Text
-        cScene.Day = Val(Me.txtDay.Text)
+        cScene.Day_Renamed = Val(Me.txtDay.Text)
         ' Val returns 0 for non-numeric combo text.
-        cScene.Hour = Val(Me.cmbHour.Text)
-        cScene.Minute = Val(Me.cmbMinute.Text)
+        cScene.Hour_Renamed = Val(Me.cmbHour.Text)
+        cScene.Minute_Renamed = Val(Me.cmbMinute.Text)
         cScene.LastsDays = Val(Me.txtLastsDays.Text)
         cScene.LastsHours = Val(Me.cmbLastsHours.Text)
         cScene.LastsMinutes = Val(Me.cmbLastsMinutes.Text)

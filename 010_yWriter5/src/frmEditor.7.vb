@@ -284,11 +284,11 @@ Partial Class frmEditor
     ''' 0.
     ''' </summary>
     Private Function CurrentVPID() As Integer
-        Dim objVP As Spacejock.clsComboItem
+        Dim objVP As Lorbeto.clsComboItem
         Dim intID As Integer
         Try
             If cmbViewpoint.SelectedIndex >= 0 Then
-                objVP = DirectCast(cmbViewpoint.SelectedItem, Spacejock.clsComboItem)
+                objVP = DirectCast(cmbViewpoint.SelectedItem, Lorbeto.clsComboItem)
                 intID = CInt(objVP.ID)
             Else
                 intID = -1
@@ -372,10 +372,10 @@ Partial Class frmEditor
     ''' </summary>
     Private Sub cProject_AddedNewChapter(ID As Integer)
         Dim intCurrentChID As Integer
-        Dim objCurItem As Spacejock.clsComboItem
+        Dim objCurItem As Lorbeto.clsComboItem
         Try
             If cmbChapter.SelectedIndex >= 0 Then
-                objCurItem = DirectCast(cmbChapter.Items(cmbChapter.SelectedIndex), Spacejock.clsComboItem)
+                objCurItem = DirectCast(cmbChapter.Items(cmbChapter.SelectedIndex), Lorbeto.clsComboItem)
                 intCurrentChID = CInt(objCurItem.ID)
             End If
             FillChapterCombo()
@@ -463,7 +463,7 @@ Partial Class frmEditor
             Exit Sub
         End If
         Try
-            Dim objSelItem As Spacejock.clsComboItem
+            Dim objSelItem As Lorbeto.clsComboItem
 
             'More than one chapter can have the same scene ID
             For Each objSelItem In cmbScene.Items
@@ -475,8 +475,8 @@ Partial Class frmEditor
             ' The scene may have been moved to another chapter on save. The chapter combo is
             ' rebuilt only when its chapter no longer matches the selected one.
             If ID = LocalScID Then
-                Dim objChItem As Spacejock.clsComboItem
-                objChItem = DirectCast(cmbChapter.SelectedItem, Spacejock.clsComboItem)
+                Dim objChItem As Lorbeto.clsComboItem
+                objChItem = DirectCast(cmbChapter.SelectedItem, Lorbeto.clsComboItem)
                 If objChItem Is Nothing Then Exit Sub
                 If cProject.SceneByID(ID).BelongsToChID <> objChItem.ID Then
                     FillChapterCombo()
@@ -496,7 +496,7 @@ Partial Class frmEditor
     End Sub
 
     Private Sub cProject_SavedChapter(ID As Integer)
-        Dim objSelItem As Spacejock.clsComboItem
+        Dim objSelItem As Lorbeto.clsComboItem
         Try
             ' Chapter IDs are unique in the combo, so the search stops at the first match.
             For Each objSelItem In cmbChapter.Items
@@ -514,7 +514,7 @@ Partial Class frmEditor
     Private Sub cProject_SavedChar(ID As Integer)
         Try
             If mnuMarkKnownChar.Checked Then
-                SpellCheck()
+                SpellCheck(False)
             End If
             FillVPCombo(True)
 

@@ -257,7 +257,7 @@ Partial Friend Class frmEditor
         End Try
         Me.ResumeLayout()
         ' Lets the form repaint after the switch before control returns.
-        Spacejock.cDelay.DoEvents()
+        Lorbeto.cDelay.DoEvents()
     End Sub
 
 
@@ -348,7 +348,7 @@ Partial Friend Class frmEditor
         End Try
 
         Me.ResumeLayout()
-        Spacejock.cDelay.DoEvents()
+        Lorbeto.cDelay.DoEvents()
     End Sub
 
     Private Sub HideFontBarToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HideFontBarToolStripMenuItem1.Click
@@ -769,7 +769,7 @@ Partial Friend Class frmEditor
             Try
                 ' If the existing Find form cannot be shown, a new one is created and set up
                 ' again.
-                Find = New Spacejock.frmFind(cLog)
+                Find = New Lorbeto.frmFind(cLog)
                 ResetFind(HideReplace)
                 With Find
                     .Show()

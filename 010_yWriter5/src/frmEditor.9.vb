@@ -6,7 +6,7 @@ Imports System.Web
 Imports System.Reflection
 Imports SJVars.clsShared
 Imports yW5Lib
-Imports Spacejock
+Imports Lorbeto
 
 Namespace yWriter5
 Partial Friend Class frmEditor

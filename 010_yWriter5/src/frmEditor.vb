@@ -67,6 +67,8 @@ Partial Friend Class frmEditor
 
 #Region "Fields"
     Private cFill As clsFillList                 'object for filling combos and listboxes with characters and locations
+    Private iReminder As Integer
+    Private SuppressReadSettings As Boolean
     ''' <summary>
     ''' With Option Strict On, this file cannot call members on an Object late-bound. Any use of the
     ''' speech engine here must cast it first or go through reflection, such as CallByName. It is

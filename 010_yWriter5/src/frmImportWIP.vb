@@ -14,7 +14,7 @@ Namespace yWriter5
                 ' Hides rather than closes, so the caller can still read Cancelled and the chosen
                 ' path.
                 Me.Hide()
-                Spacejock.cDelay.DoEvents()
+                Lorbeto.cDelay.DoEvents()
             End If
 
         End Sub

@@ -7,7 +7,7 @@ Imports System
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports System.Drawing.Printing
-Imports Spacejock
+Imports Lorbeto
 
 
 Namespace yWriter5
@@ -38,6 +38,17 @@ Public Class frmList
     Private WithEvents cPrLoc As clsPrintLocationList
     Private WithEvents cPrItem As clsPrintItemList
     Private WithEvents cPrChar As clsPrintCharList
+
+    Public Sub New(ByVal Project As yW5Lib.clsProject, ByVal RecordType As eRecord)
+        InitializeComponent()
+        cProject = Project
+        eType = RecordType
+        cFill = New clsFillList
+        cPrChar = New clsPrintCharList
+        cPrLoc = New clsPrintLocationList
+        cPrItem = New clsPrintItemList
+        AddProjectHandlers()
+    End Sub
 
     ' My methods
     Public Overloads Function ShowDialog(ByVal AllowSwitching As Boolean) As System.Windows.Forms.DialogResult

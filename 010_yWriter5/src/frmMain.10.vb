@@ -5,7 +5,7 @@ Imports VB = Microsoft.VisualBasic
 Imports SJVars
 Imports SJVars.clsShared
 Imports SJVars.Dates
-Imports Spacejock
+Imports Lorbeto
 Imports yW5Lib
 
 Namespace yWriter5
@@ -172,7 +172,7 @@ Partial Friend Class frmMain
                 If oItem.ImageKey <> "yw_Unused_16.png" Then oItem.ImageKey = "yw_Unused_16.png"
                 If oItem.ForeColor <> cColours.GreyInk Then oItem.ForeColor = cColours.GreyInk
             Else
-                If oChapter.Type = ChapterTypes.Normal Then
+                If oChapter.Type = ChapterTypes.ChapterNormal Then
                     If oItem.ImageKey <> "yw_Chapter_16_ico.ico" Then oItem.ImageKey = "yw_Chapter_16_ico.ico"
                     If oItem.ForeColor <> cColours.DarkGreenInk Then oItem.ForeColor = cColours.DarkGreenInk
                 Else
@@ -386,7 +386,7 @@ Error_Handler:
             ' If the existing Find window can't be shown, for example after it was closed and
             ' disposed, a fresh one is built and shown.
             Try
-                Find = New Spacejock.frmFind(cLog)
+                Find = New Lorbeto.frmFind(cLog)
                 ResetFind()
                 Find.Show()
                 Find.BringToFront()
@@ -411,7 +411,7 @@ Error_Handler:
             Find.ResetControls(True, True)
         Catch excp As Exception
             ' closedown error
-            Find = New Spacejock.frmFind(cLog)
+            Find = New Lorbeto.frmFind(cLog)
         End Try
 
     End Sub

@@ -323,7 +323,7 @@ Partial Friend Class frmMain
 
         Dim lviTarget As ListViewItem
         Dim intTopIdx As Integer, intBottomIdx As Integer, intTargetIdx As Integer
-        Dim clsHighlight As Spacejock.clsListItemHighlight
+        Dim clsHighlight As Lorbeto.clsListItemHighlight
         Dim lngTopindex As Integer
         Dim ptPoint As Point
 
@@ -378,7 +378,7 @@ Partial Friend Class frmMain
                 End If
 
                 ' Highlight the target
-                clsHighlight = New Spacejock.clsListItemHighlight
+                clsHighlight = New Lorbeto.clsListItemHighlight
                 ' HighlightedChapter is the area that DragLeave and DragDrop invalidate to clear
                 ' the highlight.
                 clsHighlight.HighlightTarget(e, ListChapters, HighlightedChapter)
@@ -393,13 +393,13 @@ Partial Friend Class frmMain
                         End If
                         ' To avoid crashes with updating while scrolling, give the app time to draw 
                         ' the target item before calling the DoEvents
-                        Spacejock.cDelay.Sleep(50)
-                        Spacejock.cDelay.DoEventsForced()
+                        Lorbeto.cDelay.Sleep(50)
+                        Lorbeto.cDelay.DoEventsForced()
                         ListChapters.TopItem = ListChapters.Items(intTopIdx)
                         ' And some more time for the top item refresh to cascade before drawing
                         ' the target item again
-                        Spacejock.cDelay.Sleep(50)
-                        Spacejock.cDelay.DoEventsForced()
+                        Lorbeto.cDelay.Sleep(50)
+                        Lorbeto.cDelay.DoEventsForced()
                     End If
                 Catch ex As Exception
                     ' Can't autoscroll, but who cares?
@@ -506,10 +506,10 @@ Partial Friend Class frmMain
                 intChapID = CInt(selItems.Tag)
                 If intChapID > 0 Then
                     clsThisChapter = cProject.ChapterByID(intChapID)
-                    If clsThisChapter.Type = yW5Lib.ChapterTypes.yw5ChapTypeChapterDesc Then
-                        clsThisChapter.Type = yW5Lib.ChapterTypes.yw5ChapTypeOther
+                    If clsThisChapter.Type = yW5Lib.ChapterTypes.ChapterNormal Then
+                        clsThisChapter.Type = yW5Lib.ChapterTypes.ChapterNotes
                     Else
-                        clsThisChapter.Type = yW5Lib.ChapterTypes.yw5ChapTypeChapterDesc
+                        clsThisChapter.Type = yW5Lib.ChapterTypes.ChapterNormal
                     End If
                     ' Each chapter is saved as soon as it is flipped.
                     clsThisChapter.Save()

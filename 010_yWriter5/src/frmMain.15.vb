@@ -1,5 +1,5 @@
 Imports SJVars.clsShared
-Imports Spacejock
+Imports Lorbeto
 Namespace yWriter5
 Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form

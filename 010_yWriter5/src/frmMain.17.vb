@@ -294,7 +294,7 @@ Partial Friend Class frmMain
         ' after a successful save.
         If cProject.NotBlank Then
             If clsShared.cLang.TransMsgBox(WarningMessage, vbOKCancel) <> vbCancel Then
-                If SaveProject() Then
+                If SaveProject(False) Then
                     CloseExternalWindows()
                     tmpAnswer = True
                 End If
@@ -342,7 +342,7 @@ Partial Friend Class frmMain
 
         ' The copy is loaded from disk, so the open project is saved first to make the file
         ' current.
-        SaveProject()
+        SaveProject(False)
         Dim ExportFolder As String = cProject.ExportFolder
         clsShared.cFile.MkMissingDir(ExportFolder)
         Dim ChapterIDs, SceneIDs, CharIDs, LocIDs, ItemIDs As Collection
@@ -498,7 +498,7 @@ Partial Friend Class frmMain
                     ChapObj = cProject.ChapterByID(LI.Tag)
                     ' Only normal chapters that are in use are exported. Others count toward
                     ' neither valid nor the page breaks.
-                    If ChapObj.Unused = False And ChapObj.Type = ChapterTypes.Normal Then
+                    If ChapObj.Unused = False And ChapObj.Type = ChapterTypes.ChapterNormal Then
                         valid += 1
                         TempRTB.Text = vbCrLf & vbCrLf & vbCrLf & ChapObj.Title & vbCrLf & vbCrLf
                         ' A page break goes before the title of every exported chapter after the
@@ -557,7 +557,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub frmMain_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmMain_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
         If e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Then
             If e.Shift Then
                 SuppressUpdate = False
@@ -569,7 +569,7 @@ Partial Friend Class frmMain
             If e.KeyCode = Keys.X Then
                 e.Handled = True
                 Dim Exporter As New clsExportToLaTeX
-                Exporter.Export(cProject)
+                Exporter.Export(cProject, True)
             ElseIf e.KeyCode = Keys.E Then
                 e.Handled = True
                 EditCurrentScene()

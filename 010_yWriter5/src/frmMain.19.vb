@@ -176,7 +176,7 @@ Partial Friend Class frmMain
             sc = cProject.SceneByID(scID)
             c = cProject.ChapterByID(sc.BelongsToChID)
             ' Scenes in unused, info or @-titled chapters keep their title and count as skipped.
-            If c.Unused Or c.Type = yW5Lib.ChapterTypes.Information Or c.Title.StartsWith("@") Then
+            If c.Unused Or c.Type = yW5Lib.ChapterTypes.ChapterNotes Or c.Title.StartsWith("@") Then
                 skipped += 1
             Else
                 stmp = sc.ConvertedToPlainText
@@ -439,7 +439,7 @@ Partial Friend Class frmMain
 
     Private Sub RegisterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegisterToolStripMenuItem.Click
         ' "YW5" is the same product code that CheckReg passes to PassedReg.
-        Dim Freg As New Spacejock.frmReg(cLog, cSettings, "YW5", ProgName)
+        Dim Freg As New Lorbeto.frmReg(cLog, cSettings, "YW5", ProgName)
 
         Freg.ShowDialog()
         CheckReg()
@@ -543,7 +543,7 @@ Partial Friend Class frmMain
                 SMTP = New clsServer
             End If
             submitter = New frmEditServer
-            submitter.DataToForm(SMTP)
+            submitter.DataToForm(SMTP, False)
             submitter.ShowDialog()
             ' The server is stored and saved only when the dialog was not cancelled.
             If submitter.Cancelled = False Then
@@ -610,12 +610,12 @@ Partial Friend Class frmMain
             End If
             tssStatus.Text = "Performing full backup"
             ' DoEvents lets the status label repaint while the work runs on the UI thread.
-            Spacejock.cDelay.DoEvents()
+            Lorbeto.cDelay.DoEvents()
 
             'Force full backup even if we already did one today
             If cProject.BackupProject(True) Then
                 tssStatus.Text = "Connecting to server"
-                Spacejock.cDelay.DoEvents()
+                Lorbeto.cDelay.DoEvents()
                 SMTP = New clsSMTPWithSSL
                 NewMessage = New clsMessage
                 ' The count check at the top guarantees this first server exists.
@@ -629,7 +629,7 @@ Partial Friend Class frmMain
                 NewMessage.MessageBody = "Autobackup of " & cProject.Title & " by " & cProject.AuthorName & " sent " & Now
                 If SMTP.Connect(cMailServer) Then
                     tssStatus.Text = "Sending email"
-                    Spacejock.cDelay.DoEvents()
+                    Lorbeto.cDelay.DoEvents()
                     If SMTP.SendEmail(NewMessage) Then
                         tssStatus.Text = "Email sent"
                     Else
@@ -652,7 +652,7 @@ Partial Friend Class frmMain
         cExtbk = Nothing
         tssProgress.Visible = False
         tssPrintProgress.Text = "Export Done"
-        Spacejock.cDelay.DoEvents()
+        Lorbeto.cDelay.DoEvents()
     End Sub
 
 

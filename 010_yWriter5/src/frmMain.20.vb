@@ -1,13 +1,13 @@
 Imports System.Runtime.InteropServices
-Imports Spacejock.Speech
+Imports Lorbeto.Speech
 Imports yWriter5.AppInfo.AppInfo
 Imports System.ComponentModel
 Imports WelvoTix
 Imports yW5Lib.modShared
 Imports SJVars.clsShared
-Imports Spacejock.Persistence.Xml
-Imports Spacejock.Text.Rtf
-Imports Spacejock.Persistence
+Imports Lorbeto.Persistence.Xml
+Imports Lorbeto.Text.Rtf
+Imports Lorbeto.Persistence
 Imports yW5Lib.clsSceneList
 Imports System.IO
 Imports SJVars
@@ -18,11 +18,6 @@ Partial Friend Class frmMain
 
 #Region "General variables and declarations"
 
-    Private Enum eCopyWhat As Integer
-        eSelected = 0
-        eChapters = 1
-        eAll = 2
-    End Enum
 #End Region
 
 #Region "Form event handlers"
@@ -34,7 +29,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub frmMain_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub frmMain_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseClick
         If e.Button = System.Windows.Forms.MouseButtons.Right AndAlso SJVars.clsShared.cOSInfo.IsWine Then
             Console.WriteLine("Right mouse clicked on form")
         End If
@@ -47,12 +42,12 @@ Partial Friend Class frmMain
 
     Private Sub ConfigureAlternativeBackupFolderToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConfigureAlternativeBackupFolderToolStripMenuItem.Click
         ' The key includes the computer name, so each machine keeps its own backup folder.
-        Dim s As String = cSettings.sGet("AltBackupFolder_" & Spacejock.App.ComputerName, "")
+        Dim s As String = cSettings.sGet("AltBackupFolder_" & Lorbeto.App.ComputerName, "")
         Dim result As String = InputBox("Please specify your alternate backup folder", "Alternative Backup Folder", s)
         ' A cancelled or blank entry leaves the stored folder unchanged, so the setting can't be
         ' cleared from here.
         If result <> "" Then
-            cSettings.sSet("AltBackupFolder_" & Spacejock.App.ComputerName, result)
+            cSettings.sSet("AltBackupFolder_" & Lorbeto.App.ComputerName, result)
         End If
     End Sub
 #End Region

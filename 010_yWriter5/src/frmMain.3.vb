@@ -516,7 +516,7 @@ Namespace yWriter5
             Me.ManualGermanHTMLToolStripMenuItem.Text = "Manual (German, HTML)"
             Me.pbarhelp.Name = "pbarhelp"
             Me.pbarhelp.Size = New System.Drawing.Size(247, 6)
-            Me.ExternalLinksToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuYWWebPage, Me.LikeYWriterOnFacebookToolStripMenuItem, Me.PrinomexLordeliaOnTwitterToolStripMenuItem, Me.YWriterWikiToolStripMenuItem, Me.mnuGoogleGroup, Me.ToolStripSepLinks, Me.mnuWritingArticles, Me.RecommendedBooksOnWritingToolStripMenuItem})
+            Me.ExternalLinksToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuYWWebPage, Me.LikeYWriterOnFacebookToolStripMenuItem, Me.IxvoVikOnTwitterToolStripMenuItem, Me.YWriterWikiToolStripMenuItem, Me.mnuGoogleGroup, Me.ToolStripSepLinks, Me.mnuWritingArticles, Me.RecommendedBooksOnWritingToolStripMenuItem})
             Me.ExternalLinksToolStripMenuItem.Name = "ExternalLinksToolStripMenuItem"
             Me.ExternalLinksToolStripMenuItem.Size = New System.Drawing.Size(250, 26)
             Me.ExternalLinksToolStripMenuItem.Text = "External Links"
@@ -528,10 +528,10 @@ Namespace yWriter5
             Me.LikeYWriterOnFacebookToolStripMenuItem.Name = "LikeYWriterOnFacebookToolStripMenuItem"
             Me.LikeYWriterOnFacebookToolStripMenuItem.Size = New System.Drawing.Size(306, 26)
             Me.LikeYWriterOnFacebookToolStripMenuItem.Text = "yWriter Facebook page"
-            Me.PrinomexLordeliaOnTwitterToolStripMenuItem.Image = CType(resources.GetObject("PrinomexLordeliaOnTwitterToolStripMenuItem.Image"), System.Drawing.Image)
-            Me.PrinomexLordeliaOnTwitterToolStripMenuItem.Name = "PrinomexLordeliaOnTwitterToolStripMenuItem"
-            Me.PrinomexLordeliaOnTwitterToolStripMenuItem.Size = New System.Drawing.Size(306, 26)
-            Me.PrinomexLordeliaOnTwitterToolStripMenuItem.Text = "Prinomex Lordelia on twitter"
+            Me.IxvoVikOnTwitterToolStripMenuItem.Image = CType(resources.GetObject("IxvoVikOnTwitterToolStripMenuItem.Image"), System.Drawing.Image)
+            Me.IxvoVikOnTwitterToolStripMenuItem.Name = "IxvoVikOnTwitterToolStripMenuItem"
+            Me.IxvoVikOnTwitterToolStripMenuItem.Size = New System.Drawing.Size(306, 26)
+            Me.IxvoVikOnTwitterToolStripMenuItem.Text = "Prinomex Lordelia on twitter"
             Me.YWriterWikiToolStripMenuItem.Name = "YWriterWikiToolStripMenuItem"
             Me.YWriterWikiToolStripMenuItem.Size = New System.Drawing.Size(306, 26)
             Me.YWriterWikiToolStripMenuItem.Text = "yWriter Wiki"

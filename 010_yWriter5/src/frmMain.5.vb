@@ -1,6 +1,6 @@
 #Region "Imports"
 Imports yW5Lib
-Imports Spacejock
+Imports Lorbeto
 Imports SJVars.clsShared
 Imports System.IO
 Imports System.ComponentModel
@@ -23,7 +23,7 @@ Partial Friend Class frmMain
     ''' The project object and its handlers exist before LoadLastProject. The update timer stays off
     ''' until the very end.
     ''' </summary>
-    Private Sub frmMain_Load(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
+    Private Sub frmMain_Load(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         ' Temporarily hide the collabs button until a project is loaded.
         cmbBooks.Visible = False
@@ -32,7 +32,7 @@ Partial Friend Class frmMain
         ' Disable the timer until such a time as we are in an OK state to display it
         TimerUpdate.Enabled = False
 
-		Dim SettingsFinder As Spacejock.clsFindSettingsFolder = New Spacejock.clsFindSettingsFolder(cLog)
+		Dim SettingsFinder As Lorbeto.clsFindSettingsFolder = New Lorbeto.clsFindSettingsFolder(cLog)
 
 		' Every path built below depends on DATAPATH.
 		DATAPATH = SettingsFinder.FindSettingsFolder("yWriter5.ini", False)
@@ -259,7 +259,7 @@ Partial Friend Class frmMain
     ''' standard shutdown and goes through EndProgram, unless open editor windows keep the form
     ''' alive. Other close reasons pass through untouched.
     ''' </summary>
-    Private Sub frmMain_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmMain_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' On error the fault is logged and execution resumes at the statement after the one that
         ' failed.
         On Error GoTo ErrHandler

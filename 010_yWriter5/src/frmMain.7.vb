@@ -503,8 +503,8 @@ L0:
         iLang = mnuChoice.Tag
         cLang.SetLanguage(iLang)
         Dim i As Integer
-        For i = 0 To My.Application.OpenForms.Count - 1
-            cLang.TranslateForm(My.Application.OpenForms.Item(i))
+        For i = 0 To Application.OpenForms.Count - 1
+            cLang.TranslateForm(Application.OpenForms.Item(i))
         Next
 
         TickLangMenu(iLang)

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports Spacejock
+Imports Lorbeto
 Imports SJVars
 Imports SJVars.clsShared
 Imports yW5Lib
@@ -9,7 +9,7 @@ Namespace yWriter5
 Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents Storyboard As frmStoryBoard, Updater As frmUpdater
+    Private WithEvents Storyboard As frmStoryBoard
 
 
 #Region "Printing menu Events"
@@ -493,7 +493,7 @@ ErrHand:
         Resume Next
     End Sub
 
-    Private Sub ListChapters_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub ListChapters_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles ListChapters.KeyUp
         Try
             If eventArgs.KeyCode = Keys.Delete Then
                 eventArgs.SuppressKeyPress = True

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Imports SJVars.clsShared
-Imports Spacejock
+Imports Lorbeto
 
 Imports yW5Lib
 

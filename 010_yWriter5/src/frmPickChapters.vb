@@ -11,7 +11,7 @@ Friend Class frmPickChapters
     Public UsePreset As Boolean
     Public UseAllPresets As Boolean
     Public WithUnused As Boolean = False
-    Dim FirstFile, LastFile As Integer
+    Friend FirstFile, LastFile As Integer
     Public Tags As String = ""
     Dim cP As New PrintDialog
     Public VPID As Integer = 0

@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Imports Spacejock
+Imports Lorbeto
 Namespace yWriter5
 ''' <summary>
 ''' Keeps up to thirty problem words in the settings keys BadWord1 to BadWord30, each with a

@@ -123,7 +123,7 @@ Friend Class frmProjectWizard
                 lblPath.Text = cFile.AddSlashIfMissing(txtProjectpath.Text) + CleanFile().Trim + ".yw5"
         End Select
 
-        Spacejock.cDelay.DoEvents()
+        Lorbeto.cDelay.DoEvents()
     End Sub
 
     Private Function ConfirmPageOK() As Boolean

@@ -14,6 +14,15 @@ Friend Class frmSceneList
 	Event EditScene(ByVal ScID As Integer, ByVal WhichTab As Integer)
 	
 	Private cProject As yW5Lib.clsProject
+
+	Public Sub New(ByVal Project As yW5Lib.clsProject)
+		Me.New()
+		cProject = Project
+		AddHandler cProject.SavedScene, AddressOf cProject_SavedScene
+		AddHandler cProject.SavedChar, AddressOf cProject_SavedChar
+		AddHandler cProject.AddedNewChapter, AddressOf cProject_AddedNewChapter
+		AddHandler cProject.AddedNewScene, AddressOf cProject_AddedNewScene
+	End Sub
 	
 	'Column names
 	Private Const nameStatus As String = "STATUS"

@@ -71,6 +71,22 @@ Friend Class frmStoryBoard
     Private colSceneIDs As Collection   'Maps between col no and SceneID
     Private colColours As Collection    'Contains the DrawingColor for each VPID
 
+    Public Sub New(ByVal Project As yW5Lib.clsProject)
+        InitializeComponent()
+        cProject = Project
+        colRows = New Collection
+        colVPIDs = New Collection
+        colSceneIDs = New Collection
+        colColours = New Collection
+        AddHandler cProject.AddedNewScene, AddressOf Me.cProject_AddedNewScene
+        AddHandler cProject.AddedNewChar, AddressOf Me.cProject_UpdatedChar
+        AddHandler cProject.AddedNewChapter, AddressOf Me.cProject_AddedNewChapter
+        AddHandler cProject.RemovedChar, AddressOf Me.cProject_UpdatedChar
+        AddHandler cProject.SavedScene, AddressOf Me.cProject_SavedScene
+        AddHandler cProject.SavedChar, AddressOf Me.cProject_SavedChar
+        AddHandler cProject.SavedChapter, AddressOf Me.cProject_SavedChapter
+    End Sub
+
     Private PrinterTopRow As Integer
     Private PrinterLeftCol As Integer
     Private PrinterColsVisible As Integer
@@ -235,7 +251,7 @@ Friend Class frmStoryBoard
                             RectFrame.Y = 2
                             RectFrame.Width = CHximg
                             RectFrame.Height = CHYimg
-                            If CH.Type = ChapterTypes.yWChapterTypeInfo Then
+                            If CH.Type = ChapterTypes.ChapterNotes Then
                                 G.DrawRectangle(Pens.LightBlue, RectFrame)
                             ElseIf CH.Unused = True Then
                                 G.DrawRectangle(Pens.LightGray, RectFrame)

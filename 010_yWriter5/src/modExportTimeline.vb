@@ -118,7 +118,7 @@ Friend Module modExportTimeline
             SW.Close()
 
             cFile.RunFile(TimelineFile)
-            Spacejock.cDelay.Delay(2)
+            Lorbeto.cDelay.Delay(2)
 
             cSubs.NormalMouse()
 

@@ -186,7 +186,7 @@ Public Class clsExportToEbook
 
                     ' Unused and non-Normal chapters are skipped entirely; in single-file mode no
                     ' file is written for them.
-                    If Not ch.Unused And ch.Type = ChapterTypes.Normal Then
+                    If Not ch.Unused And ch.Type = ChapterTypes.ChapterNormal Then
 
                         If ToSingleFiles Then
                             sb.AppendLine(Replace(header, title, cHtml.TextToHtmlConst(ch.Title) & " by " & cHtml.TextToHtmlConst(cProject.AuthorName)))

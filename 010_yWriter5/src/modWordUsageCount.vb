@@ -20,16 +20,16 @@ Module modWordUsageCount
                     ' are skipped here.
                     If Not Scene.Unused Then
                         Global.yWriter5.BreakAndHash(syncol, Scene.ConvertedToPlainText)
-                        Spacejock.cDelay.RegularDoEvents()
+                        Lorbeto.cDelay.RegularDoEvents()
                     End If
                 Next
             Next
 
-            Spacejock.cDelay.RegularDoEvents()
+            Lorbeto.cDelay.RegularDoEvents()
 
             Dim Frm As New frmWordCount
             Frm.FillForm(syncol, True)
-            Spacejock.cDelay.RegularDoEvents()
+            Lorbeto.cDelay.RegularDoEvents()
 
             Frm.ShowDialog()
             syncol.Clear()

@@ -56,7 +56,7 @@ hell:
         Next
 
         For Each cChapter As yW5Lib.clsChapter In cProject.Chapters
-            If (Not cChapter.Unused) And (cChapter.Type = yW5Lib.ChapterTypes.lxfChapterTypeChapter) Then 'Chapter is used and a chapter
+            If (Not cChapter.Unused) And (cChapter.Type = yW5Lib.ChapterTypes.ChapterNormal) Then 'Chapter is used and a chapter
                 For intScene As Integer = 1 To cChapter.SceneCount
                     Dim cScene As yW5Lib.clsScene = cProject.SceneByID(cChapter.SceneIDByIndex(intScene))
                     If Not cScene.Unused Then 'Scene is used

@@ -1,0 +1,135 @@
+' Item editing dialog, the counterpart of frmEditLocation for items (used by modEditItem).
+Imports TalbeFen
+Imports SJVars
+Imports yW2Lib
+Namespace yWriter5
+Partial Friend Class frmEditItem
+    Inherits System.Windows.Forms.Form
+
+    Public Saved As Boolean
+    Private CurrentItem As yW5Lib.clsItem
+    Private cProject As yW5Lib.clsProject
+
+    Public Event Finished(ByVal Cancelled As Boolean)
+
+    Public Function Edit(ByRef ProjectClass As yW5Lib.clsProject, ByVal ID As Integer, Optional ByVal WhichTab As Integer = 0) As Boolean
+
+        cProject = ProjectClass
+        CurrentItem = cProject.ItemByID(ID)
+        DataToForm(CurrentItem)
+
+        Saved = False
+        ' ShowDialog blocks until a button hides the form, so Saved holds the writer's choice by
+        ' the time it is returned.
+        ShowDialog()
+
+        Return Saved
+    End Function
+
+    Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
+
+        Saved = False
+
+        Me.Hide()
+
+    End Sub
+
+    ''' <summary>
+    ''' FormToData saves before Saved is set, so if saving throws, Saved stays False and the dialog
+    ''' stays open.
+    ''' </summary>
+    Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
+        FormToData(CurrentItem)
+        Saved = True
+        Me.Hide()
+    End Sub
+
+    Private Sub frmEditItem_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        Try
+            txtTitle.SelectAll()
+            txtTitle.Focus()
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+    Private Sub frmEditItem_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+
+        ' Set the frmEditItem enviroment
+        If clsShared.cLang.CurrentLanguage <> "English" Then clsShared.cLang.TranslateForm(Me)
+        clsShared.cFormFont.SetFormFont(Me, _
+                        clsShared.cSettings.sGet("FormFont", DefaultUIFont.Name), _
+                        clsShared.cSettings.sGet("UIFontSize", DefaultUIFont.Size))
+
+        ' Load runs inside ShowDialog, after Edit has already cleared Saved, so a stale True
+        ' cannot leak out.
+        Saved = False
+
+        clsShared.cSettings.ReadWindowSettings("EditItem", Me, True)
+
+    End Sub
+
+    Private Sub DataToForm(ByRef cItem As yW5Lib.clsItem)
+
+        With cItem
+            txtTitle.Text = .Title
+            txtDesc.Text = .DescText
+            txtTags.Text = .Tags
+            txtAKA.Text = .AKA
+
+            txtImageFile.Text = .ImageFile
+            modSubs.DisplayImage(cProject, txtImageFile.Text, Picture1, Image2, TabImage)
+        End With
+
+        txtTitle.SelectAll()
+
+
+    End Sub
+
+    Private Sub FormToData(ByRef cItem As yW5Lib.clsItem)
+
+        With cItem
+            .Title = txtTitle.Text
+            .DescText = txtDesc.Text
+            .AKA = txtAKA.Text
+            .Tags = txtTags.Text
+
+            .ImageFile = txtImageFile.Text
+
+            .Save()
+        End With
+
+        ' "EditItem" must match the key read in Load, or the layout is not restored.
+        clsShared.cSettings.StoreWindowSettings("EditItem", Me)
+
+    End Sub
+
+
+    Private Sub cmdSelectImage_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSelectImage.Click
+        Dim s As String
+
+        Try
+            s = modSubs.SelectAndCopyImage(cProject)
+            ' An empty string means nothing was picked, so the current file and preview stay as
+            ' they are.
+            If s <> "" Then
+                txtImageFile.Text = s
+                modSubs.DisplayImage(cProject, txtImageFile.Text, Picture1, Image2, TabImage)
+            End If
+
+        Catch ex As Exception
+            clsShared.cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod())
+
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The cleared file name reaches the item only if OK is pressed afterwards.
+    ''' </summary>
+    Private Sub cmdClearPic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClearPic.Click
+        Image2.Image = Nothing
+        txtImageFile.Text = ""
+    End Sub
+End Class
+End Namespace
