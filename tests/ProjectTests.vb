@@ -30,22 +30,6 @@ Public Class ProjectTests
         Return p
     End Function
 
-    ' Closes any message box that a call shows, so the dialogs the program raises do not block a test.
-    Private Shared Sub WithDialogsClosed(action As Action)
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToList
-                                   f.Close()
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Stop()
-        End Try
-    End Sub
-
     Private Shared Sub AssertSampleContent(p As clsProject)
         Assert.Equal(2, p.ChapterCount)
         Assert.StartsWith("Chapter 1", p.Chapters.ChapterByIndex(1).Title)
@@ -208,7 +192,7 @@ Public Class ProjectTests
         Dim dir = CopyOf(DataPath("yw5", "Sample"))
         Dim p = Loaded(Path.Combine(dir, "Sample.yw5"))
         Dim exportFile = Path.Combine(dir, "chars.xml")
-        WithDialogsClosed(Sub() Assert.True(p.ExportCharacters(exportFile)))
+        AppHarness.WithDialogsClosed(Sub() Assert.True(p.ExportCharacters(exportFile)))
         p.Clear()
         Dim q As New clsProject
         q.AddNewChar()
