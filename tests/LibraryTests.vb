@@ -30,7 +30,7 @@ Public Class LibraryTests
         Report.AddFooter("yWriter5")
         Dim s As String = Report.ReportContent.Replace(vbCr, "")
         Dim iTitle As Integer = s.IndexOf("<h1 align='center'>Character List</h1>")
-        Dim iTable As Integer = s.IndexOf("<table border=1 width='800' cellpadding=5>" & vbLf & "<tr>" & vbLf &
+        Dim iTable As Integer = s.IndexOf("<table border=1 width='790' cellpadding=5>" & vbLf & "<tr>" & vbLf &
                                           "<td class='header'>Anna</td>" & vbLf & "<td><b>Hero</b></td>" & vbLf & "</tr>" & vbLf & "</table>")
         Dim iFooter As Integer = s.IndexOf("<p class='footer'>yWriter5 - ")
         Assert.True(iTitle > 0 AndAlso iTable > iTitle AndAlso iFooter > iTable, s)

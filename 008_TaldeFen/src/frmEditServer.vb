@@ -80,7 +80,7 @@ Public Class frmEditServer
     Private Sub frmEditServer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Only a user close, such as the title-bar X, counts as cancel; Hide raises no
         ' FormClosing.
-        If e.CloseReason = CloseReason.UserClosing Then
+        If e.CloseReason = CloseReason.UserClosing And Me.Visible Then
             Cancelled = True
         End If
     End Sub

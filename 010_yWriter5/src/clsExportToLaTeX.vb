@@ -309,7 +309,7 @@ Err:    cLog.AddAction(Err, Reflection.MethodBase.GetCurrentMethod)
                     RTF = Replace(RTF, strMatch.Value, Chr(CInt("&h" & Mid(strMatch.Value, 3, 2))))
                 End If
             Loop While strMatch.Success
-            objRE = New System.Text.RegularExpressions.Regex("({\\)(.+?)(})|(\\)(.+?)(\b)")
+            objRE = New System.Text.RegularExpressions.Regex("({\\)(.+?)(})|(\\)(.+?)(\b)", System.Text.RegularExpressions.RegexOptions.Singleline)
             RTF = objRE.Replace(RTF, "")
             RTF = RTF.Trim
             RTF = cText.RemoveDblSpaces(RTF)

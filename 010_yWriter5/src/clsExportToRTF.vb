@@ -115,7 +115,7 @@ errout:
             If Not cChapter.Unused And cChapter.Type = ChapterTypes.ChapterNormal Or SaveUnused Then
                 ' Add chapter separator
                 ChapCount += 1
-                If fRT.TextLength > 0 Then fRT.Select(fRT.TextLength - 1, 0)
+                If fRT.TextLength > 0 Then fRT.Select(fRT.TextLength, 0)
                 Dim i As Integer
                 For i = 1 To cChapter.SceneCount
                     Dim SceneID As Integer
@@ -252,7 +252,7 @@ errout:
             fRTFTitle.SelectAll()
             fRTFTitle.SelectionFont = New Font(DefaultFontName, 16, FontStyle.Bold)
             fRTFTitle.SelectionAlignment = HorizontalAlignment.Center
-            fRT.Select(fRT.TextLength - 1, 0)
+            fRT.Select(fRT.TextLength, 0)
             fRT.SelectedRtf = fRTFTitle.Rtf
             fRT.SelectedText = vbCrLf
         End If

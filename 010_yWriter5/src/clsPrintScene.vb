@@ -254,7 +254,7 @@ Public Class clsPrintScene
             Report.AddBR(2)
         End If
 
-        Report.AddText("</i></font>", True)
+        Report.AddText("</font></i>", True)
         Report.AddText("<hr><br />", True)
 
         LocalPrintSceneText(cProject, Report, cScene)

@@ -112,7 +112,7 @@ Public Class frmImportOutline
     End Sub
 
     Private Sub frmImportOutline_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If e.CloseReason = CloseReason.UserClosing Then
+        If e.CloseReason = CloseReason.UserClosing And Me.Visible Then
             Cancelled = True
         End If
     End Sub

@@ -16,6 +16,7 @@ Public Class frmIndexCards
 		cSettings.sSet("IndexCardsFont", cmbFont.Text)
 		cSettings.sSet("IndexCardsFontSize", cmbFontSize.Text)
 		Cancelled = False
+		Me.DialogResult = DialogResult.OK
 		Me.Hide()
 	End Sub
 

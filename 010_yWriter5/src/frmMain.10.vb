@@ -221,7 +221,7 @@ Partial Friend Class frmMain
 
             ' get the ID of the character
             SelList = New frmList(cProject, eRecord.eCharacter)
-            SelList.ShowDialog()
+            SelList.ShowDialog(False)
             ' Each selected row's Tag is read as the ID of the record to add.
             If SelList.Cancelled = False Then
 
@@ -270,7 +270,7 @@ Partial Friend Class frmMain
             End If
 
             SelList = New frmList(cProject, eRecord.eLocation)
-            SelList.ShowDialog()
+            SelList.ShowDialog(False)
             If SelList.Cancelled = False Then
                 For i = 0 To SelList.ListItems.SelectedItems.Count - 1
                     LocID = CInt(SelList.ListItems.SelectedItems(i).Tag)
@@ -302,7 +302,7 @@ Partial Friend Class frmMain
             End If
 
             SelList = New frmList(cProject, eRecord.eItem)
-            SelList.ShowDialog()
+            SelList.ShowDialog(False)
             If SelList.Cancelled = False Then
                 For i = 0 To SelList.ListItems.SelectedItems.Count - 1
                     ItID = CInt(SelList.ListItems.SelectedItems(i).Tag)

@@ -23,7 +23,7 @@ Partial Friend Class frmMain
             iChapterSel = SelectedChapterID()
 
             ' 0 is treated as no chapter selected.
-            If iChapterSel = 0 Then
+            If iChapterSel <= 0 Then
                 cLang.TransMsgBox("Select a chapter first")
                 Exit Sub
             End If

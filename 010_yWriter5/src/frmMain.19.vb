@@ -621,7 +621,7 @@ Partial Friend Class frmMain
                 ' The count check at the top guarantees this first server exists.
                 cMailServer = cServers.Servers(1)
                 ' The backup is sent from and to the same configured address.
-                NewMessage.Sender = EmailTo
+                NewMessage.From = EmailTo
                 NewMessage.To_Email = EmailTo
                 ' Uses the same True argument as the BackupProject call above.
                 NewMessage.AddAttachment(cProject.TodaysBackupFilename(True))

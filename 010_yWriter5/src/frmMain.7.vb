@@ -119,6 +119,7 @@ Partial Friend Class frmMain
                     Dim fontName As String = cSettings.sGet("EditorFontName", "Arial")
                     Dim fontsize As Single = cSettings.sGet("EditorFontSize", 10.0F)
                     SetFontAcrossAllScenes(fontName, fontsize)
+                    DisplayProject()
                 Else
                     CloseProject()
                 End If
@@ -142,6 +143,7 @@ Partial Friend Class frmMain
             CloseExternalWindows()
             If ImportYW3.ImportYW3(cProject, sFile) Then
                 SaveProject(True)
+                DisplayProject()
                 ' Rename throws if the target exists, so any older .bak is erased first.
                 cFile.EraseFile(sFile & ".bak")
                 ' The old project is renamed only after a successful import and save. This keeps
@@ -168,6 +170,7 @@ L0:
                     If ImportYW4.ImportYW4(cProject, sFile) Then
                         CloseExternalWindows()
                         SaveProject(True)
+                        DisplayProject()
                     End If
                 End If
                 ' Runs even when the picker was cancelled or the import failed.
@@ -480,6 +483,7 @@ L0:
             Dim ImportYW2 As New yW5Lib.clsImportYW2
             If ImportYW2.ImportYW2(cProject, "") Then
                 CloseExternalWindows()
+                DisplayProject()
             End If
         End If
 
@@ -644,7 +648,7 @@ L0:
     ''' No Handles clause. Each selected scene is toggled on its own, so mixed selections stay
     ''' mixed. With no current scene, nothing changes.
     ''' </summary>
-    Public Sub mnuMarkScenesUnused_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Public Sub mnuMarkScenesUnused_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuUsedUnused.Click
 
         Try
             Dim lItem As ListViewItem

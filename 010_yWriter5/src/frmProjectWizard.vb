@@ -180,7 +180,7 @@ ErrHandler:
 
     Private Sub frmProjectWizard_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Only a user close counts as cancel. Other close reasons leave Cancelled unchanged.
-        If eventArgs.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then
+        If eventArgs.CloseReason = System.Windows.Forms.CloseReason.UserClosing And Me.Visible Then
             'treat like 'cancel' button
             cLog.AddAction("Wizard form closed", "", "")
             Cancelled = True

@@ -93,7 +93,7 @@ Friend Class frmStoryBoard
     Private PrinterRowsVisible As Integer
     Private PrinterHeight As Integer
     Private PrinterWidth As Integer
-    Private ShadowBrush As SolidBrush
+    Private ShadowBrush As New SolidBrush(Color.DarkGray)
     Private cProject As yW5Lib.clsProject   'Link back to clsProject.
     Private RectCard As Rectangle
     Private RectFrame As Rectangle
@@ -370,7 +370,7 @@ Friend Class frmStoryBoard
     End Sub
 
     Private Sub frmNewSB_ClientSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ClientSizeChanged
-        If Me.SuppressChange = True Then Exit Sub
+        If Me.SuppressChange = True OrElse cProject Is Nothing Then Exit Sub
         RefreshStoryboard()
     End Sub
 
@@ -405,7 +405,7 @@ Friend Class frmStoryBoard
         Me.CardSize = CType(cSettings.sGet("CardSize", eSizes.Medium), eSizes)
         Me.TopRow = 1
         Me.LeftCol = 1
-        RefreshStoryboard()
+        SetCardSize(Me.CardSize)
     End Sub
 
     Private Sub FillVPIDs()

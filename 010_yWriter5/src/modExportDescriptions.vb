@@ -32,6 +32,7 @@ Friend Module modExportDescriptions
             ' unused text.
             If frm.WithUnused = True _
                 Or cChapter.Unused = False Then
+                ChNo += 1
                 ChapterText = cChapter.Title
                 cFile.AppendToTextFile(SavePath, ChapterText & vbCrLf, False)
 

@@ -25,7 +25,7 @@ Friend Module modExportTimeline
         ListForm = New frmList(cProject, eRecord.eCharacter)
 
         ' Nothing is written unless the user confirms the list with OK.
-        If ListForm.ShowDialog(False) = DialogResult.OK Then
+        If ListForm.ShowDialog(False) <> DialogResult.None AndAlso Not ListForm.Cancelled Then
 
             ' CharCount equals the number of heading columns and is used below to pad each row to
             ' full width.

@@ -194,8 +194,7 @@ Public Class clsExportToEbook
 
                         ' Per-chapter file name is the chapter title with spaces removed, so two
                         ' chapters with the same title write to the same file.
-                        Filenamep = IO.Path.Combine(cFile.PathOnly(Filename), Replace(ch.Title, " ", "") & ".html")
-                        Filenamep = cFile.StripBadFileChar(Filenamep)
+                        Filenamep = IO.Path.Combine(cFile.PathOnly(Filename), cFile.StripBadFileChar(Replace(ch.Title, " ", "")) & ".html")
 
                         ' Titles starting with @ keep the heading paragraph for spacing but show
                         ' no text.

@@ -9,7 +9,7 @@ Namespace Lorbeto
                 MsgBox("The help file could not be found: " & HelpFile, MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
-            clsWWW.OpenWithDesktop(HelpFile)
+            SJVars.clsShared.cFile.RunFile(HelpFile)
         End Sub
 
     End Class

@@ -292,7 +292,7 @@ Namespace Lorbeto
                             sb.AppendLine(kv.Value)
                         Else
                             Dim sValue As String = ""
-                            Old.TryGetValue(kv.Key, sValue)
+                            If Not Old.TryGetValue(kv.Key, sValue) Then sValue = ""
                             sb.AppendLine(Escape(kv.Key) & "=" & Escape(sValue))
                         End If
                     Next

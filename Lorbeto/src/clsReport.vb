@@ -10,11 +10,13 @@ Namespace Lorbeto
         Private mTableWidth As Integer = 800
         Private mTablePercent As Integer = 0
         Private mTableBorder As Integer = 1
+        Private mOpenRows, mOpenCells As Integer
 
         Public Sub New(ByVal Log As clsLog, ByVal Settings As clsSettings, ByVal Title As String)
             mLog = Log
             mSettings = Settings
             mTitle = If(Title, "")
+            If Settings IsNot Nothing Then mTableWidth = Settings.sGet("ReportWidth", 790)
         End Sub
 
 #Region "Markup helpers"
@@ -129,18 +131,26 @@ Namespace Lorbeto
         End Sub
 
         Public Sub OpenRow(Optional ByVal Attributes As String = "")
+            mOpenRows += 1
             mBody.AppendLine(Tag("tr", Attributes))
         End Sub
 
+        ''' <summary>Closes the open row; does nothing when no row is open.</summary>
         Public Sub CloseRow()
+            If mOpenRows = 0 Then Return
+            mOpenRows -= 1
             mBody.AppendLine("</tr>")
         End Sub
 
         Public Sub OpenCell(Optional ByVal Attributes As String = "")
+            mOpenCells += 1
             mBody.Append(Tag("td", Attributes))
         End Sub
 
+        ''' <summary>Closes the open cell; does nothing when no cell is open.</summary>
         Public Sub CloseCell()
+            If mOpenCells = 0 Then Return
+            mOpenCells -= 1
             mBody.AppendLine("</td>")
         End Sub
 

@@ -21,7 +21,7 @@ Namespace Lorbeto
         End Property
 
         Public Sub WebSiteVisit(ByVal Address As String)
-            OpenWithDesktop(Address)
+            SJVars.clsShared.cFile.RunFile(Address)
         End Sub
 
         Public Sub VisitSpacejockCom(ByVal Page As String)
@@ -46,21 +46,6 @@ Namespace Lorbeto
             Return BaseAddress & "updates/" & ProgName & If(Beta, "Beta", "") & "Changes.txt"
         End Function
 
-        ''' <summary>Opens a file, folder or address with the desktop's handler (xdg-open on Linux).</summary>
-        Friend Shared Sub OpenWithDesktop(ByVal Target As String)
-            Try
-                Dim p As Integer = CInt(Environment.OSVersion.Platform)
-                If p = 4 OrElse p = 6 OrElse p = 128 Then
-                    Dim psi As New ProcessStartInfo("xdg-open", """" & Target.Replace("""", "\""") & """")
-                    psi.UseShellExecute = False
-                    Process.Start(psi)
-                Else
-                    Process.Start(Target)
-                End If
-            Catch ex As Exception
-                SJVars.clsShared.cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod())
-            End Try
-        End Sub
     End Class
 
 End Namespace
