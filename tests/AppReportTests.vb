@@ -7,52 +7,25 @@ Public Class AppReportTests
 
     Private Shared ReadOnly NL As String = Environment.NewLine
 
-    ''' <summary>Runs a job while a timer answers its dialogs: chapter pickers and tag pickers take all, the card layout
-    ''' takes its defaults, a dialog with an OK button gets the next answer typed into its text box ("" keeps what it holds),
-    ''' anything else is closed.</summary>
-    Private Shared Sub Answering(action As Action, main As Form, ParamArray answers As String())
-        Dim queue As New Queue(Of String)(answers)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-                                   If f Is main OrElse Not f.Visible Then Continue For
-                                   If TypeOf f Is frmPickChapters Then
-                                       DirectCast(f, frmPickChapters).cmdOk.PerformClick()
-                                   ElseIf TypeOf f Is frmPickTags Then
-                                       Dim p = DirectCast(f, frmPickTags)
-                                       For i = 0 To p.ListTags.Items.Count - 1
-                                           p.ListTags.SetSelected(i, True)
-                                       Next
-                                       p.txtOK.PerformClick()
-                                   ElseIf TypeOf f Is frmIndexCards Then
-                                       DirectCast(f, frmIndexCards).cmdOK.PerformClick()
-                                   ElseIf f.AcceptButton IsNot Nothing AndAlso queue.Count > 0 Then
-                                       Dim box = AllControls(f).OfType(Of TextBox).FirstOrDefault
-                                       Dim answer = queue.Dequeue
-                                       If box IsNot Nothing AndAlso answer <> "" Then box.Text = answer
-                                       f.AcceptButton.PerformClick()
-                                   Else
-                                       f.Close()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Stop()
-        End Try
-    End Sub
-
-    Private Shared Function AllControls(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    ''' <summary>Chapter and tag pickers take all, the card layout takes its defaults, message boxes are closed.</summary>
+    Private Shared Function Pickers(f As Form) As Boolean
+        If f.GetType.Name = "MessageBoxForm" Then f.Close() : Return True
+        If TypeOf f Is frmPickChapters Then DirectCast(f, frmPickChapters).cmdOk.PerformClick() : Return True
+        If TypeOf f Is frmIndexCards Then DirectCast(f, frmIndexCards).cmdOK.PerformClick() : Return True
+        Dim p = TryCast(f, frmPickTags)
+        If p Is Nothing Then Return False
+        For i = 0 To p.ListTags.Items.Count - 1
+            p.ListTags.SetSelected(i, True)
+        Next
+        p.txtOK.PerformClick()
+        Return True
     End Function
 
     ''' <summary>Runs the job and returns the report page it saved under its title; checks the page's tags nest well.</summary>
-    Private Shared Function Report(main As Form, title As String, action As Action, ParamArray answers As String()) As String
+    Private Shared Function Report(title As String, action As Action, ParamArray answers As String()) As String
         Dim file = Path.Combine(Path.GetTempPath(), "Reports", title & ".html")
         If IO.File.Exists(file) Then IO.File.Delete(file)
-        Answering(action, main, answers)
+        Answering(action, AddressOf Pickers, answers)
         Assert.True(IO.File.Exists(file), "no report " & title)
         Dim html = IO.File.ReadAllText(file)
         Dim open As New Stack(Of String)
@@ -75,132 +48,107 @@ Public Class AppReportTests
 
     <Fact>
     Public Sub WorkScheduleListsTheScenesToBringUpToEachStatus()
-        Dim main = StartReports()
-        Try
-            Dim html = Report(main, "Work Schedule", Sub() main.mnuPrintOnStatus0.PerformClick())
+        Using main = StartReports()
+            Dim html = Report("Work Schedule", Sub() main.mnuPrintOnStatus0.PerformClick())
             Assert.Contains("into '<font color='#E87000'>Draft</font>' by ", html)
             Assert.Contains("<td>Arrival.1</td>" & NL & "<td>The door (4w, Ann, ", html)
             Assert.Contains("into '<font color='#007000'>Done</font>' by ", html)
-        Finally
-            main.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub SynopsisReportsHoldThePickedChaptersScenes()
-        Dim main = StartReports()
-        Try
-            Dim html = Report(main, "Summary of Report Sample", Sub() main.mnuPrintSummary.PerformClick())
+        Using main = StartReports()
+            Dim html = Report("Summary of Report Sample", Sub() main.mnuPrintSummary.PerformClick())
             Assert.Contains("<td>The kettle<br />&nbsp;</td>", html)
             Assert.Contains(">6<br /><i><font color='#E87000'>Draft</font></i></td>", html)
-            html = Report(main, "Synopsis of Report Sample", Sub() main.mnuPrintSynopsis.PerformClick())
+            html = Report("Synopsis of Report Sample", Sub() main.mnuPrintSynopsis.PerformClick())
             Assert.Contains("<td><i>The door</i></td>", html)
             Assert.Contains("Ann comes home", html)
-            html = Report(main, "Expanded Synopsis of Report Sample", Sub() main.mnuPrintFullSynopsis.PerformClick())
+            html = Report("Expanded Synopsis of Report Sample", Sub() main.mnuPrintFullSynopsis.PerformClick())
             Assert.Contains("<td>7 words<br /></td>", html)
             Assert.Contains("<td>The key<br /><b>Ann</b> (6 words)</td>", html)
-        Finally
-            main.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub WritingTargetReportsUseTheSetReportWidth()
-        Dim main = StartReports()
-        Try
-            Answering(Sub() main.SetReportWidthToolStripMenuItem.PerformClick(), main, "1000")
-            Dim html = Report(main, "Daily Writing Target", Sub() main.mnuDailyWritingTargetToolStripMenuItem.PerformClick())
+        Using main = StartReports()
+            Answering(Sub() main.SetReportWidthToolStripMenuItem.PerformClick(), "1000")
+            Dim html = Report("Daily Writing Target", Sub() main.mnuDailyWritingTargetToolStripMenuItem.PerformClick())
             Assert.Contains("<table border=1 width='1000' cellpadding=5>", html)
             ' 5000 words target less the 13 written, over the 5 days of 2030-01-01..05.
             Assert.Contains("<td>997</td>" & NL & "<td>2991</td>", html)
-            html = Report(main, "One day writing worksheet", Sub() main.OneDayWritingWorksheetToolStripMenuItem.PerformClick(), "2000", "500", "")
+            html = Report("One day writing worksheet", Sub() main.OneDayWritingWorksheetToolStripMenuItem.PerformClick(), "2000", "500", "")
             Assert.Contains("<td>13:00</td>" & NL & "<td>&nbsp;</td>" & NL & "<td>&nbsp;</td>" & NL & "<td>2000</td>", html)
-        Finally
-            SJVars.clsShared.cSettings.sSet("ReportWidth", 790)
-            main.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub ChapterReportsAndPrintProjectHoldTheChapters()
-        Dim main = StartReports()
-        Try
+        Using main = StartReports()
             For Each it As ListViewItem In main.ListChapters.Items : it.Selected = True : Next
-            Dim html = Report(main, "Report Sample by B. Writer", Sub() main.mnuPrintSelectedChapters.PerformClick())
+            Dim html = Report("Report Sample by B. Writer", Sub() main.mnuPrintSelectedChapters.PerformClick())
             Assert.Matches("<h1>Arrival</h1>[\s\S]*Ann opened the door\.[\s\S]*\* \* \*[\s\S]*The kettle boiled\.[\s\S]*<h1>Departure</h1>", html)
-            html = Report(main, "Chapter Notes from Report Sample", Sub() main.mnuPrintChapterNotes.PerformClick())
+            html = Report("Chapter Notes from Report Sample", Sub() main.mnuPrintChapterNotes.PerformClick())
             Assert.Contains("<B>Arrival</B><br />" & NL & "Ann arrives home", html)
-            html = Report(main, "Report Sample by B. Writer", Sub() main.mnuPrintProject.PerformClick())
+            html = Report("Report Sample by B. Writer", Sub() main.mnuPrintProject.PerformClick())
             Assert.Contains("Ann took the key and left.", html)
-        Finally
-            main.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub SceneReportsHoldTheScenes()
-        Dim main = StartReports()
-        Try
+        Using main = StartReports()
             For Each it As ListViewItem In main.ListScenes.Items : it.Selected = True : Next
-            Dim html = Report(main, "Selected Scenes in Report Sample", Sub() main.mnuPrintScene.PerformClick())
+            Dim html = Report("Selected Scenes in Report Sample", Sub() main.mnuPrintScene.PerformClick())
             Assert.Matches("Title: <b>The door</b>[\s\S]*Goal: <b>Get inside</b>[\s\S]*Ann opened the door\.[\s\S]*page-break[\s\S]*The kettle boiled\.", html)
-            html = Report(main, "Scene Notes from Report Sample", Sub() main.mnuPrintSceneNotes.PerformClick())
+            html = Report("Scene Notes from Report Sample", Sub() main.mnuPrintSceneNotes.PerformClick())
             Assert.Contains("<td>Notes: Check the lock</td>", html)
-            html = Report(main, "Scenes per Tag", Sub() main.PrintsScenesPerTagToolStripMenuItem.PerformClick())
+            html = Report("Scenes per Tag", Sub() main.PrintsScenesPerTagToolStripMenuItem.PerformClick())
             Assert.Contains("<td>(Arrival)</td>" & NL & "<td>The door</td>", html)
-            html = Report(main, "Scene List from Report Sample", Sub() main.PrintSceneListToolStripMenuItem.PerformClick())
+            html = Report("Scene List from Report Sample", Sub() main.PrintSceneListToolStripMenuItem.PerformClick())
             Assert.Contains("<B>1)</B> The key<br />", html)
-        Finally
-            main.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub SceneCardsGoToThePrinter()
-        Dim main = StartReports()
-        Try
+        Using main = StartReports()
             Dim shown As New List(Of String)
             AddHandler main.tssPrintProgress.TextChanged, Sub() shown.Add(main.tssPrintProgress.Text)
             ' The test machine has no printer: the job gets as far as sending the cards to it.
-            Answering(Sub() main.mnuPrintSceneCards.PerformClick(), main, "")
+            Answering(Sub() main.mnuPrintSceneCards.PerformClick(), AddressOf Pickers, "")
             Assert.Contains("Printing index cards", shown)
-        Finally
-            main.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub CharacterLocationAndItemReports()
-        Dim main = StartReports()
-        Try
-            Assert.Contains("Bio: Born by the sea", Report(main, "Character List", Sub() main.mnuPrintChar.PerformClick()))
-            Assert.Contains("Desc: A warm room<br />", Report(main, "Location List for Report Sample", Sub() main.mnuPrintLocationList.PerformClick()))
-            Assert.Contains("Tags: metal<br />", Report(main, "Item List for Report Sample", Sub() main.mnuPrintItemList.PerformClick()))
-            Assert.Contains("Appears in 3 scene(s)", Report(main, "Scenes per Character", Sub() main.PrintScenesPerCharacterToolStripMenuItem.PerformClick()))
-            Assert.Contains("Appears in 2 scene(s)", Report(main, "Scenes per Location", Sub() main.PrintScenesPerLocationToolStripMenuItem.PerformClick()))
-            Assert.Contains("<td>(Departure) The key</td>", Report(main, "Scenes per Item", Sub() main.PrintScenesPerItemToolStripMenuItem.PerformClick()))
-            Assert.Contains("<b>hero</b></td>" & NL & "</tr>" & NL & "<tr>" & NL & "<td>Ann</td>", Report(main, "Chars per Tag", Sub() main.PrintCharactersPerTagToolStripMenuItem.PerformClick()))
-            Assert.Contains("<td>Kitchen</td>", Report(main, "Locations per Tag", Sub() main.PrintLocationsPerTagToolStripMenuItem.PerformClick()))
-            Assert.Contains("<td>Key</td>", Report(main, "Items per Tag", Sub() main.PrintItemsPerTagToolStripMenuItem.PerformClick()))
-        Finally
-            main.Dispose()
-        End Try
+        Using main = StartReports()
+            Assert.Contains("Bio: Born by the sea", Report("Character List", Sub() main.mnuPrintChar.PerformClick()))
+            Assert.Contains("Desc: A warm room<br />", Report("Location List for Report Sample", Sub() main.mnuPrintLocationList.PerformClick()))
+            Assert.Contains("Tags: metal<br />", Report("Item List for Report Sample", Sub() main.mnuPrintItemList.PerformClick()))
+            Assert.Contains("Appears in 3 scene(s)", Report("Scenes per Character", Sub() main.PrintScenesPerCharacterToolStripMenuItem.PerformClick()))
+            Assert.Contains("Appears in 2 scene(s)", Report("Scenes per Location", Sub() main.PrintScenesPerLocationToolStripMenuItem.PerformClick()))
+            Assert.Contains("<td>(Departure) The key</td>", Report("Scenes per Item", Sub() main.PrintScenesPerItemToolStripMenuItem.PerformClick()))
+            Assert.Contains("<b>hero</b></td>" & NL & "</tr>" & NL & "<tr>" & NL & "<td>Ann</td>", Report("Chars per Tag", Sub() main.PrintCharactersPerTagToolStripMenuItem.PerformClick()))
+            Assert.Contains("<td>Kitchen</td>", Report("Locations per Tag", Sub() main.PrintLocationsPerTagToolStripMenuItem.PerformClick()))
+            Assert.Contains("<td>Key</td>", Report("Items per Tag", Sub() main.PrintItemsPerTagToolStripMenuItem.PerformClick()))
+        End Using
     End Sub
 
     <Fact>
     Public Sub NoteReportsHoldTheNotes()
-        Dim main = StartReports()
-        Try
+        Using main = StartReports()
             main.TabControlMain.SelectedTab = main.tabProjectNotes
             Application.DoEvents()
             For Each it As ListViewItem In main.ListNotes.Items : it.Selected = True : Next
-            Dim html = Report(main, "Project Notes", Sub() main.PrintSelectedNotesToolStripMenuItem.PerformClick())
+            Dim html = Report("Project Notes", Sub() main.PrintSelectedNotesToolStripMenuItem.PerformClick())
             Assert.Contains("<td>Research</td>" & NL & "<td>Read about kettles</td>", html)
-            html = Report(main, "Project Notes", Sub() main.PrintAllNotesToolStripMenuItem.PerformClick())
+            html = Report("Project Notes", Sub() main.PrintAllNotesToolStripMenuItem.PerformClick())
             Assert.Contains("<td>Research</td>", html)
-        Finally
-            main.Dispose()
-        End Try
+        End Using
     End Sub
 
 End Class

@@ -1,46 +1,5 @@
 ' Tests of 001_FTPUpload: the saved site list, and uploads to a pyftpdlib server started on 127.0.0.1.
-Imports System.Net
-Imports System.Net.Sockets
 Imports FTPUpload
-
-''' <summary>Starts and stops the Debian server programs the network tests need.</summary>
-Public Module TestServers
-    Public Function FreePort() As Integer
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
-        Return port
-    End Function
-
-    Public Function NewTempDir() As String
-        Dim d = Path.Combine(Path.GetTempPath(), "p3-" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(d)
-        Return d
-    End Function
-
-    ''' <summary>Runs /usr/bin/python3 with the arguments and waits until the port takes connections.</summary>
-    Public Function StartPython(port As Integer, args As String) As Process
-        Dim p = Process.Start(New ProcessStartInfo("/usr/bin/python3", args) With {.UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True})
-        p.BeginErrorReadLine() : p.BeginOutputReadLine()
-        For i = 1 To 100
-            Try
-                Using c As New TcpClient("127.0.0.1", port)
-                    Return p
-                End Using
-            Catch ex As SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
-        StopServer(p)
-        Throw New Exception("server did not start: " & args)
-    End Function
-
-    Public Sub StopServer(p As Process)
-        If Not p.HasExited Then p.Kill()
-        p.WaitForExit(5000)
-    End Sub
-End Module
 
 Public Class FtpTests
 

@@ -5,10 +5,6 @@ Imports yW4Lib
 
 Public Class ImportLibTests
 
-    Private Shared Function DataPath(ParamArray parts() As String) As String
-        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", Path.Combine(parts))
-    End Function
-
     <Fact>
     Public Sub YW3ImportReadsChaptersScenesCharactersLocationsItems()
         Dim p As New clsYW3Project

@@ -4,13 +4,9 @@ Imports TaldeFen.SMTPSSL
 
 Public Class MailTests
 
-    Private Shared Function MailData(name As String) As String
-        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "mail", name)
-    End Function
-
     ' Mail text uses CRLF line ends whatever the checkout did to the file.
     Private Shared Function ReadMail(name As String) As String
-        Return File.ReadAllText(MailData(name)).Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
+        Return File.ReadAllText(DataPath("mail", name)).Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
     End Function
 
     <Fact>
@@ -55,7 +51,7 @@ Public Class MailTests
     Public Sub SmtpConnectAndSendEmailDeliverMessage()
         Dim port = FreePort()
         Dim received = Path.Combine(NewTempDir(), "received.txt")
-        Dim server = StartPython(port, $"{MailData("smtpsink.py")} {port} {received} tester ""pass word""")
+        Dim server = StartPython(port, $"{DataPath("mail", "smtpsink.py")} {port} {received} tester ""pass word""")
         Try
             Dim msg As New clsMessage
             msg.CreateFromText("From: Ann Writer <ann@example.test>" & vbCrLf & "To: bob@example.test" & vbCrLf &
@@ -66,10 +62,7 @@ Public Class MailTests
             Assert.True(smtp.SendEmail(msg))
             smtp.CloseConnection()
 
-            For i = 1 To 50
-                If IO.File.Exists(received) Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
+            WaitFor(Function() IO.File.Exists(received))
             Dim got = IO.File.ReadAllText(received)
             Assert.Contains("MAIL FROM: ann@example.test", got)
             Assert.Contains("RCPT TO: bob@example.test", got)

@@ -1,18 +1,11 @@
 ' Test of the plain-text line channel (004) over loopback.
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Threading.Tasks
 Imports WelvoTix
 
 Public Class NetTests
 
     <Fact>
     Public Sub HostAndClientExchangeLinesBothWays()
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
-
+        Dim port = FreePort()
         Dim host As New clsNetHost
         Assert.True(host.StartServer(port))
         Try

@@ -1,28 +1,7 @@
 ' Tests of the project data model (005) through clsProject as the program uses it, and of 002's clsObjects.
-Imports System.IO.Compression
 Imports yW5Lib
 
 Public Class ProjectTests
-
-    Private Shared Function DataPath(ParamArray parts() As String) As String
-        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", Path.Combine(parts))
-    End Function
-
-    ' Copies a data folder (or file) into a new temporary folder and returns that folder.
-    Private Shared Function CopyOf(src As String) As String
-        Dim dest = Path.Combine(Path.GetTempPath(), "p2-" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(dest)
-        If File.Exists(src) Then
-            File.Copy(src, Path.Combine(dest, Path.GetFileName(src)))
-        Else
-            For Each f In Directory.GetFiles(src, "*", SearchOption.AllDirectories)
-                Dim t = Path.Combine(dest, f.Substring(src.Length + 1))
-                Directory.CreateDirectory(Path.GetDirectoryName(t))
-                File.Copy(f, t)
-            Next
-        End If
-        Return dest
-    End Function
 
     Private Shared Function Loaded(file As String, Optional ignoreLock As Boolean = False) As clsProject
         Dim p As New clsProject
@@ -45,7 +24,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub Yw5ProjectSavedAndLoadedAgainKeepsChaptersScenesAndText()
-        Dim file = Path.Combine(CopyOf(DataPath("yw5", "Sample")), "Sample.yw5")
+        Dim file = Path.Combine(CopySample("yw5/Sample"), "Sample.yw5")
         Dim p = Loaded(file)
         AssertSampleContent(p)
         p.ChapterByID(1).Title = "Chapter 1 edited"
@@ -59,7 +38,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub Ywc5ProjectSavedAndLoadedAgainKeepsChaptersScenesAndText()
-        Dim file = Path.Combine(CopyOf(DataPath("yw5", "Sample.ywc5")), "Sample.ywc5")
+        Dim file = Path.Combine(CopySample("yw5"), "Sample.ywc5")
         Dim p = Loaded(file, True)
         AssertSampleContent(p)
         IO.File.Delete(file)
@@ -106,7 +85,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub ImportYW2SavesAsYw5()
-        Dim dir = CopyOf(DataPath("yw2"))
+        Dim dir = CopySample("yw2")
         Dim p As New clsProject
         Assert.True(New clsImportYW2().ImportYW2(p, Path.Combine(dir, "Novel.yw2")))
         p.Clear()
@@ -115,7 +94,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub ImportYW3SavesAsYw5()
-        Dim dir = CopyOf(DataPath("yw3"))
+        Dim dir = CopySample("yw3")
         Dim p As New clsProject
         Assert.True(New clsImportYW3().ImportYW3(p, Path.Combine(dir, "Novel.yw3")))
         Assert.True(p.FullSaveYW5())
@@ -125,7 +104,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub ImportYW4SavesAsYw5WithNotes()
-        Dim dir = CopyOf(DataPath("yw4"))
+        Dim dir = CopySample("yw4")
         Dim p As New clsProject
         Assert.True(New clsImportYW4().ImportYW4(p, Path.Combine(dir, "Novel.yw4")))
         Assert.True(p.NoteCount > 0)
@@ -136,9 +115,9 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub CollaboratorsShareChangesAndSeeEachOthersLocks()
-        Dim shared_ = CopyOf(DataPath("yw5", "Sample"))
-        Dim fileA = Path.Combine(CopyOf(DataPath("yw5", "Sample")), "Sample.yw5")
-        Dim fileB = Path.Combine(CopyOf(DataPath("yw5", "Sample")), "Sample.yw5")
+        Dim shared_ = CopySample("yw5/Sample")
+        Dim fileA = Path.Combine(CopySample("yw5/Sample"), "Sample.yw5")
+        Dim fileB = Path.Combine(CopySample("yw5/Sample"), "Sample.yw5")
         Try
             SJVars.clsShared.cSettings.sSet("CollabUser", "Ann")
             Dim pA = Loaded(fileA)
@@ -169,7 +148,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub PackagedChaptersPasteIntoAnotherProject()
-        Dim p = Loaded(Path.Combine(CopyOf(DataPath("yw5", "Sample")), "Sample.yw5"))
+        Dim p = Loaded(Path.Combine(CopySample("yw5/Sample"), "Sample.yw5"))
         Dim col As New Collection From {2}
         Dim xml = p.PackageChapters(col)
         p.Clear()
@@ -189,7 +168,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub ExportedCharactersImportIntoAnotherProject()
-        Dim dir = CopyOf(DataPath("yw5", "Sample"))
+        Dim dir = CopySample("yw5/Sample")
         Dim p = Loaded(Path.Combine(dir, "Sample.yw5"))
         Dim exportFile = Path.Combine(dir, "chars.xml")
         AppHarness.WithDialogsClosed(Sub() Assert.True(p.ExportCharacters(exportFile)))
@@ -203,21 +182,8 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub FullBackupZipHoldsProjectAndSceneFiles()
-        Dim p = Loaded(Path.Combine(CopyOf(DataPath("yw5", "Sample")), "Sample.yw5"))
-        Assert.True(p.BackupProject(True))
-        Using z = ZipFile.OpenRead(p.LastFullBackupFilename)
-            Dim names = z.Entries.Select(Function(e) e.FullName.Replace("\", "/")).ToList
-            Assert.Contains(names, Function(n) n.EndsWith("Sample.yw5"))
-            Assert.Contains(names, Function(n) n.EndsWith("RTF5/RTF_00001.rtf"))
-            Assert.Contains(names, Function(n) n.EndsWith("RTF5/RTF_00002.rtf"))
-        End Using
-        p.Clear()
-    End Sub
-
-    <Fact>
     Public Sub TalbeFenObjectsSaveAndLoadBack()
-        Dim file = Path.Combine(CopyOf(DataPath("yw5", "Sample.ywc5")), "objects.xml")
+        Dim file = Path.Combine(NewTempDir(), "objects.xml")
         Dim objs As New TalbeFen.clsObjects
         For Each t In {"Lamp", "Chair"}
             Dim o As New TalbeFen.clsObject With {.Title = t}

@@ -9,7 +9,7 @@ Public Class SpellTests
     Private Shared Function NewSpell(ByRef dictDir As String) As clsSpell
         dictDir = Path.Combine(Path.GetTempPath(), "p1-" & Guid.NewGuid.ToString("N"), "Dict")
         Directory.CreateDirectory(dictDir)
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "dict", "Dict", "2of12inf.txt"), Path.Combine(dictDir, "2of12inf.txt"))
+        File.Copy(DataPath("dict", "Dict", "2of12inf.txt"), Path.Combine(dictDir, "2of12inf.txt"))
         Dim s As New clsSpell
         s.OverridePath(dictDir)
         Assert.True(s.InitDict())

@@ -186,8 +186,7 @@ ErrHandler:
 		cChapter.Unused = YW4Chapter.Unused
 
 		Dim lSceneIdx, lSceneId As Integer
-		' Unlike the version 3 import, scenes are added in ascending index order, from 1 to
-		' SceneCount, and each added ID is logged.
+		' Scenes are added in ascending index order, from 1 to SceneCount, and each added ID is logged.
 		For lSceneIdx = 1 To YW4Chapter.SceneCount
 			lSceneId = YW4Chapter.SceneIDByIndex(lSceneIdx)
 			cChapter.AddSceneID(lSceneId)

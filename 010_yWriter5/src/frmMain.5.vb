@@ -25,6 +25,9 @@ Partial Friend Class frmMain
     ''' </summary>
     Private Sub frmMain_Load(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
+        RemoveHandler Application.Idle, AddressOf EnableFormsAfterHiddenDialog
+        AddHandler Application.Idle, AddressOf EnableFormsAfterHiddenDialog
+
         ' Temporarily hide the collabs button until a project is loaded.
         cmbBooks.Visible = False
         tsbCollab.Visible = False

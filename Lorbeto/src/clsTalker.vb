@@ -9,7 +9,7 @@ Namespace SJSpeech
 
         Private ReadOnly mExe As String
         Private mTextFile As String = Path.Combine(Path.GetTempPath(), "speech_" & Process.GetCurrentProcess.Id & ".txt")
-        Private mVoice As String = ""
+        Private mVoice As String = SJVars.clsShared.cSettings.sGet("SpeechVoice", "")
         Private mProcess As Process
 
         ''' <summary>Throws when espeak-ng is not installed, which leaves speech switched off.</summary>

@@ -44,7 +44,9 @@ Namespace SJSpeech
         Private Sub cmdOK_Click(sender As Object, e As EventArgs)
             Dim sItem As String = TryCast(lstVoices.SelectedItem, String)
             If sItem Is Nothing Then Return
-            RaiseEvent ChangedVoice(sItem.Substring(sItem.LastIndexOf("("c) + 1).TrimEnd(")"c))
+            ' Stored like a system voice setting, so talkers created later (clsTalker.New) use it too.
+            SJVars.clsShared.cSettings.sSet("SpeechVoice", sItem.Substring(sItem.LastIndexOf("("c) + 1).TrimEnd(")"c))
+            RaiseEvent ChangedVoice(SJVars.clsShared.cSettings.sGet("SpeechVoice", ""))
         End Sub
 
     End Class
