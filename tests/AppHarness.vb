@@ -183,7 +183,7 @@ Friend Module AppHarness
     End Function
 
     ''' <summary>An answer for a window holding the first named control: "name=value" sets a control's text (a check
-    ''' box's state), "name" clicks a button.</summary>
+    ''' box's or radio button's state), "name" clicks a button.</summary>
     Function Filling(ParamArray steps As String()) As Func(Of Form, Boolean)
         Return Function(f)
                    If Ctl(f, steps(0).Split("="c)(0)) Is Nothing Then Return False
@@ -193,6 +193,8 @@ Friend Module AppHarness
                            DirectCast(c, IButtonControl).PerformClick()
                        ElseIf TypeOf c Is CheckBox Then
                            DirectCast(c, CheckBox).Checked = CBool(value)
+                       ElseIf TypeOf c Is RadioButton Then
+                           DirectCast(c, RadioButton).Checked = CBool(value)
                        Else
                            c.Text = value
                        End If

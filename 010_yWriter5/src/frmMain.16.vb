@@ -348,8 +348,10 @@ L0:
                 AddHandler fEdit.TriggerUntiledWindows, AddressOf fEdit_UntileWindows
                 Reposition(fEdit)
                 colEditors.Add(fEdit, ScStrKey)
-                fEdit.EditScene(ScID, WhichTab)
+                ' Shown before the scene is loaded: Mono's RichTextBox drops the colours (the spelling
+                ' marks) set before its window exists.
                 fEdit.Show()
+                fEdit.EditScene(ScID, WhichTab)
             End If
             ' Every opened editor gets the current search string, whichever branch supplied it.
             fEdit.CurrentSearchString = SearchString
