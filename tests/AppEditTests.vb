@@ -99,6 +99,7 @@ Public Class AppEditTests
     Public Sub ScenesDeleteDuplicatesCopyFirstLineCloneCombineAndDeleteOrphans()
         Dim dir = CopySample()
         File.Copy(Path.Combine(dir, "RTF5", "RTF_00001.rtf"), Path.Combine(dir, "RTF5", "RTF_00002.rtf"), True)
+        File.WriteAllText(Path.Combine(dir, "RTF5", "RTF_00003.rtf"), File.ReadAllText(Path.Combine(dir, "RTF5", "RTF_00003.rtf")).Replace("Ann took", "<HTM <b> /HTM>Ann took"))
         Using main = StartMain(Path.Combine(dir, "Sample.yw5"))
             Answering(Sub() main.DeleteDuplicateScenesToolStripMenuItem.PerformClick())
             Assert.Equal({"The kettle"}, SceneTitles(Saved(main), 1))
@@ -120,6 +121,12 @@ Public Class AppEditTests
             p.RemoveChapterOnlyByID(2)
             Answering(Sub() main.DeleteOrphanScenesToolStripMenuItem.PerformClick())
             Assert.Null(p.Scenes.Cast(Of yW5Lib.clsScene).FirstOrDefault(Function(x) x.ID = 3))
+            For n = 1 To 2
+                SelectRows(main.ListScenes, 1)
+                main.DuplicateThisSceneToolStripMenuItem.PerformClick()
+            Next
+            Answering(Sub() main.DeleteDuplicateScenesToolStripMenuItem.PerformClick())
+            Assert.Equal(2, Saved(main).ChapterByID(1).SceneCount)
         End Using
     End Sub
 
@@ -237,6 +244,11 @@ Public Class AppEditTests
             Answering(Sub() main.mnuScenesPerCharacter.PerformClick())
             Answering(Sub() main.mnuWordsPerCharacter.PerformClick())
             Assert.Equal({1, 3}, {Proj(main).CharByID(2).VPSceneCount, Proj(main).CharByID(2).WordCount})
+            main.TabControlScene.SelectedTab = main.tabSceneLocations
+            SelectRows(main.ListLocAll, Array.IndexOf(Titles(main.ListLocAll), "Kitchen"))
+            CtxClick(main.ctxAllListsRC, main.ListLocAll, main.ctxRemoveFromAllSel)
+            Assert.False(Proj(main).SceneByID(1).ContainsLocID(1))
+            Assert.True(Proj(main).SceneByID(1).ContainsCharID(2))
         End Using
     End Sub
 

@@ -48,6 +48,15 @@ Public Class AppExportTests
                      Assert.Contains("<p>Ann took the key and left.</p>", chapter)
                      Assert.DoesNotContain("kettle", chapter)
                      Assert.Equal("Export Done", main.tssPrintProgress.Text)
+                     SelectRows(main.ListChapters, 1)
+                     main.mnuMarkChaptersUnused.PerformClick()
+                     SelectRows(main.ListChapters, 0)
+                     SelectRows(main.ListScenes, 1)
+                     main.mnuUsedUnused.PerformClick()
+                     Run(main.mnuExportHTML, Path.Combine(dir, "used.html"))
+                     Answering(Sub() main.mnuCombineFiles.PerformClick(), Function(f) f.GetType.Name = "MessageBoxForm" AndAlso Press(f, "No"), Path.Combine(dir, "used.txt"))
+                     Assert.DoesNotContain("* * *", File.ReadAllText(Path.Combine(dir, "used.html")))
+                     Assert.DoesNotContain("Departure", File.ReadAllText(Path.Combine(dir, "used.txt")))
                  End Sub)
     End Sub
 
@@ -81,6 +90,7 @@ Public Class AppExportTests
                      Dim tex = File.ReadAllText(Path.Combine(dir, "Sample.tex"))
                      Assert.Matches("\\chapter\{Arrival\}\r?\nAnn opened the door\.\\par\r?\n", tex)
                      Assert.Contains("\title{Start Sample}", tex)
+                     Assert.Single(Text.RegularExpressions.Regex.Matches(tex, "\\mainmatter"))
                      Assert.DoesNotContain("\{", tex)
                  End Sub)
     End Sub

@@ -75,6 +75,14 @@ Public Class AppProjectTests
             IO.File.WriteAllText(wip, "Before it all" & vbCrLf & "Chapter 1" & vbCrLf & "Tom ran." & vbCrLf & "* * *" & vbCrLf & "Tom sat." & vbCrLf & "Chapter 2" & vbCrLf & "The end." & vbCrLf)
             Dim wipProject = Path.Combine(dir, "Wip", "Wip.yw5")
             Directory.CreateDirectory(Path.GetDirectoryName(wipProject))
+            ' Closing the import window with its title-bar button cancels the import.
+            Answering(Sub() main.mnuImportProject.PerformClick(),
+                      Function(f)
+                          If Not Filling("txtWipFile=" & wip)(f) Then Return False
+                          f.Close()
+                          Return True
+                      End Function, wipProject)
+            Assert.False(IO.File.Exists(wipProject))
             Answering(Sub() main.mnuImportProject.PerformClick(), Filling("txtWipFile=" & wip, "cmdOK"), wipProject)
             Assert.Equal({"Prologue", "Chapter 1", "Chapter 2"}, Titles(main.ListChapters))
             Assert.Equal(4, Proj(main).Scenes.Count)

@@ -182,6 +182,31 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
+    Public Sub AutoAttachFindsCharacterByLegacyAlternateName()
+        Dim file = Path.Combine(CopySample("yw5/Sample"), "Sample.yw5")
+        IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("<CharID>1</CharID>", "").Replace("<![CDATA[Ann]]></Title>", "<![CDATA[Annabel]]></Title><AlternateNames><![CDATA[Ann]]></AlternateNames>"))
+        Dim p = Loaded(file)
+        Assert.False(p.SceneByID(1).ContainsCharID("1"))
+        p.AutoAttachCharacters()
+        Assert.True(p.SceneByID(1).ContainsCharID("1"))
+        p.Clear()
+    End Sub
+
+    <Fact>
+    Public Sub SceneFileIsFoundInRtfFolderToEraseAndToCheckIfOpen()
+        Dim dir = CopySample("yw5/Sample")
+        Dim p = Loaded(Path.Combine(dir, "Sample.yw5"))
+        Dim rtf = Path.Combine(dir, "RTF5", p.SceneByID(1).RTFFilename)
+        Using IO.File.Open(rtf, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Assert.False(p.SceneByID(1).FileIsClosed())
+        End Using
+        Assert.True(p.SceneByID(1).FileIsClosed())
+        Assert.True(p.SceneByID(1).EraseScene())
+        Assert.False(IO.File.Exists(rtf))
+        p.Clear()
+    End Sub
+
+    <Fact>
     Public Sub TalbeFenObjectsSaveAndLoadBack()
         Dim file = Path.Combine(NewTempDir(), "objects.xml")
         Dim objs As New TalbeFen.clsObjects

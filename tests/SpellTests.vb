@@ -46,16 +46,19 @@ Public Class SpellTests
     Public Sub SpellCheckRichTextColoursOnlyTheMisspeltWord()
         Dim d As String = ""
         Dim s = NewSpell(d)
-        Using box As New RichTextBox
-            box.Text = "the colr house"
-            s.SpellCheckRichText(box, Color.Black, Color.Red)
-            For i = 0 To box.Text.Length - 1
-                If box.Text(i) = " "c Then Continue For
-                box.Select(i, 1)
-                Dim want = If(i >= 4 AndAlso i <= 7, Color.Red, Color.Black)
-                Assert.Equal(want.ToArgb, box.SelectionColor.ToArgb)
-            Next
-        End Using
+        ' Text, then the first and last index of the misspelt word; also when the text opens with a quote or a space.
+        For Each c In {("the colr house", 4, 7), (ChrW(34) & "colr house", 1, 4), (" colr house", 1, 4)}
+            Using box As New RichTextBox
+                box.Text = c.Item1
+                s.SpellCheckRichText(box, Color.Black, Color.Red)
+                For i = 0 To box.Text.Length - 1
+                    If box.Text(i) = " "c Then Continue For
+                    box.Select(i, 1)
+                    Dim want = If(i >= c.Item2 AndAlso i <= c.Item3, Color.Red, Color.Black)
+                    Assert.True(want.ToArgb = box.SelectionColor.ToArgb, $"{c.Item1}: index {i}")
+                Next
+            End Using
+        Next
     End Sub
 
 End Class

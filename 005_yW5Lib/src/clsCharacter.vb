@@ -174,7 +174,7 @@ ErrHandler:
             If mvarAKA.Trim = "" Then
                 ' The older AlternateNames tag is only read when no AKA was found, so AKA wins
                 ' when both are present.
-                mvarAKA = clsShared.cHtml.ExtractCData(XMLData, "<AlternateNames>", "</AlternateNames>")
+                AKA = clsShared.cHtml.ExtractCData(XMLData, "<AlternateNames>", "</AlternateNames>")
             End If
 
             CreateFromXML = True

@@ -54,6 +54,7 @@ Public Class clsScene
     Private mvarWordCount As Integer
     Private mvarLetterCount As Integer
     Private mvarRTFFile As String = ""
+    Private mvarProjectPath As String = ""   ' Project folder of the last LoadRTF/SaveRTF, whose RTF5 folder holds the file
     Private mvarTextRTF As String = ""   ' Story text with formatting
     Private mvarLocked As Boolean
     Public SpecificDateMode As Boolean
@@ -505,7 +506,7 @@ Public Class clsScene
         ' With no file name there is nothing to erase, and True is returned. An error while
         ' erasing returns False.
         If RTFFilename() <> "" Then
-            clsShared.cFile.EraseFile(RTFFilename())
+            clsShared.cFile.EraseFile(PathWithinFolder(RTFPathV5(mvarProjectPath), RTFFilename()))
         End If
 
         Return True
@@ -822,6 +823,7 @@ ErrHand:
         End If
 
         TagSave = True
+        mvarProjectPath = ProjectPath
         ' Save the RTF data
         Try
             ' The file is written only when the text changed or the scene has no file yet; a scene
@@ -1031,6 +1033,7 @@ ErrHand:
         Try
             ' A scene without a file name fails the load and returns False.
             If mvarRTFFile = "" Then Throw New Exception("No RTF filename in scene " & Title)
+            mvarProjectPath = Projectpath
             Filename = PathWithinFolder(RTFPathV5(Projectpath), mvarRTFFile)
             If clsShared.cFile.FileExists(Filename) = False Then
                 OverrideWordcount(0)
@@ -1159,10 +1162,11 @@ ErrHand:
         ' (Seems to work if the word processor has the file open read-only)
         Try
 
-            If clsShared.cFile.FileExists(mvarRTFFile) = False Then Return True
+            Dim Filename As String = PathWithinFolder(RTFPathV5(mvarProjectPath), mvarRTFFile)
+            If clsShared.cFile.FileExists(Filename) = False Then Return True
             ' FileShare.None raises if another process has the file open, and the Catch turns that
             ' into False. A missing file counts as closed.
-            Dim Writer As System.IO.FileStream = System.IO.File.Open(mvarRTFFile, System.IO.FileMode.Append, System.IO.FileAccess.Write, System.IO.FileShare.None)
+            Dim Writer As System.IO.FileStream = System.IO.File.Open(Filename, System.IO.FileMode.Append, System.IO.FileAccess.Write, System.IO.FileShare.None)
             If Writer.CanWrite Then
                 FileIsClosed = True
             Else

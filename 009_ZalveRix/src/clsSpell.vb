@@ -242,7 +242,8 @@ EH:
         txtMain.Select(0, 0)
 
 
-        NewStr = txtMain.Text
+        ' The leading space makes the first word a chunk like the others.
+        NewStr = " " & txtMain.Text
         CleanPunctuation(NewStr)
 
         'Not ideal method to find the start of the word,
@@ -250,9 +251,9 @@ EH:
         'Hopefully this is quicker than a char-by-char forward.search for space
 
         EndPos = 1
-        ' Each chunk after the first starts with its space, and that 1-based position equals the
-        ' 0-based index of the word. "ab cd": the space is at 3, Mid gives " cd", and Select(3, 2)
-        ' covers "cd".
+        ' Each chunk starts with its space, and that 1-based position in NewStr, less one, is the
+        ' 0-based index of the word in the box. " ab cd": the space is at 4, Mid gives " cd", and
+        ' Select(3, 2) covers "cd".
         While EndPos > 0
 
             StartPos = EndPos
@@ -285,12 +286,7 @@ EH:
             If Word <> "" Then
                 If WordOK(Word) = False Then
                     'Select the word to highlight, and set the spelling color
-                    If StartPos = 1 Then
-                        ' The first chunk has no leading space, so its position 1 maps to index 0.
-                        txtMain.Select(0, WordLen)
-                    Else
-                        txtMain.Select(StartPos, WordLen)
-                    End If
+                    txtMain.Select(StartPos - 1, WordLen)
                     txtMain.SelectionColor = Spellingcolour
                 End If
             End If

@@ -98,9 +98,9 @@ Public Class clsExportToLaTeX
         For Each Ch As clsChapter In cProject.Chapters
 
             If colIDs.Contains(Ch.ID) Then
-                ' Without a valid EndFrontmatterChID, this runs for every included chapter, so
-                ' bFirstScene is true from the first included chapter on.
-                If cProject.EndFrontmatterChID = 0 Or Not cProject.Chapters.IDUsed(cProject.EndFrontmatterChID) Then
+                ' Without a valid EndFrontmatterChID, this runs once, at the first included chapter,
+                ' so bFirstScene is true from the first included chapter on.
+                If (cProject.EndFrontmatterChID = 0 Or Not cProject.Chapters.IDUsed(cProject.EndFrontmatterChID)) And Not bFirstScene Then
                     'Legacy --- single pass through chapters list with property set at first used chapter
                     SB.AppendLine("\mainmatter")
                     SB.AppendLine("\pagestyle{plain}")

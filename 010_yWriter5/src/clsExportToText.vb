@@ -53,7 +53,7 @@ Public Class clsExportToText
         oStream.WriteLine("")
 
         For Each cChapter In cProject.Chapters
-            If Not cChapter.Unused Or cChapter.Type = ChapterTypes.ChapterNormal Or IncludeUnused Then
+            If Not cChapter.Unused And cChapter.Type = ChapterTypes.ChapterNormal Or IncludeUnused Then
                 oStream.WriteLine("")
                 oStream.WriteLine("")
                 oStream.WriteLine("[PB]")

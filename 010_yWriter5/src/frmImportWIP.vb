@@ -5,7 +5,7 @@ Namespace yWriter5
 		'
 		' frmImportWIP -- collect basic info about a WIP file for importing
 		'
-        Public Cancelled As Boolean
+        Public Cancelled As Boolean = True
 
         Private Sub cmdNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 

@@ -754,11 +754,12 @@ ErrorHandler:
 
             ScID = CInt(oSelij.Tag)
 
-            ' Only characters selected in ListCharAll are removed, whichever list was clicked.
-            ' Each scene is saved after its removals.
-            For Each oChar In ListCharAll.SelectedItems
+            ' The rows selected in the clicked list are removed. Each scene is saved after its removals.
+            For Each oChar In WhichListClicked(sender).SelectedItems
                 i = CInt(oChar.Tag)
-                cProject.SceneByID(ScID).RemoveCharByID(i)
+                If oChar.ListView Is ListCharAll Then cProject.SceneByID(ScID).RemoveCharByID(i)
+                If oChar.ListView Is ListLocAll Then cProject.SceneByID(ScID).RemoveLocationByID(i)
+                If oChar.ListView Is ListItemsAll Then cProject.SceneByID(ScID).RemoveItemByID(i)
             Next
             cProject.SceneByID(ScID).Save()
 

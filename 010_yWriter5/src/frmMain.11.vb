@@ -660,7 +660,7 @@ Partial Friend Class frmMain
             For Each clsChapter In cProject.Chapters
                 ' Remove the marked scenes from each chapter
 
-                For lngIdx = 1 To clsChapter.SceneCount 'Counting, loop through active scenes
+                For lngIdx = clsChapter.SceneCount To 1 Step -1 'Counting down, so removals don't shift the scenes still to check
                     ' SceneByChID takes a 1-based position within the chapter.
                     lngID = cProject.SceneByChID(clsChapter.ID, lngIdx).ID
                     clsScene = cProject.SceneByID(lngID)

@@ -190,7 +190,7 @@ Partial Friend Class frmMain
                     If length > stmp.Length Then length = stmp.Length
                 End If
                 If length > 0 Then
-                    s = Strings.Left(sc.ConvertedToPlainText, length)
+                    s = Strings.Left(stmp, length)
                     s = s.Trim
                     ' A 230-character sentence becomes its first 200 characters plus " ..." (204
                     ' in all). The 220-character fallback above can also be cut back here.

@@ -480,7 +480,7 @@ Public Class clsExportToHTML
 
                                     ' No divider after the chapter's last scene.
                                     If (i < cChapter.SceneCount) Then
-                                        Scene = cProject.SceneByID(cChapter.SceneIDByIndex(i))
+                                        Scene = cProject.SceneByID(cChapter.SceneIDByIndex(i + 1))
                                         'Insert scene divider
                                         If (Scene.Unused = False) Or (frmPickChapters.WithUnused = True) Then
                                             If (cScene.ExportCondSpecific = False) Or (Scene.ExportWhenHTML = True) Then
