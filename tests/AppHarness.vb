@@ -87,6 +87,10 @@ Friend Module AppHarness
         myApp.GetType().GetProperty("InternalCommandLine", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(myApp, New ReadOnlyCollection(Of String)(New List(Of String)))
         Dim main As New yWriter5.frmMain
         AddHandler main.Disposed, Sub()
+                                      ' Editor windows (hidden spares too) are disposed here: Mono fails when it finalizes their tool strips.
+                                      For Each f In main.colEditors.Cast(Of Form).Concat(main.colSpareEditors.Cast(Of Form)).ToList
+                                          f.Dispose()
+                                      Next
                                       SJVars.clsShared.cSettings.LoadSettings("")
                                       SJVars.clsShared.cLang.SetLanguage("English")
                                   End Sub

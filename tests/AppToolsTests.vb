@@ -155,7 +155,8 @@ Public Class AppToolsTests
             main.IxvoVikOnTwitterToolStripMenuItem.PerformClick()
             main.mnuViewLog.PerformClick()
             WaitFor(Function() File.Exists(opened) AndAlso File.ReadAllLines(opened).Length >= 2)
-            Assert.Equal({"http://www.twitter.com/example_author", SJVars.clsShared.cLog.CurrentLogFilename}, File.ReadAllLines(opened))
+            ' The two openers run side by side, so their lines may come in either order.
+            Assert.Equal({"http://www.twitter.com/example_author", SJVars.clsShared.cLog.CurrentLogFilename}.OrderBy(Function(l) l), File.ReadAllLines(opened).OrderBy(Function(l) l))
         Finally
             Environment.SetEnvironmentVariable("PATH", oldPath)
             main.Dispose()

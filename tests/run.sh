@@ -7,7 +7,11 @@ RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 export MONO_IOMAP=all HOME="$(mktemp -d)"
 export TMPDIR="$HOME"
 set +e
-timeout 1200 xvfb-run -a mono "$RUNNER" tests/bin/Release/Tests.dll -noshadow -parallel none | tee "$HOME/out.txt"
+timeout 1200 xvfb-run -a mono "$RUNNER" tests/bin/Release/Tests.dll -noshadow -parallel none -xml "$HOME/results.xml" | tee "$HOME/out.txt"
 rc=${PIPESTATUS[0]}
-sed -nE 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+), Skipped: ([0-9]+).*/echo "$((\1-\3-\2-\4)) passed, $((\3+\2)) failed, \4 skipped"/p' "$HOME/out.txt" | bash
-exit $rc
+# The verdict comes from the runner's results file: Mono may fail while finalizing leftover windows after every test has finished.
+counts=$(grep -o '<assembly [^>]*>' "$HOME/results.xml" 2>/dev/null | sed -E 's/.* total="([0-9]+)" passed="([0-9]+)" failed="([0-9]+)" skipped="([0-9]+)".* errors="([0-9]+)".*/\1 \2 \3 \4 \5/')
+[ -n "$counts" ] || { echo "no results (runner exit code $rc)"; exit 1; }
+read -r total passed failed skipped errors <<< "$counts"
+echo "$passed passed, $((failed + errors)) failed, $skipped skipped"
+[ "$total" -gt 0 ] && [ "$failed" -eq 0 ] && [ "$errors" -eq 0 ]
