@@ -51,10 +51,13 @@ Public Class AppEditTests
             SelectRows(main.ListScenes, 0)
             main.mnuEditScene.PerformClick()
             Dim ed = Editor()
+            ' With right Ctrl kept for DBCS entry, Ctrl+S still saves.
+            ed.UseRightctrlForDBCSEntryToolStripMenuItem.PerformClick()
             ed.txtMain.Text = "One two three four"
             ed.txtTitle.Text = "Front door"
             ed.txtDay.Text = "3"
-            ed.mnuSave.PerformClick()
+            CallPrivate(ed, "frmEditor_KeyDown", ed, New KeyEventArgs(Keys.Control Or Keys.S))
+            Assert.Contains("three four", File.ReadAllText(Path.Combine(Proj(main).ProjectPath, "RTF5", "RTF_00001.rtf")))
             Assert.Equal("Scene: 4 words", ed.tssSceneWordCount.Text)
             ed.mnuSaveAndExit.PerformClick()
             Application.DoEvents()
@@ -62,7 +65,6 @@ Public Class AppEditTests
             Assert.Equal("Front door", sc.Title)
             Assert.Equal(3, sc.Day_Renamed)
             Assert.Equal(4, sc.Wordcount)
-            Assert.Contains("three four", File.ReadAllText(Path.Combine(Proj(main).ProjectPath, "RTF5", "RTF_00001.rtf")))
             Assert.False(ed.Visible)
         End Using
     End Sub
@@ -276,6 +278,16 @@ Public Class AppEditTests
             SelectRows(main.ListNotes, 1)
             Answering(Sub() main.DeleteNoteToolStripMenuItem.PerformClick())
             Assert.Equal({"Plot"}, Titles(main.ListNotes))
+            main.cmdNewProjectNote.PerformClick()
+            main.txtNoteTitle.Text = "Cast"
+            main.cmdSaveProjectNote.PerformClick()
+            ' Dragging the new note onto the first puts it first.
+            GetType(yWriter5.frmMain).GetField("DraggingNote", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(main, True)
+            Dim p = main.ListNotes.PointToScreen(main.ListNotes.Items(0).Bounds.Location + New Drawing.Size(2, 2))
+            Dim e As New DragEventArgs(New DataObject(DataFormats.StringFormat, {CStr(main.ListNotes.Items(1).Tag)}), 0, p.X, p.Y, DragDropEffects.Move, DragDropEffects.None)
+            CallPrivate(main, "ListNotes_DragOver", main.ListNotes, e)
+            CallPrivate(main, "ListNotes_DragDrop", main.ListNotes, e)
+            Assert.Equal({"Cast", "Plot"}, Titles(main.ListNotes))
         End Using
     End Sub
 

@@ -173,6 +173,8 @@ Public Class AppEditorTests
             Assert.Equal(Color.Red.ToArgb, ed.txtMain.SelectionBackColor.ToArgb)
             Answering(Sub() ed.mnuSelectFont.PerformClick(), Filling("cmbFont=DejaVu Serif", "cmbFontSize=14", "cmdOK"))
             Assert.Equal("DejaVu Serif", SJVars.clsShared.cSettings.sGet("EditorFontName", ""))
+            Answering(Sub() ed.mnuSelectFont.PerformClick(), Filling("cmbFontSize=20", "cmdCancel"))
+            Assert.Equal("14", ed.cmbFontSize.Text)
             ed.mnuSave.PerformClick()
             Assert.Contains("DejaVu Serif", SceneRtf(main, 1))
         End Using

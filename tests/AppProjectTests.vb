@@ -30,9 +30,17 @@ Public Class AppProjectTests
         Dim folder = Path.Combine(dir, "Wizard")
         Directory.CreateDirectory(folder)
         Using main = StartMain(Path.Combine(dir, "Sample.yw5"))
-            Answering(Sub() main.mnuProjectGen.PerformClick(), Filling("txtProjTitle=Wizard Book", "txtAuthor=W. Riter", "txtProjectpath=" & folder, "cmdNext", "cmdNext", "cmdNext", "cmdNext", "cmdNext"))
-            Dim xml = IO.File.ReadAllText(Path.Combine(folder, "Wizard Book.yw5"))
-            Assert.Contains("<![CDATA[Wizard Book]]>", xml)
+            Dim preview = ""
+            Answering(Sub() main.mnuProjectGen.PerformClick(),
+                      Function(f)
+                          Filling("txtProjTitle=Wizard Book of the Long Winter Nights", "txtAuthor=W. Riter", "txtProjectpath=" & folder, "cmdNext", "cmdNext", "cmdNext", "cmdNext")(f)
+                          preview = Ctl(f, "lblPath").Text
+                          Return Filling("cmdNext")(f)
+                      End Function)
+            ' The finished page shows the file the wizard creates.
+            Assert.Equal(Path.Combine(folder, "Wizard Book of the Long Winter Nights.yw5"), preview)
+            Dim xml = IO.File.ReadAllText(preview)
+            Assert.Contains("<![CDATA[Wizard Book of the Long Winter Nights]]>", xml)
             Assert.Contains("<![CDATA[W. Riter]]>", xml)
         End Using
     End Sub
@@ -41,7 +49,15 @@ Public Class AppProjectTests
     Public Sub ProjectSettingsAndStartupOptionAreSaved()
         Dim file = Path.Combine(CopySample(), "Sample.yw5")
         Using main = StartMain(file)
-            Answering(Sub() main.mnuSettings.PerformClick(), Filling("txtTitle=Set Title", "cmdSave"))
+            Dim width As Integer
+            Answering(Sub() main.mnuSettings.PerformClick(),
+                      Function(f)
+                          f.Width += 40
+                          width = f.Width
+                          Return Filling("txtTitle=Set Title", "cmdSave")(f)
+                      End Function)
+            ' The window's size is kept for the next time.
+            Assert.Equal(width, SJVars.clsShared.cSettings.sGet("Project_Width", 0))
             Assert.Contains("<![CDATA[Set Title]]>", IO.File.ReadAllText(file))
             Assert.Contains("Set Title", main.Text)
             main.LoadPreviousProjectOnStartupToolStripMenuItem.PerformClick()
@@ -87,8 +103,16 @@ Public Class AppProjectTests
             Assert.Equal({"Prologue", "Chapter 1", "Chapter 2"}, Titles(main.ListChapters))
             Assert.Equal(4, Proj(main).Scenes.Count)
             Assert.True(IO.File.Exists(wipProject))
+            ' A heading at the very start, and a last chapter that ends without a line break.
+            IO.File.WriteAllText(wip, "Chapter 1" & vbCrLf & "Tom ran." & vbCrLf & "Chapter 2" & vbCrLf & "The end.")
+            Directory.CreateDirectory(Path.Combine(dir, "Wip2"))
+            Answering(Sub() main.mnuImportProject.PerformClick(), Filling("txtWipFile=" & wip, "cmdOK"), Path.Combine(dir, "Wip2", "Wip2.yw5"))
+            Assert.Equal({"Prologue", "Chapter 1", "Chapter 2"}, Titles(main.ListChapters))
+            Dim texts = Proj(main).Scenes.Cast(Of yW5Lib.clsScene).Select(Function(s) s.ConvertedToPlainText.Trim).ToArray
+            Assert.EndsWith("Tom ran.", texts(1))
+            Assert.EndsWith("The end.", texts(2))
             Dim outline = Path.Combine(dir, "outline.txt")
-            IO.File.WriteAllText(outline, "Ann wakes. She is late." & vbCrLf & "Ann runs." & vbCrLf & "Ann eats." & vbCrLf & "Ann sleeps." & vbCrLf)
+            IO.File.WriteAllText(outline, "Ann wakes. She is late." & vbLf & "Ann runs." & vbCrLf & "Ann eats." & vbLf & "Ann sleeps." & vbLf)
             Dim outlineProject = Path.Combine(dir, "Outline", "Outline.yw5")
             Directory.CreateDirectory(Path.GetDirectoryName(outlineProject))
             Answering(Sub() main.mnuImportSceneFile.PerformClick(), outline, outlineProject)

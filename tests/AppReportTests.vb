@@ -92,8 +92,13 @@ Public Class AppReportTests
             Assert.Matches("<h1>Arrival</h1>[\s\S]*Ann opened the door\.[\s\S]*\* \* \*[\s\S]*The kettle boiled\.[\s\S]*<h1>Departure</h1>", html)
             html = Report("Chapter Notes from Report Sample", Sub() main.mnuPrintChapterNotes.PerformClick())
             Assert.Contains("<B>Arrival</B><br />" & NL & "Ann arrives home", html)
+            SelectRows(main.ListChapters, 0)
+            SelectRows(main.ListScenes, 1)
+            main.mnuUsedUnused.PerformClick()
             html = Report("Report Sample by B. Writer", Sub() main.mnuPrintProject.PerformClick())
             Assert.Contains("Ann took the key and left.", html)
+            ' The picker leaves "with unused" off, so the scene just marked unused is left out.
+            Assert.DoesNotContain("The kettle boiled.", html)
         End Using
     End Sub
 

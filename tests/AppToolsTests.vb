@@ -65,9 +65,12 @@ Public Class AppToolsTests
             Assert.True(inks.Count > 4, "the storyboard draws its cards")
             main.mnuSceneList.PerformClick()
             Assert.Equal(3, Application.OpenForms.OfType(Of yWriter5.frmSceneList).Single.ListScenes.Items.Count)
+            Proj(main).SceneByID(2).TextRTF = "{\rtf1\ansi\deff0 {\fonttbl {\f0 Times New Roman;}}\f0\fs24 The kettle boiled. 'sure,' said Tom's cat.\par}"
             Dim words = WordCounts(Sub() main.mnuWordUsageCount.PerformClick())
             Assert.Equal("3", words("the"))
             Assert.Equal("2", words("ann"))
+            Assert.Equal("1", words("sure"))
+            Assert.Equal("1", words("tom"))
         End Using
     End Sub
 

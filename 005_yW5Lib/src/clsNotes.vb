@@ -76,7 +76,8 @@ Public Class clsNotes
         Dim Retval As Boolean
 
         ' The handler is attached only when the add succeeds, so a rejected note never forwards
-        ' Saved.
+        ' Saved. A note without a place goes last.
+        If Note.SortOrder = 0 Then Note.SortOrder = Me.Cast(Of clsNote).Select(Function(n) n.SortOrder).DefaultIfEmpty().Max() + 1
         If Added(Note) = True Then
             Note.AddedToProject = True
             Retval = True

@@ -46,7 +46,7 @@ Public Class clsExportToRTF
         SaveUnused = fPickChapters.WithUnused
         If ByChapter Then
             DoExport(Filename, ByChapter, cProject, cChapters, False, SaveSummaries)
-            clsShared.cFile.RunFile(clsShared.cFile.PathOnly(Filename))
+            clsShared.cFile.RunFile(cProject.ExportFolder)
         Else
             If fPickChapters.optAllPresets.Checked Then
                 ' Writes one file per saved preset, each with its own chapter list. Example: a
@@ -214,7 +214,7 @@ errout:
                 ClearBlankLines(fRT)
                 If fRT.Text.Trim = "" Then
                 Else
-                    Filename = IO.Path.Combine(cProject.ExportFolder, cChapter.Title) & ".rtf"
+                    Filename = IO.Path.Combine(cProject.ExportFolder, clsShared.cFile.StripBadFileChar(cChapter.Title)) & ".rtf"
                     clsShared.cFile.WriteTextFile(Filename, fRT.Rtf, False)
                 End If
                 fRT.Clear()

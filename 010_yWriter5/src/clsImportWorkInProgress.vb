@@ -56,9 +56,11 @@ Public Class clsImportWorkInProgress
                     clsShared.cHtml.HTMLToPlainText(RTFContents)
                 End If
             End If
-            ' Content that is not valid RTF is loaded as plain text instead.
+            ' Content that is not valid RTF is loaded as plain text instead (Mono's box takes any
+            ' text as RTF and drops its line breaks, so only text that starts as RTF goes in as RTF;
+            ' its Text keeps CRLF that Select counts as one character, so plain text gets LF only).
             Try
-                fRT.Rtf = RTFContents
+                If RTFContents.StartsWith("{\rtf") Then fRT.Rtf = RTFContents Else fRT.Text = Replace(RTFContents, vbCrLf, vbLf)
             Catch ex As Exception
                 fRT.Text = RTFContents
             End Try
@@ -99,7 +101,7 @@ Public Class clsImportWorkInProgress
                 If ChapterEnd = 0 Then
                     fRT.Select(ChapterEnd, CurChapID - ChapterEnd - 1)
                 Else
-                    fRT.Select(ChapterEnd - 1, CurChapID - ChapterEnd - 1)
+                    fRT.Select(ChapterEnd - 1, CurChapID - ChapterEnd)
                 End If
                 fRTSplit.Rtf = fRT.SelectedRtf
                 ' Scenes are cut from the end backwards. Each pass moves the text from the last "*
@@ -146,10 +148,10 @@ Public Class clsImportWorkInProgress
                     cScene.Title = "Scene " & tLoop
                 Next
 
-                ' FindClosestChapter returns the text length when no further heading exists, which
-                ' ends the loop.
-                ChapterEnd = FindClosestChapter(fRT, ChapterEnd + 1)
-            Loop Until ChapterEnd = fRT.Text.Length
+                ' FindClosestChapter returns the text length + 1 when no further heading exists,
+                ' which ends the loop.
+                ChapterEnd = CurChapID
+            Loop Until ChapterEnd > fRT.Text.Length
 
             ' Returns True only when the new project saves. Any exception is logged and leaves the
             ' result False.
@@ -166,7 +168,7 @@ Public Class clsImportWorkInProgress
 
     ''' <summary>
     ''' Returns the 1-based position of the earliest "Chapter ", "CHAPTER " or translated heading at
-    ''' or after ChapLoc + 1. Returns the text length when none is found.
+    ''' or after ChapLoc + 1. Returns the text length + 1 when none is found.
     ''' </summary>
     Private Function FindClosestChapter(ByRef fRTF As RichTextBox, ByVal ChapLoc As Integer)
         Dim CurChapter As Integer
@@ -181,7 +183,7 @@ Public Class clsImportWorkInProgress
         If CurChapter3 <> 0 AndAlso (CurChapter = 0 Or CurChapter3 < CurChapter) Then
             CurChapter = CurChapter3
         End If
-        If CurChapter = 0 Then CurChapter = Len(fRTF.Text)
+        If CurChapter = 0 Then CurChapter = Len(fRTF.Text) + 1
 
         Return CurChapter
     End Function

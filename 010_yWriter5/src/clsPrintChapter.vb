@@ -26,7 +26,7 @@ Public Class clsPrintChapter
 #Region "Public PrintChapters"
     Public Sub PrintChapters(ByVal cProject As yW5Lib.clsProject,
     ByVal SceneTextOnly As Boolean,
-    ByVal TagFilter As String, ByVal VPID As Integer)
+    ByVal TagFilter As String, ByVal VPID As Integer, Optional ByVal WithUnused As Boolean = True)
         Dim x As Integer
         Dim intID As Integer
 
@@ -39,7 +39,7 @@ Public Class clsPrintChapter
 
         x = 0
         For Each intID In mvarIDs
-            LocalPrintChapter(Report, cProject, intID, SceneTextOnly, TagFilter, VPID)
+            LocalPrintChapter(Report, cProject, intID, SceneTextOnly, TagFilter, VPID, WithUnused)
             x += 1
         Next
         SJVars.clsShared.cSubs.NormalMouse()
@@ -75,7 +75,7 @@ Public Class clsPrintChapter
     ByVal cProject As yW5Lib.clsProject,
     ByVal ChID As Integer,
     ByVal SceneTextOnly As Boolean,
-    ByVal TagFilter As String, ByVal VPID As Integer)
+    ByVal TagFilter As String, ByVal VPID As Integer, ByVal WithUnused As Boolean)
 
         ' An exception is logged and ends only this chapter; PrintChapters goes on with the next
         ' ID.
@@ -104,7 +104,7 @@ Public Class clsPrintChapter
             For y = 1 To intSceneCount
                 intID = cChapter.SceneIDByIndex(y)
                 cScene = cProject.SceneByID(intID)
-                If cScene.PassesTagFilter(TagFilter) Then
+                If cScene.PassesTagFilter(TagFilter) And (WithUnused Or Not cScene.Unused) Then
                     If VPID <= 0 Or cScene.ViewPointID = VPID Then
                         If blnFirst = True Then
                             ' Text-only output separates scenes with a centred "* * *" unless the

@@ -69,7 +69,7 @@ Public Class clsPrintProject
 			Next
 
 
-			cChap.PrintChapters(cProject, bWantSceneTextOnly, frmPick.Tags, frmPick.VPID)
+			cChap.PrintChapters(cProject, bWantSceneTextOnly, frmPick.Tags, frmPick.VPID, frmPick.WithUnused)
 
 			RemoveHandler cChap.PrintProgress, AddressOf Progress
 

@@ -118,7 +118,7 @@ Partial Friend Class frmEditor
     Private Sub frmEditor_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' When UseRightControl is False, such key events return before LastKeypress and the word
         ' counter are updated.
-        If UseRightControl = False And (eventArgs.KeyData And Keys.RControlKey) Then
+        If UseRightControl = False And (eventArgs.KeyCode = Keys.RControlKey) Then
             Exit Sub
         End If
         ' LastKeypress drives the idle check in TimerWC_Tick.

@@ -335,7 +335,7 @@ ErrHandler:
 #Region "KeyDown - Looking For Quotes And Stuff"
 
     Private Sub txtMain_KeyDown(ByVal eventSender As Object, ByVal eventArgs As KeyEventArgs) Handles txtMain.KeyDown
-        If Not UseRightControl And (eventArgs.KeyData And Keys.RControlKey) Then
+        If Not UseRightControl And (eventArgs.KeyCode = Keys.RControlKey) Then
             Exit Sub
         End If
 
@@ -391,10 +391,10 @@ ErrHandler:
     End Sub
 
     Private Sub txtMain_KeyUp(ByVal eventSender As Object, ByVal eventArgs As KeyEventArgs) Handles txtMain.KeyUp
-        If Not UseRightControl And (eventArgs.KeyData And Keys.RControlKey) Then
+        If Not UseRightControl And (eventArgs.KeyCode = Keys.RControlKey) Then
             Exit Sub
         End If
-        If Not UseRightControl And (eventArgs.KeyData And Keys.RMenu) Then
+        If Not UseRightControl And (eventArgs.KeyCode = Keys.RMenu) Then
             Exit Sub
         End If
 

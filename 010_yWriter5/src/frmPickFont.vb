@@ -17,6 +17,7 @@ Namespace yWriter5
         Private mvarFontSizeSettingTitle As String = ""
 
         Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
+            Saved = False
             Me.Hide()
             Lorbeto.cDelay.DoEvents()
         End Sub

@@ -143,7 +143,7 @@ Errhandler:
     End Function
 
     Private Sub frmProjectSettings_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        cSettings.ReadWindowSettings("Project", Me, True)
+        cSettings.StoreWindowSettings("Project", Me)
     End Sub
 
     Private Sub frmEditProject_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

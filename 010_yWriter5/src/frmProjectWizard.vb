@@ -118,9 +118,8 @@ Friend Class frmProjectWizard
             Case 4 'finished
                 lblAuthor.Text = "Author: " & txtAuthor.Text
                 lblTitle.Text = "Title: " & txtProjTitle.Text
-                ' Gives, e.g., "C:\P\My Book\" + "My Book" + ".yw5". The file name is capped at 30
-                ' characters by CleanFile.
-                lblPath.Text = cFile.AddSlashIfMissing(txtProjectpath.Text) + CleanFile().Trim + ".yw5"
+                ' Gives, e.g., "C:\P\My Book\" + "My Book" + ".yw5", the title cleaned as frmMain names the file.
+                lblPath.Text = cFile.AddSlashIfMissing(txtProjectpath.Text) + cFile.StripBadFileChar(txtProjTitle.Text) + ".yw5"
         End Select
 
         Lorbeto.cDelay.DoEvents()

@@ -61,7 +61,7 @@ Module modImportOutlineToScenes
 
             k = 0
             SceneNo = 0
-            Para = Split(Text, vbCrLf)
+            Para = Split(Replace(Text, vbCrLf, vbLf), vbLf)
             [cChar] = New clsCharacter
             [cChar].Title = "Unnamed"
             cProject.AddChar([cChar])

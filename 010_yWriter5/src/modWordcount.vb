@@ -25,12 +25,13 @@ Module modWordcount
         StringtoHash = Replace(StringtoHash, "*", " ")
         StringtoHash = Replace(StringtoHash, "-", " ")
 
-        ' Curly apostrophes are made straight first. A possessive "'s" is then dropped, and "'ve",
+        ' Curly apostrophes are made straight first. A possessive "'s" after a letter is then
+        ' dropped (an opening quote before "said" stays until the next step), and "'ve",
         ' "'t" and "'ll" are re-marked with Chr(146) so the removal of straight apostrophes below
         ' spares them. For example, "Tom's" becomes "Tom" and "don't" keeps its apostrophe.
         StringtoHash = Replace(StringtoHash, Chr(146), "'")
         StringtoHash = Replace(StringtoHash, Chr(145), "'")
-        StringtoHash = Replace(StringtoHash, "'s", "")
+        StringtoHash = System.Text.RegularExpressions.Regex.Replace(StringtoHash, "(?<=\w)'s", "")
         StringtoHash = Replace(StringtoHash, "'ve", Chr(146) & "ve")
         StringtoHash = Replace(StringtoHash, "'t", Chr(146) & "t")
         StringtoHash = Replace(StringtoHash, "'ll", Chr(146) & "ll")
