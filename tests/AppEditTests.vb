@@ -41,10 +41,6 @@ Public Class AppEditTests
         End Using
     End Sub
 
-    Private Shared Function Editor() As yWriter5.frmEditor
-        Return Application.OpenForms.OfType(Of yWriter5.frmEditor).Last(Function(f) f.Visible)
-    End Function
-
     <Fact>
     Public Sub SceneEditorSavesTextFieldsAndCounts()
         Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
@@ -57,7 +53,7 @@ Public Class AppEditTests
             ed.txtTitle.Text = "Front door"
             ed.txtDay.Text = "3"
             CallPrivate(ed, "frmEditor_KeyDown", ed, New KeyEventArgs(Keys.Control Or Keys.S))
-            Assert.Contains("three four", File.ReadAllText(Path.Combine(Proj(main).ProjectPath, "RTF5", "RTF_00001.rtf")))
+            Assert.Contains("three four", SceneRtf(main, 1))
             Assert.Equal("Scene: 4 words", ed.tssSceneWordCount.Text)
             ed.mnuSaveAndExit.PerformClick()
             Application.DoEvents()

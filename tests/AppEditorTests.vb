@@ -16,7 +16,7 @@ Public Class AppEditorTests
         SelectRows(main.ListScenes, 0)
         main.mnuEditScene.PerformClick()
         Application.DoEvents()
-        Return Application.OpenForms.OfType(Of yWriter5.frmEditor).Last(Function(f) f.Visible)
+        Return Editor()
     End Function
 
     Private Shared Function ColourAt(box As RichTextBox, word As String) As Integer
@@ -35,7 +35,7 @@ Public Class AppEditorTests
 
     <Fact>
     Public Sub SpellCheckOnOpenSaveAndF7WithCustomDictionary()
-        Dim dict = Path.Combine(New Lorbeto.clsFindSettingsFolder(SJVars.clsShared.cLog).FindSettingsFolder("yWriter5.ini", False), "Dict")
+        Dim dict = Path.Combine(SettingsFolder(), "Dict")
         Directory.CreateDirectory(dict)
         File.WriteAllLines(Path.Combine(dict, "2of12inf.txt"), {"the", "ann", "opened"})
         Try

@@ -26,21 +26,6 @@ Public Class AppExportTests
         End Using
     End Sub
 
-    ''' <summary>Runs the action with a stand-in xdg-open on the PATH; returns what the action asked it to open.</summary>
-    Private Shared Function Opened(action As Action) As String
-        Dim bin = NewTempDir(), log = Path.Combine(bin, "opened"), oldPath = Environment.GetEnvironmentVariable("PATH")
-        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & log & """" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", bin & ":" & oldPath)
-        Try
-            action()
-            WaitFor(Function() File.Exists(log))
-        Finally
-            Environment.SetEnvironmentVariable("PATH", oldPath)
-        End Try
-        Return If(File.Exists(log), File.ReadAllText(log).Trim, "")
-    End Function
-
     Private Shared Sub Run(item As ToolStripItem, ParamArray names As String())
         Answering(Sub() item.PerformClick(), Pick(), names)
     End Sub
@@ -81,7 +66,7 @@ Public Class AppExportTests
                      Proj(main).Chapters.Cast(Of yW5Lib.clsChapter).First.Title = "Arrival: 1/2"
                      Run(main.mnuExportToRTF, Path.Combine(dir, "p.rtf"))
                      ' The by-chapter export opens the folder it wrote to.
-                     Assert.Equal(Path.Combine(dir, "Export"), Opened(Sub() Run(main.tsmExportRTFChapters)).TrimEnd("/"c))
+                     Assert.Equal({Path.Combine(dir, "Export")}, Opened(Sub() Run(main.tsmExportRTFChapters)).Select(Function(l) l.TrimEnd("/"c)))
                      Dim box As New RichTextBox With {.Rtf = File.ReadAllText(Path.Combine(dir, "p.rtf"))}
                      Assert.Matches("(?s)Arrival.*The door.*Desc:.*Ann opened the door\..*\*\*\*.*The kettle boiled\..*Departure.*Ann took the key and left\.", box.Text)
                      box.Rtf = File.ReadAllText(Path.Combine(dir, "Export", "Arrival 12.rtf"))

@@ -65,6 +65,11 @@ Friend Module AppHarness
         p.WaitForExit(5000)
     End Sub
 
+    ''' <summary>The program's data folder, where it keeps yWriter5.ini.</summary>
+    Function SettingsFolder() As String
+        Return New Lorbeto.clsFindSettingsFolder(SJVars.clsShared.cLog).FindSettingsFolder("yWriter5.ini", False)
+    End Function
+
     ''' <summary>Disposes the windows earlier tests left, empties the data folder's files (the log stays), writes settings
     ''' holding only the project to load, today's update check and the given "Key=Value" settings, then creates and
     ''' shows frmMain with no command-line arguments of its own (the runner's arguments are no project). Disposing it
@@ -73,7 +78,7 @@ Friend Module AppHarness
         For Each f In Application.OpenForms.Cast(Of Form).ToList
             f.Dispose()
         Next
-        Dim dataPath = New Lorbeto.clsFindSettingsFolder(SJVars.clsShared.cLog).FindSettingsFolder("yWriter5.ini", False)
+        Dim dataPath = SettingsFolder()
         For Each f In Directory.GetFiles(dataPath).Where(Function(x) Path.GetFileName(x) <> "Log.txt")
             File.Delete(f)
         Next
@@ -229,6 +234,27 @@ Friend Module AppHarness
                               Return False
                           End Function)
         Return words
+    End Function
+
+    ''' <summary>The scene editor shown last.</summary>
+    Function Editor() As yWriter5.frmEditor
+        Return Application.OpenForms.OfType(Of yWriter5.frmEditor).Last(Function(f) f.Visible)
+    End Function
+
+    ''' <summary>Runs the action with a stand-in xdg-open on the PATH, waits until it has been asked to open
+    ''' <paramref name="count"/> things, and returns them, one a line.</summary>
+    Function Opened(action As Action, Optional count As Integer = 1) As String()
+        Dim bin = NewTempDir(), log = Path.Combine(bin, "opened"), oldPath = Environment.GetEnvironmentVariable("PATH")
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & log & """" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & oldPath)
+        Try
+            action()
+            WaitFor(Function() File.Exists(log) AndAlso File.ReadAllLines(log).Length >= count)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", oldPath)
+        End Try
+        Return If(File.Exists(log), File.ReadAllLines(log), {})
     End Function
 
     ''' <summary>The text of the scene's RTF file (RTF5/RTF_0000n.rtf) in the main window's project.</summary>

@@ -117,8 +117,7 @@ Public Class AppToolsTests
 
     <Fact>
     Public Sub ChosenLanguageTranslatesAndRewriteKeepsItsTranslations()
-        Dim dataPath = New Lorbeto.clsFindSettingsFolder(SJVars.clsShared.cLog).FindSettingsFolder("yWriter5.ini", False)
-        Dim lang = Path.Combine(dataPath, "Languages", "Testish.txt")
+        Dim lang = Path.Combine(SettingsFolder(), "Languages", "Testish.txt")
         Directory.CreateDirectory(Path.GetDirectoryName(lang))
         File.WriteAllText(lang, "Tools=Werkzeuge" & vbCrLf)
         Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
@@ -147,23 +146,14 @@ Public Class AppToolsTests
 
     <Fact>
     Public Sub TwitterLinkAndViewLogOpenThroughTheDesktop()
-        Dim bin = NewTempDir()
-        Dim opened = Path.Combine(bin, "opened.txt")
-        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & opened & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
-        Dim oldPath = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", bin & ":" & oldPath)
-        Dim main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
-        Try
-            main.IxvoVikOnTwitterToolStripMenuItem.PerformClick()
-            main.mnuViewLog.PerformClick()
-            WaitFor(Function() File.Exists(opened) AndAlso File.ReadAllLines(opened).Length >= 2)
+        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
+            Dim lines = Opened(Sub()
+                                   main.IxvoVikOnTwitterToolStripMenuItem.PerformClick()
+                                   main.mnuViewLog.PerformClick()
+                               End Sub, 2)
             ' The two openers run side by side, so their lines may come in either order.
-            Assert.Equal({"http://www.twitter.com/example_author", SJVars.clsShared.cLog.CurrentLogFilename}.OrderBy(Function(l) l), File.ReadAllLines(opened).OrderBy(Function(l) l))
-        Finally
-            Environment.SetEnvironmentVariable("PATH", oldPath)
-            main.Dispose()
-        End Try
+            Assert.Equal({"http://www.twitter.com/example_author", SJVars.clsShared.cLog.CurrentLogFilename}.OrderBy(Function(l) l), lines.OrderBy(Function(l) l))
+        End Using
     End Sub
 
 End Class

@@ -40,8 +40,7 @@ Public Class LibraryTests
     <Fact>
     Public Sub LanguageFileChangesGetTranslation()
         ' As at the program's start: settings loaded from the data folder, then the language set.
-        Dim DataPath As String = New clsFindSettingsFolder(clsShared.cLog).FindSettingsFolder("yWriter5.ini", False)
-        clsShared.cSettings.LoadSettings(Path.Combine(DataPath, "yWriter5.ini"))
+        clsShared.cSettings.LoadSettings(Path.Combine(SettingsFolder(), "yWriter5.ini"))
         Dim LangFile As String = Path.Combine(clsShared.cLang.LanguagesFolder, "Testish.txt")
         File.WriteAllText(LangFile, "; test" & vbLf & "Chapter=Kapitel" & vbLf & "Only @1@ words allowed.=Nur @1@ Wörter erlaubt." & vbLf)
         Try

@@ -49,7 +49,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub EmptyProjectWithNewItemsSavesAndLoads()
-        Dim file = Path.Combine(Path.GetTempPath(), "p2-" & Guid.NewGuid.ToString("N"), "New.yw5")
+        Dim file = Path.Combine(NewTempDir(), "New.yw5")
         Dim p As New clsProject
         p.FileWithPath = file
         Dim chID = p.AddNewChapter()
@@ -153,7 +153,7 @@ Public Class ProjectTests
         Dim xml = p.PackageChapters(col)
         p.Clear()
         Dim q As New clsProject
-        q.FileWithPath = Path.Combine(Path.GetTempPath(), "p2-" & Guid.NewGuid.ToString("N"), "Target.yw5")
+        q.FileWithPath = Path.Combine(NewTempDir(), "Target.yw5")
         q.AddNewChapter()
         q.PasteChapters(xml, False)
         Assert.Equal(2, q.ChapterCount)

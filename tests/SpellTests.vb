@@ -7,7 +7,7 @@ Public Class SpellTests
 
     ' A fresh copy of the small word list in a Dict folder, so Custom.txt is written outside the data.
     Private Shared Function NewSpell(ByRef dictDir As String) As clsSpell
-        dictDir = Path.Combine(Path.GetTempPath(), "p1-" & Guid.NewGuid.ToString("N"), "Dict")
+        dictDir = Path.Combine(NewTempDir(), "Dict")
         Directory.CreateDirectory(dictDir)
         File.Copy(DataPath("dict", "Dict", "2of12inf.txt"), Path.Combine(dictDir, "2of12inf.txt"))
         Dim s As New clsSpell

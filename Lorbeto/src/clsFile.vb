@@ -178,8 +178,7 @@ Namespace Lorbeto
             Source = NativePath(Source)
             Destination = NativePath(Destination)
             Try
-                Dim folder As String = PathOnly(Destination)
-                If folder <> "" Then MkMissingDir(folder)
+                MkMissingDir(PathOnly(Destination))
                 IO.File.Copy(Source, Destination, True)
                 Return True
             Catch ex As Exception
@@ -340,8 +339,7 @@ Namespace Lorbeto
         Private Function WriteWith(ByVal Filename As String, ByVal Text As String, ByVal Enc As System.Text.Encoding, ByVal Append As Boolean) As Boolean
             Filename = NativePath(Filename)
             Try
-                Dim folder As String = PathOnly(Filename)
-                If folder <> "" Then MkMissingDir(folder)
+                MkMissingDir(PathOnly(Filename))
                 If Append Then
                     IO.File.AppendAllText(Filename, If(Text, ""), Enc)
                 Else
@@ -387,8 +385,7 @@ Namespace Lorbeto
         ''' <summary>A writer to a new (overwritten) UTF-8 file.</summary>
         Public Function OpenOutputStream(ByVal Filename As String) As IO.StreamWriter
             Filename = NativePath(Filename)
-            Dim folder As String = PathOnly(Filename)
-            If folder <> "" Then MkMissingDir(folder)
+            MkMissingDir(PathOnly(Filename))
             Return New IO.StreamWriter(Filename, False, New System.Text.UTF8Encoding(False))
         End Function
 

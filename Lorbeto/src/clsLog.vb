@@ -20,7 +20,7 @@ Namespace Lorbeto
             LogFile = clsFile.NativePath(Filename)
         End Sub
 
-        Private Shared Function Where(ByVal Method As Reflection.MethodBase) As String
+        Friend Shared Function Where(ByVal Method As Reflection.MethodBase) As String
             If Method Is Nothing Then Return ""
             If Method.DeclaringType Is Nothing Then Return Method.Name
             Return Method.DeclaringType.Name & "." & Method.Name

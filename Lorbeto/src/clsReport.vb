@@ -73,7 +73,7 @@ Namespace Lorbeto
         End Sub
 
         Public Sub AddCentered(ByVal Text As String)
-            mBody.AppendLine("<div align='center'>" & Text & "</div>")
+            mBody.AppendLine(Center(Text))
         End Sub
 
         Public Sub AddBR(Optional ByVal Count As Integer = 1)

@@ -48,18 +48,11 @@ Namespace Lorbeto
         ''' <summary>Writes every setting to the file as Key=Value lines.</summary>
         Public Sub SaveSettings(ByVal Filename As String)
             mvarFile = Filename
-            Filename = clsFile.NativePath(Filename)
-            Try
-                Dim sb As New System.Text.StringBuilder
-                For Each key As String In KeyOrder
-                    sb.Append(key).Append("="c).Append(Encode(Values(key))).Append(vbCrLf)
-                Next
-                Dim folder As String = IO.Path.GetDirectoryName(Filename)
-                If folder <> "" Then IO.Directory.CreateDirectory(folder)
-                IO.File.WriteAllText(Filename, sb.ToString(), New System.Text.UTF8Encoding(False))
-            Catch ex As Exception
-                If cLog IsNot Nothing Then cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod())
-            End Try
+            Dim sb As New System.Text.StringBuilder
+            For Each key As String In KeyOrder
+                sb.Append(key).Append("="c).Append(Encode(Values(key))).Append(vbCrLf)
+            Next
+            Call New clsFile(cLog).WriteTextFile(Filename, sb.ToString())
         End Sub
 
         ' Line breaks inside a value are kept as character references so each setting stays on one line.

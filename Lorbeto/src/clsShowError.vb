@@ -3,16 +3,11 @@ Namespace Lorbeto
 
     Public Class clsShowError
 
-        Private Shared Function Where(ByVal Method As Reflection.MethodBase) As String
-            If Method Is Nothing Then Return ""
-            Return If(Method.DeclaringType Is Nothing, "", Method.DeclaringType.Name & ".") & Method.Name
-        End Function
-
         Public Sub ShowErr(ByVal Message As String, Optional ByVal Method As Reflection.MethodBase = Nothing, Optional ByVal Extra As String = "")
             SJVars.clsShared.cLog.AddError(Message & If(Extra <> "", " " & Extra, ""), Method)
             Dim text As String = Message
             If Extra <> "" Then text &= vbCrLf & Extra
-            If Method IsNot Nothing Then text &= vbCrLf & vbCrLf & "(" & Where(Method) & ")"
+            If Method IsNot Nothing Then text &= vbCrLf & vbCrLf & "(" & clsLog.Where(Method) & ")"
             MessageBox.Show(text, App.Title & " - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Sub
 
