@@ -156,4 +156,12 @@ Public Class AppToolsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ManualOpensTheHelpPageBesideTheProgram()
+        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
+            Dim page = Opened(Sub() WithDialogsClosed(Sub() main.mnuManual.PerformClick())).Single
+            Assert.Contains("<b>Localise</b>", File.ReadAllText(page))
+        End Using
+    End Sub
+
 End Class

@@ -4,7 +4,7 @@ Namespace Lorbeto
     Public Class clsHelp
 
         Public Sub ShowHelp(Optional ByVal HelpFile As String = "")
-            If HelpFile = "" Then HelpFile = IO.Path.Combine(IO.Path.Combine(Application.StartupPath, "help"), "index.htm")
+            If HelpFile = "" Then HelpFile = IO.Path.Combine(IO.Path.Combine(App.Path, "help"), "index.htm")
             If Not IO.File.Exists(HelpFile) Then
                 MsgBox("The help file could not be found: " & HelpFile, MsgBoxStyle.Exclamation)
                 Exit Sub
