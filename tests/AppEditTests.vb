@@ -97,13 +97,14 @@ Public Class AppEditTests
     Public Sub ScenesDeleteDuplicatesCopyFirstLineCloneCombineAndDeleteOrphans()
         Dim dir = CopySample()
         File.Copy(Path.Combine(dir, "RTF5", "RTF_00001.rtf"), Path.Combine(dir, "RTF5", "RTF_00002.rtf"), True)
-        File.WriteAllText(Path.Combine(dir, "RTF5", "RTF_00003.rtf"), File.ReadAllText(Path.Combine(dir, "RTF5", "RTF_00003.rtf")).Replace("Ann took", "<HTM <b> /HTM>Ann took"))
+        File.WriteAllText(Path.Combine(dir, "RTF5", "RTF_00003.rtf"), File.ReadAllText(Path.Combine(dir, "RTF5", "RTF_00003.rtf")).Replace("Ann took the key", "<HTM <b> /HTM>Ann took the key\par"))
         Using main = StartMain(Path.Combine(dir, "Sample.yw5"))
             Answering(Sub() main.DeleteDuplicateScenesToolStripMenuItem.PerformClick())
             Assert.Equal({"The kettle"}, SceneTitles(Saved(main), 1))
             Answering(Sub() main.AllScenesToolStripMenuItem.PerformClick())
             Assert.Equal({"Ann opened the door."}, SceneTitles(Proj(main), 1))
-            Assert.Equal({"Ann took the key and left."}, SceneTitles(Proj(main), 2))
+            ' A line without a full stop ends the title.
+            Assert.Equal({"Ann took the key"}, SceneTitles(Proj(main), 2))
             SelectRows(main.ListChapters, 1)
             SelectRows(main.ListChapters, 0)
             SelectRows(main.ListScenes, 0)
@@ -188,6 +189,12 @@ Public Class AppEditTests
             Assert.Equal({"The key", "The door"}, SceneTitles(Proj(main), 2))
             drop("DraggingChapter", {"2"}, 0)
             Assert.Equal({"Departure", "Arrival"}, Titles(main.ListChapters))
+            ' Chapters made in this session are placed by the drag too.
+            Answering(Sub() main.mnuChapterMultiNew.PerformClick(), "2")
+            drop("DraggingChapter", {CStr(main.ListChapters.Items(3).Tag)}, 2)
+            Assert.Equal({"Departure", "Arrival", "Chapter 2", "Chapter 1"}, Titles(main.ListChapters))
+            main.mnuSaveProj.PerformClick()
+            Assert.Equal(Titles(main.ListChapters), Saved(main).AllChapters.Cast(Of yW5Lib.clsChapter).Select(Function(c) c.Title).ToArray)
         End Using
     End Sub
 

@@ -146,6 +146,22 @@ Public Class AppProjectTests
     End Sub
 
     <Fact>
+    Public Sub AppendedProjectKeepsBothEntitiesOfAnID()
+        Dim other = Path.Combine(CopySample("yw5"), "Sample", "Sample.yw5")
+        IO.File.WriteAllText(other, IO.File.ReadAllText(other).Replace("</CHARACTERS>", "<CHARACTER><ID>2</ID><Title><![CDATA[Carl]]></Title></CHARACTER></CHARACTERS>"))
+        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
+            Dim p = Proj(main)
+            p.CharByID(1).Title = "Jane"
+            p.LocationByID(1).Title = "Home"
+            Answering(Sub() main.AppendYWriter5ProjectToolStripMenuItem.PerformClick(), other)
+            Assert.Equal({"Jane", "Ann", "Carl"}, p.Chars.Cast(Of yW5Lib.clsCharacter).Select(Function(c) c.Title).ToArray)
+            Assert.Equal({"Home", "Kitchen"}, p.Locations.Cast(Of yW5Lib.clsLocation).Select(Function(c) c.Title).ToArray)
+            Dim viewpoint = Function(scene As String) p.CharByID(p.Scenes.Cast(Of yW5Lib.clsScene).Single(Function(s) s.Title = scene).ViewPointID).Title
+            Assert.Equal({"Jane", "Ann"}, {viewpoint("The door"), viewpoint("Opening")})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ApplyOutlineAndPasteChaptersAndScenes()
         Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
             Answering(Sub() main.ApplyOutlineToolStripMenuItem.PerformClick(), Filling("txtMain=[chapter] Three" & vbLf & "[desc] The third" & vbLf & "[scene] Walk" & vbLf, "cmdPreview", "cmdOkay"))

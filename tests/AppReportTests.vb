@@ -79,6 +79,8 @@ Public Class AppReportTests
             Assert.Contains("<table border=1 width='1000' cellpadding=5>", html)
             ' 5000 words target less the 13 written, over the 5 days of 2030-01-01..05.
             Assert.Contains("<td>997</td>" & NL & "<td>2991</td>", html)
+            ' The table ends on the fifth day, at 5 x 997.
+            Assert.Matches("<td>4985</td>\s*<td>&nbsp;</td>\s*<td>&nbsp;</td>\s*</tr>\s*</table>", html)
             html = Report("One day writing worksheet", Sub() main.OneDayWritingWorksheetToolStripMenuItem.PerformClick(), "2000", "500", "")
             Assert.Contains("<td>13:00</td>" & NL & "<td>&nbsp;</td>" & NL & "<td>&nbsp;</td>" & NL & "<td>2000</td>", html)
         End Using

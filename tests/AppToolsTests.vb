@@ -23,6 +23,8 @@ Public Class AppToolsTests
     Public Sub UserProblemWordIsFoundAndF5ReplacesIt()
         Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"), "BadWord1=kettle", "BadWordReplacement1=pot")
             Dim item = main.mnuUD.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Search for 'kettle'")
+            ' A search that ran to the end before does not stop the next one.
+            WithDialogsClosed(Sub() main.mnuFindSuddenly.PerformClick())
             WithDialogsClosed(Sub() item.PerformClick())
             Assert.Equal("The kettle", main.txtSceneTitle.Text)
             WithDialogsClosed(Sub() CallPrivate(main, "OnKeyDown", New KeyEventArgs(Keys.F5)))

@@ -39,10 +39,10 @@ Public Class clsPrintDailyWritingTarget
         Report.AddCell("Written")
         Report.AddCell("Cumulative")
         Report.CloseRow()
-        ' Once the start date has passed, the schedule starts today and counts days up to the end
-        ' date, excluding today. Otherwise it counts both ends, so the 1st to the 10th gives 10.
+        ' Once the start date has passed, the schedule starts today. It counts both ends, so the
+        ' 1st to the 10th gives 10.
         If Now.Date > dtmStartDate Then
-            intDaysLeft = (dtmEndDate - Now().Date).Days
+            intDaysLeft = (dtmEndDate - Now().Date).Days + 1
             dtmStartDate = Now.Date
         Else
             intDaysLeft = (dtmEndDate - dtmStartDate).Days + 1
@@ -56,8 +56,8 @@ Public Class clsPrintDailyWritingTarget
         ' 10 = 4000 a day.
         intDailyTarget = (intTarget - intToDo) / intDaysLeft
 
-        ' Both bounds are inclusive, so this writes intDaysLeft + 1 rows.
-        For intLoop = 0 To intDaysLeft
+        ' One row a day, the last on the end date.
+        For intLoop = 0 To intDaysLeft - 1
             intCumulative = intCumulative + intDailyTarget
             Report.OpenRow()
             Report.AddCell(dtmStartDate.AddDays(intLoop).Date)

@@ -83,6 +83,7 @@ Partial Friend Class frmMain
         Dim colOldLocs As Collection
         Dim colNewScenes As Collection
         Dim colScenesInChapter As Collection
+        Dim colSceneIDs As Collection
         Dim oChapter As yW5Lib.clsChapter
         Dim oCharacter As yW5Lib.clsCharacter
         Dim oCharacterCopy As yW5Lib.clsCharacter
@@ -131,6 +132,7 @@ Partial Friend Class frmMain
                 oCharacterCopy = New yW5Lib.clsCharacter
                 oCharacterCopy.ID = oCharacter.ID
                 oCharacterCopy.Title = oCharacter.Title
+                oCharacter.ID = 0
                 cProject.AddChar(oCharacter)
                 iID = oCharacter.ID 'rem cos next line sets to 0
                 oCharacterCopy.Tags = CStr(iID)
@@ -152,6 +154,7 @@ Partial Friend Class frmMain
                 oItemCopy = New yW5Lib.clsItem
                 oItemCopy.ID = oItem.ID
                 oItemCopy.Title = oItem.Title
+                oItem.ID = 0
                 cProject.AddItem(oItem)
                 iID = oItem.ID 'rem cos next line sets to 0
                 oItemCopy.Tags = CStr(iID)
@@ -170,6 +173,7 @@ Partial Friend Class frmMain
                 oLocationCopy = New yW5Lib.clsLocation
                 oLocationCopy.ID = oLocation.ID
                 oLocationCopy.Title = oLocation.Title
+                oLocation.ID = 0
                 cProject.AddLocation(oLocation)
                 iID = oLocation.ID 'rem cos next line sets to 0
                 oLocationCopy.Tags = CStr(iID)
@@ -195,32 +199,41 @@ Partial Friend Class frmMain
         For Each oScene In oProj.Scenes
 
             '*** First fix Chars, Items & Locs to new IDs ***
-            For Each oCharacterCopy In colOldChars
-                ' Walked from the last index down, so removing an entry does not shift the entries
-                ' still to be checked. Only IDs of copied characters are rewritten; IDs matched to
-                ' an existing character are left as they are.
-                For ccSceneChar = oScene.CharCount To 1 Step -1
-                    If oScene.CharIDByIndex(ccSceneChar) = oCharacterCopy.ID Then
-                        oScene.RemoveCharByID(oCharacterCopy.ID)
-                        oScene.AddCharByID(CInt(oCharacterCopy.Tags))
-                    End If
-                Next
+            ' The scene's IDs are read, cleared and added back in their order, each mapped once, as
+            ' an old ID may equal another copy's new ID. Only IDs of copied characters are
+            ' rewritten; IDs matched to an existing character are left as they are.
+            colSceneIDs = New Collection
+            For ccSceneChar = 1 To oScene.CharCount
+                colSceneIDs.Add(oScene.CharIDByIndex(ccSceneChar))
             Next
-            For Each oItemCopy In colOldItems
-                For ccSceneChar = oScene.ItemCount To 1 Step -1
-                    If oScene.ItemIDByIndex(ccSceneChar) = oItemCopy.ID Then
-                        oScene.RemoveItemByID(oItemCopy.ID)
-                        oScene.AddItemByID(CInt(oItemCopy.Tags))
-                    End If
+            oScene.RemoveAllChar()
+            For Each iID In colSceneIDs
+                For Each oCharacterCopy In colOldChars
+                    If iID = oCharacterCopy.ID Then iID = CInt(oCharacterCopy.Tags) : Exit For
                 Next
+                oScene.AddCharByID(iID)
             Next
-            For Each oLocationCopy In colOldLocs
-                For ccSceneChar = oScene.LocationCount To 1 Step -1
-                    If oScene.LocationIDByIndex(ccSceneChar) = oLocationCopy.ID Then
-                        oScene.RemoveLocationByID(oLocationCopy.ID)
-                        oScene.AddLocationByID(CInt(oLocationCopy.Tags))
-                    End If
+            colSceneIDs = New Collection
+            For ccSceneChar = 1 To oScene.ItemCount
+                colSceneIDs.Add(oScene.ItemIDByIndex(ccSceneChar))
+            Next
+            oScene.RemoveAllItems()
+            For Each iID In colSceneIDs
+                For Each oItemCopy In colOldItems
+                    If iID = oItemCopy.ID Then iID = CInt(oItemCopy.Tags) : Exit For
                 Next
+                oScene.AddItemByID(iID)
+            Next
+            colSceneIDs = New Collection
+            For ccSceneChar = 1 To oScene.LocationCount
+                colSceneIDs.Add(oScene.LocationIDByIndex(ccSceneChar))
+            Next
+            oScene.RemoveAllLoc()
+            For Each iID In colSceneIDs
+                For Each oLocationCopy In colOldLocs
+                    If iID = oLocationCopy.ID Then iID = CInt(oLocationCopy.Tags) : Exit For
+                Next
+                oScene.AddLocationByID(iID)
             Next
             oSceneCopy = New yW5Lib.clsScene
             oSceneCopy.ID = oScene.ID

@@ -653,9 +653,9 @@ L0:
     End Sub
 
     Private Sub DuplicateWordsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DuplicateWordsToolStripMenuItem.Click
-        ' Restarts the search from position 0. The pattern matches a word repeated after one
-        ' space, e.g. "the the". Being case sensitive, "The the" is not matched.
-        SearchLoc = 0
+        ' Restarts the search from the first scene. The pattern matches a word repeated after
+        ' one space, e.g. "the the". Being case sensitive, "The the" is not matched.
+        ResetFind()
         SearchString = "@Regex \b(\w+) \1\b"
         CaseSensitive = True
 

@@ -179,12 +179,13 @@ Partial Friend Class frmMain
             If c.Unused Or c.Type = yW5Lib.ChapterTypes.ChapterNotes Or c.Title.StartsWith("@") Then
                 skipped += 1
             Else
-                stmp = sc.ConvertedToPlainText
+                stmp = sc.ConvertedToPlainText.TrimStart
                 RemoveRawCode(stmp)
-                ' A result of 0 is taken as no . ? or ! found. The title then falls back to at
-                ' most 220 characters, so a 150-character scene without punctuation gives a length
-                ' of 150.
-                length = cText.FindFirst(stmp, ".?!")
+                ' The title ends at the first . ? ! or line break (blank lines before the text are
+                ' dropped above). A result of 0 is taken as none found. The title then falls back
+                ' to at most 220 characters, so a 150-character scene of one line without
+                ' punctuation gives a length of 150.
+                length = cText.FindFirst(stmp, ".?!" & vbCrLf)
                 If length = 0 Then
                     length = 220
                     If length > stmp.Length Then length = stmp.Length

@@ -364,9 +364,9 @@ L0:
 
 
     Public Sub mnuFindAs_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFindAs.Click
-        ' Each quick search restarts from position 0 and matches case-sensitively. "Suddenly" only
-        ' finds the capitalised form, and ". As " only finds "As" after a full stop.
-        SearchLoc = 0
+        ' Each quick search restarts from the first scene and matches case-sensitively. "Suddenly"
+        ' only finds the capitalised form, and ". As " only finds "As" after a full stop.
+        ResetFind()
         CaseSensitive = True
         SearchString = ". As "
         FindNext()
@@ -374,7 +374,7 @@ L0:
 
 
     Public Sub mnuFindIng_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFindIng.Click
-        SearchLoc = 0
+        ResetFind()
         SearchString = "ing "
         CaseSensitive = True
         FindNext()
@@ -382,7 +382,7 @@ L0:
 
 
     Public Sub mnuFindLooked_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFindLooked.Click
-        SearchLoc = 0
+        ResetFind()
         SearchString = "looked"
         CaseSensitive = True
         FindNext()
@@ -390,7 +390,7 @@ L0:
 
 
     Public Sub mnuFindLy_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFindLy.Click
-        SearchLoc = 0
+        ResetFind()
         ' The trailing space means a word ending in "ly" before punctuation is not found.
         SearchString = "ly "
         CaseSensitive = True
@@ -404,7 +404,7 @@ L0:
 
 
     Public Sub mnuFindSuddenly_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFindSuddenly.Click
-        SearchLoc = 0
+        ResetFind()
         SearchString = "Suddenly"
         CaseSensitive = True
         FindNext()
@@ -412,7 +412,7 @@ L0:
 
 
     Public Sub mnuFindThen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFindThen.Click
-        SearchLoc = 0
+        ResetFind()
         ' Spaces on both sides limit matches to the whole word within a sentence.
         SearchString = " then "
         CaseSensitive = True
@@ -420,19 +420,19 @@ L0:
     End Sub
 
     Public Sub mnuFindMuttered_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFindMuttered.Click
-        SearchLoc = 0
+        ResetFind()
         SearchString = "muttered"
         CaseSensitive = True
         FindNext()
     End Sub
     Public Sub mnuFindTurned_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFindTurned.Click
-        SearchLoc = 0
+        ResetFind()
         SearchString = " turned"
         CaseSensitive = True
         FindNext()
     End Sub
     Public Sub mnuFindGlanced_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFindGlanced.Click
-        SearchLoc = 0
+        ResetFind()
         SearchString = " glanced"
         CaseSensitive = True
         FindNext()

@@ -442,11 +442,11 @@ ErrHand:
             BadWordIndex = mnuitem.Tag
             ' The menu Tag is the problem-word index. For example, tag 2 reads the settings
             ' "BadWord2" and "BadWordReplacement2". The search is case-sensitive and starts from
-            ' position 0.
+            ' the first scene.
             SearchString = cSettings.sGet("BadWord" & BadWordIndex, "")
             ProblemWordReplacement = cSettings.sGet("BadWordReplacement" & BadWordIndex, "")
             CaseSensitive = True
-            SearchLoc = 0
+            ResetFind()
             FindNext()
         Catch ex As Exception
         End Try
