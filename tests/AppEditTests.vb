@@ -167,7 +167,7 @@ Public Class AppEditTests
             main.cmdSaveGoals.PerformClick()
             Dim sc = Proj(main).SceneByID(2)
             Assert.Equal({"Kettle", "Tea time", "Check the tea", "Boil"}, {sc.Title, sc.DescText, sc.Notes, sc.Goal})
-            Answering(Sub() main.mnuConvYW2Scn.PerformClick())
+            CtxClick(main.ctxScenes, main.ListScenes, main.mnuConvYW2Scn)
             Assert.Equal({"The door", "Kettle", "Meeting", "Leaving"}, SceneTitles(Proj(main), 1))
             Assert.Contains("They met.", Proj(main).SceneByID(Proj(main).ChapterByID(1).SceneIDByIndex(3)).ConvertedToPlainText)
         End Using

@@ -126,6 +126,14 @@ Public Class AppExportTests
     End Sub
 
     <Fact>
+    Public Sub EbookChaptersExportOpensWhatItWrote()
+        OnSample(Sub(main, dir)
+                     Dim lines = Opened(Sub() Run(main.ToEbooktoChaptersToolStripMenuItem), 2)
+                     Assert.All(lines, Sub(l) Assert.True(Directory.Exists(l) OrElse File.Exists(l), l))
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SelectedChaptersAndScenesExportToFilesAndClipboard()
         OnSample(Sub(main, dir)
                      For Each it As ListViewItem In main.ListChapters.Items : it.Selected = True : Next

@@ -178,6 +178,19 @@ Public Class AppProjectTests
     End Sub
 
     <Fact>
+    Public Sub ProofedChapterExportedAndImportedKeepsSceneText()
+        Dim dir = CopySample()
+        Using main = StartMain(Path.Combine(dir, "Sample.yw5"))
+            Dim text = Function() New RichTextBox With {.Rtf = Proj(main).SceneByID(1).TextRTF}.Text
+            Dim before = text()
+            SelectRows(main.ListChapters, 0)
+            Answering(Sub() main.ExportChapterToolStripMenuItem.PerformClick(), Path.Combine(dir, "proof.rtf"))
+            Answering(Sub() main.ImportChapterToolStripMenuItem.PerformClick(), Path.Combine(dir, "proof.rtf"))
+            Assert.Equal(before, text())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BackupRestoreAndViewAutobackups()
         Dim dir = CopySample()
         Using main = StartMain(Path.Combine(dir, "Sample.yw5"))

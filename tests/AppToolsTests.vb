@@ -124,12 +124,20 @@ Public Class AppToolsTests
             main.mnuChooseLang.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Testish").PerformClick()
             Assert.Equal("Werkzeuge", main.mnuTools.Text)
             main.RewriteAllLanguageFilesToolStripMenuItem.PerformClick()
-            Assert.Contains("Storyboard=", File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Languages", "Template.txt")))
+            Assert.Contains("Storyboard=", File.ReadAllText(Path.Combine(Path.GetDirectoryName(lang), "Template.txt")))
             Dim rewritten = File.ReadAllText(lang)
             Assert.Contains("Tools=Werkzeuge", rewritten)
             Assert.Contains("Storyboard=", rewritten)
         End Using
         File.Delete(lang)
+    End Sub
+
+    <Fact>
+    Public Sub CreateTemplateWritesIntoTheFolderItOpens()
+        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
+            Dim lines = Opened(Sub() main.CreateTemplatetxtFileToolStripMenuItem.PerformClick())
+            Assert.Contains("Storyboard=", File.ReadAllText(Path.Combine(lines.Single, "Template.txt")))
+        End Using
     End Sub
 
     <Fact>

@@ -1,4 +1,4 @@
-' Tests of the shared library's settings file, data folder and log.
+' Tests of the shared library's settings file, data folder, log and facts about the host.
 Imports System.Drawing
 Imports Lorbeto
 Imports SJVars
@@ -55,6 +55,12 @@ Public Class LibraryCoreTests
         l.WriteActionsToLog()
         Assert.Contains("Closed down [frmMain]", File.ReadAllText(LogFile))
         File.Delete(LogFile)
+    End Sub
+
+    <Fact>
+    Public Sub MonoOnLinuxIsNotWine()
+        ' The tests run under Mono on Linux, whose registry holds no Wine key.
+        Assert.False(clsShared.cOSInfo.IsWine())
     End Sub
 
 End Class

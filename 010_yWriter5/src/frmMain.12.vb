@@ -425,6 +425,7 @@ Err_Renamed:
 
                 If cProject.SceneByID(ScID).ContainsYW2Code Then
                     mnuConvYW2Scn.Visible = True
+                    mnuConvYW2Scn.Enabled = True
                 Else
                     mnuConvYW2Scn.Visible = False
                 End If

@@ -491,11 +491,8 @@ Partial Friend Class frmMain
         ' Re-write the template file from the forms
         Dim sFilename As String
         Try
-            ' The folder must exist before the template file inside it is written.
-            cFile.MkMissingDir(Path.Combine(My.Application.Info.DirectoryPath, "Languages"))
-
-            sFilename = Path.Combine(Path.Combine(My.Application.Info.DirectoryPath, "Languages"),
-                                      "Template.txt")
+            ' The template goes in the data folder's Languages folder, which the menu opens.
+            sFilename = Path.Combine(cLang.LanguagesFolder, "Template.txt")
 
             ' Only this first write into sFilename passes True. Every form after it passes False.
             cLang.FormToTemplateFile(Me, sFilename, True)

@@ -576,13 +576,13 @@ L0:
 
                             oScene = cProject.SceneByID(iSceneID)
 
-                            ' The scene text runs from just after the tag's closing bracket up to,
-                            ' but not including, "[/ScID]". It is taken as RTF so formatting made
-                            ' during proofreading is kept.
+                            ' The scene text runs from after the line break that follows the
+                            ' tag's closing bracket up to, but not including, "[/ScID]". It is
+                            ' taken as RTF so formatting made during proofreading is kept.
                             iStart = iEnd
                             iEnd = oRTF.txtMain.Find("[/ScID]", iStart, RichTextBoxFinds.None)
 
-                            oRTF.txtMain.Select(iStart + 1, iEnd - iStart - 1)
+                            oRTF.txtMain.Select(iStart + 2, iEnd - iStart - 2)
                             sText = oRTF.txtMain.SelectedRtf
 
                             oScene.TextRTF = sText

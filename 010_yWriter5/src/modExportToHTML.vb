@@ -71,7 +71,8 @@ Public Class clsExportToEbook
                     DoExport(ExportFilename, ToSingleFiles, cProject, ChapterIDsToExport, AskForOutputFile)
                     'open folder
                     cFile.RunFile(cFile.PathOnly(ExportFilename))
-                    cFile.RunFile(ExportFilename)
+                    ' Single files are written per chapter, never under ExportFilename.
+                    If Not ToSingleFiles Then cFile.RunFile(ExportFilename)
                 End If
 
             End If
