@@ -187,8 +187,9 @@ Partial Friend Class frmMain
             oChapterCopy.ID = oChapter.ID
             oChapterCopy.Title = oChapter.Title
             ' The old ID survives only in the copy; whatever ID AddChapter leaves on the chapter
-            ' is recorded as the new one.
+            ' is recorded as the new one. It goes after the chapters already there.
             oChapter.ID = 0
+            oChapter.SortOrder = 0
             cProject.AddChapter(oChapter)
             iID = oChapter.ID 'rem cos next line sets to 0
             oChapterCopy.Tags = CStr(iID)
