@@ -181,6 +181,34 @@ Public Class AppEditorTests
     End Sub
 
     <Fact>
+    Public Sub MarkKnownCharactersLocationsAndItems()
+        Dim ed As yWriter5.frmEditor = Nothing
+        Using main = OpenEditor(ed)
+            Proj(main).AddChar(New yW5Lib.clsCharacter With {.Title = "Bob"})
+            Proj(main).AddLocation(New yW5Lib.clsLocation With {.Title = "Garden"})
+            Proj(main).AddItem(New yW5Lib.clsItem With {.Title = "Lamp"})
+            ed.txtMain.Text = "Bob met Ann in the Garden under the Lamp."
+            ed.mnuMarkKnownChar.PerformClick()
+            ed.mnuMarkKnownLocations.PerformClick()
+            ed.mnuMarkKnownItems.PerformClick()
+            Assert.Equal({Lorbeto.cColours.BlueInk.ToArgb, Color.Turquoise.ToArgb, Color.MediumOrchid.ToArgb},
+                         {ColourAt(ed.txtMain, "Bob"), ColourAt(ed.txtMain, "Garden"), ColourAt(ed.txtMain, "Lamp")})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpeningAndSavingASceneKeepsItsText()
+        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
+            For i = 1 To 3
+                OpenScene(main).mnuSaveAndExit.PerformClick()
+                Application.DoEvents()
+            Next
+            Assert.Equal("Ann opened the door.", New RichTextBox With {.Rtf = SceneRtf(main, 1)}.Text)
+            Assert.Equal(4, Saved(main).SceneByID(1).Wordcount)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AutobackupSettingsAndBackupOnSave()
         Dim ed As yWriter5.frmEditor = Nothing
         Using main = OpenEditor(ed)

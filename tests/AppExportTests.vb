@@ -76,6 +76,18 @@ Public Class AppExportTests
     End Sub
 
     <Fact>
+    Public Sub ProjectAndGlobalVariablesAreReplacedInTheRtfExport()
+        OnSample(Sub(main, dir)
+                     Answering(Sub() main.ProjectVariablesToolStripMenuItem.PerformClick(), Filling("txtVariable=Hero", "txtValue=Tom", "cmdAddUpdate", "txtVariable=Villain", "txtValue=Max", "cmdAddUpdate", "cmdOkay"))
+                     Answering(Sub() main.GlobalVariablesToolStripMenuItem.PerformClick(), Filling("txtVariable=GTown", "txtValue=Leeds", "cmdAddUpdate", "cmdOkay"))
+                     Proj(main).SceneByID(1).TextRTF = "{\rtf1 [Hero] meets [Villain] in [GTown].\par}"
+                     Run(main.mnuExportToRTF, Path.Combine(dir, "p.rtf"))
+                     Dim box As New RichTextBox With {.Rtf = File.ReadAllText(Path.Combine(dir, "p.rtf"))}
+                     Assert.Contains("Tom meets Max in Leeds.", box.Text)
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CustomExportPresetNamesTheRtfFile()
         OnSample(Sub(main, dir)
                      Run(main.EditCustomExportersToolStripMenuItem)

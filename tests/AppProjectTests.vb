@@ -122,6 +122,20 @@ Public Class AppProjectTests
     End Sub
 
     <Fact>
+    Public Sub ImportWorkInProgressKeepsEachChaptersText()
+        Dim dir = CopySample()
+        Using main = StartMain(Path.Combine(dir, "Sample.yw5"))
+            Dim wip = Path.Combine(dir, "wip.txt")
+            IO.File.WriteAllText(wip, String.Join(vbCrLf, "My Novel by Me", "Chapter 1", "Morning came early.", "* * *", "The cows were waiting.", "Chapter 2", "Night fell on the hills."))
+            Directory.CreateDirectory(Path.Combine(dir, "Wip"))
+            Answering(Sub() main.mnuImportProject.PerformClick(), Filling("txtWipFile=" & wip, "cmdOK"), Path.Combine(dir, "Wip", "Wip.yw5"))
+            Dim p = Proj(main)
+            Dim texts = Enumerable.Range(2, 2).Select(Function(c) String.Join("|", Enumerable.Range(1, p.ChapterByID(c).SceneCount).Select(Function(i) p.SceneByID(p.ChapterByID(c).SceneIDByIndex(i)).ConvertedToPlainText.Trim))).ToArray
+            Assert.Equal({"Morning came early.|The cows were waiting.", "Night fell on the hills."}, texts)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ImportIntoTheCurrentProject()
         Dim dir = CopySample()
         Dim data = CopySample("appproject")
@@ -142,6 +156,19 @@ Public Class AppProjectTests
             Assert.Contains("<![CDATA[Opening]]>", xml)
             Assert.Contains("<![CDATA[Chapter 1]]>", xml)
             Assert.Equal(6, Proj(main).Scenes.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportTextFileAsSceneKeepsItsLines()
+        Dim dir = CopySample()
+        Using main = StartMain(Path.Combine(dir, "Sample.yw5"))
+            IO.File.WriteAllText(Path.Combine(dir, "Rain.txt"), "The rain stopped at last." & vbCrLf & "Jane opened the door.")
+            main.ListChapters.Items(0).Focused = True
+            Answering(Sub() main.ScenesToolStripMenuItem.PerformClick(), Path.Combine(dir, "Rain.txt"))
+            Dim rain = Proj(main).Scenes.Cast(Of yW5Lib.clsScene).Single(Function(s) s.Title = "Rain")
+            Assert.Equal({"The rain stopped at last.", "Jane opened the door."}, rain.ConvertedToPlainText.Trim.Split(vbLf))
+            Assert.Equal(9, rain.Wordcount)
         End Using
     End Sub
 

@@ -97,7 +97,9 @@ Public Class clsImportWorkInProgress
                 Dim ChID As Integer = cChapter.ID
                 ' Positions from FindClosestChapter are 1-based, but the selection is 0-based.
                 ' Example: with the first heading at position 101, the prologue is characters 0 to
-                ' 99. Later chapters start at ChapterEnd - 1, so their heading is included.
+                ' 99. Later chapters start at ChapterEnd - 1, so their heading is included. Each
+                ' selection is emptied first: under Mono, selecting over a selection can give none.
+                fRT.Select(0, 0)
                 If ChapterEnd = 0 Then
                     fRT.Select(ChapterEnd, CurChapID - ChapterEnd - 1)
                 Else
@@ -129,6 +131,7 @@ Public Class clsImportWorkInProgress
 
                 ' What remains becomes the first scene, after its first line is deleted.
                 cScene = New clsScene
+                fRTSplit.Select(0, 0)
                 If InStr(fRTSplit.Text, vbCrLf) > 0 Then
                     fRTSplit.Select(0, InStr(fRTSplit.Text, vbCrLf))
                 Else

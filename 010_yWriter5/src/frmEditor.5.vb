@@ -202,7 +202,7 @@ Partial Friend Class frmEditor
                 ' matches. The loop ends when Find returns -1.
                 intCursorposition = RTFBox.Find(strString, intCursorposition, RichTextBoxFinds.MatchCase)
                 If intCursorposition >= 0 Then
-                    RTFBox.SelectionStart = intCursorposition
+                    RTFBox.Select(intCursorposition, strString.Length)
                     RTFBox.SelectionColor = MarkingColour
                     intCursorposition += 1
                 End If

@@ -252,6 +252,9 @@ Partial Class frmEditor
             End If
 
             TBHidden.Rtf = strRTF
+            ' Empty paragraphs at the end are dropped: Mono's box adds one at each RTF round trip.
+            TBHidden.Select(TBHidden.Text.TrimEnd(CChar(vbLf)).Length, TBHidden.TextLength)
+            TBHidden.SelectedText = ""
             ResetFontColour(TBHidden)
             SetIndent(TBHidden)
             strRTF = TBHidden.Rtf

@@ -40,8 +40,9 @@ Partial Friend Class frmMain
                         cFile.ReadTextFile(sFile, sFileData)
                         oScene = New yW5Lib.clsScene
                         oScene.Title = cFile.FileOnly(cFile.FileWithoutExt(sFile))
-                        ' The file's contents go into TextRTF as read, whether the file was txt or
-                        ' rtf.
+                        ' An rtf file's contents go into TextRTF as read; a txt file's text is made
+                        ' RTF first (Mono takes plain text as RTF and drops its line breaks).
+                        If Not sFileData.StartsWith("{\rtf") Then sFileData = New RichTextBox With {.Text = sFileData}.Rtf
                         oScene.TextRTF = sFileData
 
                         cProject.AddSceneToProjectAndChapter(oScene, iChapterSel)

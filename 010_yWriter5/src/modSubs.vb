@@ -264,11 +264,12 @@ Err_Handler:
         End If
 
         For Each cVar As clsVar In cProject.cVars
-            ' Find selects each match, so setting the selection replaces the tag. The loop repeats
-            ' until no copy of the tag remains.
+            ' Each match is selected (Mono's Find does not select it), so setting the selection
+            ' replaces the tag. The loop repeats until no copy of the tag remains.
             Do
                 i = rtxWork.Find("[" & cVar.Title & "]", RichTextBoxFinds.None)
                 If i >= 0 Then
+                    rtxWork.Select(i, cVar.Title.Length + 2)
                     If rtxWork.SelectionAlignment = HorizontalAlignment.Center Then
                         SetCentre = True
                     End If
@@ -293,6 +294,7 @@ Err_Handler:
             Do
                 i = rtxWork.Find("[" & cVar.Title & "]", RichTextBoxFinds.None)
                 If i >= 0 Then
+                    rtxWork.Select(i, cVar.Title.Length + 2)
                     If rtxWork.SelectionAlignment = HorizontalAlignment.Center Then
                         SetCentre = True
                     End If
