@@ -287,4 +287,43 @@ Public Class AppProjectTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SceneTextSavedByOneWriterIsAppliedByTheOther()
+        Dim collab = NewTempDir()
+        Dim files = {CopySample(), CopySample()}.Select(Function(d) Path.Combine(d, "Sample.yw5")).ToArray
+        For Each f In files
+            IO.File.WriteAllText(f, IO.File.ReadAllText(f).Replace("</PROJECT>", $"<Collab>True</Collab><CollabFolder>{collab}</CollabFolder></PROJECT>"))
+        Next
+        ' Ann's copy saves scene 1's new text, as the scene editor's Save does.
+        SJVars.clsShared.cSettings.sSet("CollabUser", "Ann")
+        Dim ann As New yW5Lib.clsProject
+        ann.Load(files(0), True)
+        yW5Lib.modShared.cCollab = New yW5Lib.clsCollab(files(0)) With {.CollabProject = True, .CollabFolder = collab}
+        ann.SceneByID(1).TextRTF = "{\rtf1 Ann wrote these five words\par}"
+        ann.SceneByID(1).SaveRTF(ann.ProjectPath)
+        Using main = StartMain(files(1), "CollabUser=Bob")
+            main.tsbApplyCollabChanges.PerformClick()
+            Assert.Equal("Ann wrote these five words", Proj(main).SceneByID(1).ConvertedToPlainText.Trim)
+            Assert.Equal(5, Proj(main).SceneByID(1).Wordcount)
+            Assert.Empty(Directory.GetFiles(collab, "*Ann*.xml"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConnectToServerJoinsTheHostOrSaysItCannot()
+        Dim said As New List(Of String)
+        Dim note = Function(f As Form)
+                       said.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)))
+                       Return False
+                   End Function
+        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"), "ServerIP=127.0.0.1", "ServerPort=" & FreePort())
+            Answering(Sub() main.ConnectToServerToolStripMenuItem.PerformClick(), note)
+            main.StartServerToolStripMenuItem.PerformClick()
+            Answering(Sub() main.ConnectToServerToolStripMenuItem.PerformClick(), note)
+            main.StopServerToolStripMenuItem.PerformClick()
+        End Using
+        Assert.StartsWith("Unable to connect", said(0))
+        Assert.Equal("Connected to the server", said(1))
+    End Sub
+
 End Class

@@ -12,8 +12,6 @@ Public Class NetTests
             Dim client As New clsNetClient("127.0.0.1", port)
             Dim join = Task.Run(Function() client.JoinServer())
             Assert.True(host.clientConnected.WaitOne(5000))
-            ' The client's join waits for a second +OK line after the greeting.
-            host.SendString("+OK welcome")
             Assert.True(join.Wait(5000))
             Assert.True(join.Result)
 

@@ -88,7 +88,8 @@ Public Class clsNetHost
             ' Signal the calling thread to continue.
             clientConnected.Set()
 
-            'Responds +OK
+            'Responds +OK to the greeting, then +OK to the login that JoinServer reads next
+            SendString("+OK")
             SendString("+OK")
 
             ' clientConnected is already signalled before +OK is written, so a waiting thread may

@@ -505,7 +505,7 @@ Public Class clsCollab
         If Proj.Contains(Tag) Then cProject.cVars.UpdateFromXML(Proj)
         '
         Tag = "<SCENES>"
-        If Proj.Contains(Tag) Then cProject.Scenes.UpdateFromXML(cProject.ProjectPath, Proj, False, True)
+        If Proj.Contains(Tag) Then cProject.Scenes.UpdateFromXML(cProject.ProjectPath, Proj, Proj.Contains("<EMBEDDEDRTF>"), True)
         '
         Tag = "<CHAPTERS>"
         If Proj.Contains(Tag) Then cProject.Chapters.UpdateFromXML(Proj)
@@ -514,7 +514,7 @@ Public Class clsCollab
 
     Public Function SaveScene(cScene As clsScene, FullSceneFile$) As Boolean
         If CollabFolder = "" Then Exit Function
-        Return clsShared.cFile.SaveTextFile(GenDiffFilename, cScene.DataAsXML(True), False)
+        Return clsShared.cFile.SaveTextFile(GenDiffFilename, "<SCENES>" & vbNewLine & cScene.DataAsXML(True) & vbNewLine & "</SCENES>", False)
     End Function
 
     Private Function CollabUser$()

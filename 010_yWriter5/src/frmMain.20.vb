@@ -166,6 +166,16 @@ Partial Friend Class frmMain
         StopServerToolStripMenuItem.Enabled = False
     End Sub
 
+    Private Sub ConnectToServerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConnectToServerToolStripMenuItem.Click
+        ' The address and port come from the ServerIP and ServerPort settings.
+        Try
+            Client = New clsNetClient
+            If Client.JoinServer() Then MsgBox("Connected to the server")
+        Catch ex As Exception
+            MsgBox("Unable to connect to the server: " & ex.Message)
+        End Try
+    End Sub
+
     Private Sub CollaborationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CollaborationToolStripMenuItem.Click
 
     End Sub
