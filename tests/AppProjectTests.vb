@@ -242,10 +242,8 @@ Public Class AppProjectTests
         Dim server = StartPython(port, $"{DataPath("mail", "smtpsink.py")} {port} {received} tester pw")
         Dim main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
         Try
-            ' The designer leaves the email items disabled; their handlers are run as they stand.
-            main.ConfigureSMTPServerToolStripMenuItem.Enabled = True
-            main.ConfigureRecipientEmailToolStripMenuItem.Enabled = True
-            main.BackupToEmailToolStripMenuItem.Enabled = True
+            ' Opening the Backups menu enables its items once a project is loaded.
+            main.mnuBackupMenu.ShowDropDown()
             Answering(Sub() main.ConfigureSMTPServerToolStripMenuItem.PerformClick(), Filling("txtAddress=127.0.0.1", "txtPort=" & port, "chkAuth=True", "txtUsername=tester", "txtPassword=pw", "cmdOk"))
             Answering(Sub() main.ConfigureRecipientEmailToolStripMenuItem.PerformClick(), "me@example.test")
             Answering(Sub() main.BackupToEmailToolStripMenuItem.PerformClick())
@@ -253,6 +251,21 @@ Public Class AppProjectTests
             Dim got = IO.File.ReadAllText(received)
             Assert.Contains("MAIL FROM: me@example.test", got)
             Assert.Contains("RCPT TO: me@example.test", got)
+            Dim mail As New TaldeFen.clsMessage
+            mail.CreateFromText(got.Substring(got.IndexOf("Date:")), False)
+            Assert.StartsWith("yWriter5 emailed backup of Start Sample sent ", mail.Subject)
+            Assert.StartsWith("Autobackup of Start Sample by A. Writer sent ", mail.StrippedBody.Trim())
+            Assert.Equal(IO.File.ReadAllBytes(Proj(main).TodaysBackupFilename(True)), Convert.FromBase64String(mail.MimePart(2).Content))
+            ' With the server stopped the user is told it could not be reached.
+            StopServer(server)
+            Dim told = ""
+            Answering(Sub() main.BackupToEmailToolStripMenuItem.PerformClick(),
+                      Function(f)
+                          If f.GetType.Name <> "MessageBoxForm" Then Return False
+                          told = CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))
+                          Return Press(f, "OK")
+                      End Function)
+            Assert.Equal("Unable to connect to mail server", told)
         Finally
             main.Dispose()
             StopServer(server)

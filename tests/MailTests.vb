@@ -48,6 +48,21 @@ Public Class MailTests
     End Sub
 
     <Fact>
+    Public Sub RawMessageOfAMessageBuiltFromItsParts()
+        Dim zip = Path.Combine(NewTempDir(), "backup.zip")
+        Dim bytes = Enumerable.Range(0, 300).Select(Function(i) CByte(i Mod 256)).ToArray
+        IO.File.WriteAllBytes(zip, bytes)
+        Dim msg As New clsMessage With {.From = "ann@example.test", .To_Email = "bob@example.test", .CC = "cy@example.test", .Subject = "Backup", .MessageBody = "The backup is attached."}
+        msg.AddAttachment(zip)
+        Dim back As New clsMessage
+        back.CreateFromText(msg.RawMessage(), False)
+        Assert.Equal(("ann@example.test", "bob@example.test", "cy@example.test", "Backup"), (back.From, ExtractEmail(back.To_Email), back.CC, back.Subject))
+        Assert.Equal("The backup is attached.", back.StrippedBody.Trim())
+        Assert.Equal("backup.zip * ", back.AttachmentFilenames)
+        Assert.Equal(bytes, Convert.FromBase64String(back.MimePart(2).Content))
+    End Sub
+
+    <Fact>
     Public Sub SmtpConnectAndSendEmailDeliverMessage()
         Dim port = FreePort()
         Dim received = Path.Combine(NewTempDir(), "received.txt")

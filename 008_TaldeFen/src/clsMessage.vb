@@ -419,6 +419,8 @@ CreateFromText_Error:
         On Error GoTo RawMessage_Error
 
         RawMessage = m_RawMessage
+        ' A message built through its properties has no raw text until it is made from its parts.
+        If RawMessage = "" Then RawMessage = MessageFromParts()
 
         If Not Read Then
             ' The form with CRLF is removed first so the header leaves with its line break. The
@@ -529,6 +531,30 @@ RawMessage_Error:
         cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod())
         Resume Next
 
+    End Function
+
+    ''' <summary>
+    ''' The text of a message built through its properties: From, To, CC (when set) and Subject
+    ''' headers, then a multipart/mixed body holding MessageBody as plain text and each attached
+    ''' file base64-encoded under its file name.
+    ''' </summary>
+    Private Function MessageFromParts() As String
+        Dim Boundary As String = "----=_Part_" & Guid.NewGuid().ToString("N")
+        Dim sbRawMessage As StringBuilder = New StringBuilder()
+        sbRawMessage.Append("From: " & From & vbCrLf & "To: " & To_Email & vbCrLf)
+        If CC <> "" Then sbRawMessage.Append("Cc: " & CC & vbCrLf)
+        sbRawMessage.Append("Subject: " & Subject & vbCrLf & "MIME-Version: 1.0" & vbCrLf)
+        sbRawMessage.Append("Content-Type: multipart/mixed; boundary=""" & Boundary & """" & vbCrLf & vbCrLf)
+        sbRawMessage.Append("--" & Boundary & vbCrLf & "Content-Type: text/plain" & vbCrLf & vbCrLf & MessageBody & vbCrLf)
+        If mvarAttachmentNames IsNot Nothing Then
+            For Each sFilename As String In mvarAttachmentNames
+                sbRawMessage.Append("--" & Boundary & vbCrLf & "Content-Type: application/octet-stream; name=""" & cFile.FileOnly(sFilename) & """" & vbCrLf)
+                sbRawMessage.Append("Content-Transfer-Encoding: base64" & vbCrLf & "Content-Disposition: attachment; filename=""" & cFile.FileOnly(sFilename) & """" & vbCrLf & vbCrLf)
+                sbRawMessage.Append(Convert.ToBase64String(IO.File.ReadAllBytes(sFilename), Base64FormattingOptions.InsertLineBreaks) & vbCrLf)
+            Next
+        End If
+        sbRawMessage.Append("--" & Boundary & "--")
+        Return sbRawMessage.ToString()
     End Function
 
     ''' <summary>

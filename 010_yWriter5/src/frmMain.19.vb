@@ -583,6 +583,7 @@ Partial Friend Class frmMain
         Dim EmailTo As String
         Dim NewMessage As clsMessage
         Dim SMTP As clsSMTPWithSSL
+        Dim Connected As Boolean
 
         If cServers.Servers.Count = 0 Then
             MsgBox("Please set up a mail server first")
@@ -627,7 +628,13 @@ Partial Friend Class frmMain
                 NewMessage.AddAttachment(cProject.TodaysBackupFilename(True))
                 NewMessage.Subject = "yWriter5 emailed backup of " & cProject.Title & " sent " & Now
                 NewMessage.MessageBody = "Autobackup of " & cProject.Title & " by " & cProject.AuthorName & " sent " & Now
-                If SMTP.Connect(cMailServer) Then
+                ' Connect throws, rather than returning False, when the server cannot be reached.
+                Try
+                    Connected = SMTP.Connect(cMailServer)
+                Catch ex As Exception
+                    cLog.AddAction(ex, MethodInfo.GetCurrentMethod)
+                End Try
+                If Connected Then
                     tssStatus.Text = "Sending email"
                     Lorbeto.cDelay.DoEvents()
                     If SMTP.SendEmail(NewMessage) Then
