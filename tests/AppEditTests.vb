@@ -42,6 +42,19 @@ Public Class AppEditTests
     End Sub
 
     <Fact>
+    Public Sub CombineThreeChapters()
+        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
+            Answering(Sub() main.mnuChapterNew.PerformClick(), Filling("txtTitle=Return", "cmdOK"))
+            SelectRows(main.ListChapters, 2)
+            Answering(Sub() main.mnuAddMultiScenes.PerformClick(), "1")
+            SelectRows(main.ListChapters, 0, 1, 2)
+            Answering(Sub() main.CombineSelectedChaptersToolStripMenuItem.PerformClick())
+            Assert.Equal(1, Saved(main).ChapterCount)
+            Assert.Equal({"The door", "The kettle", "The key", "New Scene 1"}, SceneTitles(Saved(main), 1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SceneEditorSavesTextFieldsAndCounts()
         Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
             SelectRows(main.ListScenes, 0)
@@ -90,6 +103,17 @@ Public Class AppEditTests
             Answering(Sub() main.mnuRemoveScene.PerformClick())
             Assert.Equal({"The door", "Scene 3", "New Scene 1", "New Scene 2"}, SceneTitles(Proj(main), 1))
             Assert.Equal(5, Saved(main).SceneCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RemoveTwoSelectedScenes()
+        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
+            SelectRows(main.ListChapters, 0)
+            SelectRows(main.ListScenes, 0, 1)
+            Answering(Sub() main.mnuRemoveScene.PerformClick())
+            Assert.Empty(Titles(main.ListScenes))
+            Assert.Equal({"The key"}, Saved(main).Scenes.Cast(Of yW5Lib.clsScene).Select(Function(x) x.Title).ToArray)
         End Using
     End Sub
 

@@ -65,6 +65,16 @@ Public Class AppEditorTests
     End Sub
 
     <Fact>
+    Public Sub ViewInReverseOrderReversesEachLine()
+        Dim ed As yWriter5.frmEditor = Nothing
+        Using main = OpenEditor(ed)
+            ed.txtMain.Text = "one two" & vbLf & "three four"
+            Dim file = Opened(Sub() ed.ViewInReverseOrderToolStripMenuItem.PerformClick()).Single
+            Assert.Equal("two one four three ", IO.File.ReadAllText(file))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReadAloudAndVoiceChoice()
         Dim ed As yWriter5.frmEditor = Nothing
         Using main = OpenEditor(ed)

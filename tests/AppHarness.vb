@@ -52,9 +52,9 @@ Friend Module AppHarness
         Throw New Exception("server did not start: " & args)
     End Function
 
-    ''' <summary>Waits up to 5 s for a condition that a server or another process makes true.</summary>
-    Sub WaitFor(done As Func(Of Boolean))
-        For i = 1 To 50
+    ''' <summary>Waits up to 5 s (or the given seconds) for a condition that a server or another process makes true.</summary>
+    Sub WaitFor(done As Func(Of Boolean), Optional seconds As Integer = 5)
+        For i = 1 To seconds * 10
             If done() Then Return
             Threading.Thread.Sleep(100)
         Next

@@ -118,14 +118,24 @@ Public Class AppReportTests
     End Sub
 
     <Fact>
-    Public Sub SceneCardsGoToThePrinter()
+    Public Sub SceneCardsPrintOnThePdfPrinter()
+        ' The default printer is CUPS's PDF printer (cups-pdf), which writes each job to PDF/ in the user's home.
+        Dim pdfs = Path.Combine(IO.File.ReadAllLines("/etc/passwd").First(Function(l) l.StartsWith(Environment.UserName & ":")).Split(":"c)(5), "PDF")
+        Dim before = If(Directory.Exists(pdfs), Directory.GetFiles(pdfs), {})
         Using main = StartReports()
-            Dim shown As New List(Of String)
-            AddHandler main.tssPrintProgress.TextChanged, Sub() shown.Add(main.tssPrintProgress.Text)
-            ' The test machine has no printer: the job gets as far as sending the cards to it.
             Answering(Sub() main.mnuPrintSceneCards.PerformClick(), AddressOf Pickers, "")
-            Assert.Contains("Printing index cards", shown)
         End Using
+        Dim text = ""
+        WaitFor(Function()
+                    Dim pdf = If(Directory.Exists(pdfs), Directory.GetFiles(pdfs).Except(before).FirstOrDefault, Nothing)
+                    If pdf IsNot Nothing Then text = Process.Start(New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
+                    Return text.Contains("Departure.1) The key")
+                End Function, 30)
+        Assert.Contains("Report Sample by B. Writer. Page 1", text)
+        Assert.Contains("Arrival.1) The door (", text)
+        Assert.Contains("Ann comes home", text)
+        Assert.Contains("Arrival.2) The kettle (", text)
+        Assert.Contains("Departure.1) The key", text)
     End Sub
 
     <Fact>

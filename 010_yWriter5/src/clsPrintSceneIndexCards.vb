@@ -191,11 +191,13 @@ Public Class clsPrintSceneIndexCards
 
 
             ' Page size is read once per job from the first page's printable area, in hundredths
-            ' of an inch, and reused for later pages. ResetVariables clears the flag.
+            ' of an inch, and reused for later pages. ResetVariables clears the flag. Where the
+            ' printable area is empty (Mono), the page's bounds stand in for it.
             If Not bPageSetup Then
                 PageHeight = CInt(e.PageSettings.PrintableArea.Height)
                 PageWidth = CInt(e.PageSettings.PrintableArea.Width)
                 PageTop = CInt(e.PageSettings.PrintableArea.Top)
+                If PageWidth = 0 Then PageHeight = e.PageBounds.Height : PageWidth = e.PageBounds.Width
 
                 bPageSetup = True
             End If
@@ -292,7 +294,6 @@ Public Class clsPrintSceneIndexCards
 
             Next Ch
 
-            e.Graphics.Dispose()
             ' Exit For leaves Ch on the current chapter, or one past it when that chapter is
             ' finished. A completed loop leaves Ch at LastChapter + 1, which ends the job.
             ChapterIndex = Ch

@@ -153,7 +153,8 @@ Partial Class frmEditor
         Dim WholeFile As String
 
         TxtOriginal = txtMain.Text
-        Lines = Split(TxtOriginal, vbNewLine)
+        ' The box's text separates lines with LF (CR+LF where the host gives it).
+        Lines = TxtOriginal.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.None)
 
         ' Reverses the word order within each line while keeping the lines in order; no line break
         ' is added, so each line runs straight on after the previous one's trailing space.

@@ -583,9 +583,11 @@ Partial Friend Class frmMain
             intDestinationChapter = CInt(lviTempItem.Tag)
             clsDestChapter = cProject.ChapterByID(intDestinationChapter)
             'Now, iterate through the rest of the selected chapters
+            ' A copy of the selection, since each chapter removed below leaves SelectedItems too.
+            Dim lviSelected As New ArrayList(ListChapters.SelectedItems)
 
             For intStartIdx = 1 To ListChapters.SelectedItems.Count - 1
-                lviTempItem = ListChapters.SelectedItems(intStartIdx)
+                lviTempItem = lviSelected(intStartIdx)
                 intSourceChapter = CInt(lviTempItem.Tag)
 
                 ' Scene indexes here are 1-based. Each scene is pointed at the destination and

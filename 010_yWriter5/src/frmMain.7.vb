@@ -217,7 +217,10 @@ L0:
 
             If cLang.TransMsgBox("Remove selected scene(s) from your project?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
             sID = New Collection
-            For Each lItem In ListScenes.Items
+            ' The loop walks a copy of the rows: RemoveSceneByID below removes each scene's row from
+            ' ListScenes.Items at once (RemovedScene), and Mono's For Each over the list itself would
+            ' then skip the row after it.
+            For Each lItem In New ArrayList(ListScenes.Items)
                 If lItem.Selected Then
                     iID = CInt(lItem.Tag)
                     ' Scene data is read before RemoveSceneByID, because SceneByID is used
@@ -232,8 +235,6 @@ L0:
                     ' still find it.
                     If Delete Then cProject.SceneByID(iID).EraseScene()
                     cProject.RemoveSceneByID(iID)
-                    ' Rows are collected here and removed after the loop, because removing items
-                    ' from ListScenes.Items inside its own For Each would break the enumeration.
                     sID.Add(iID)
                 End If
             Next lItem
