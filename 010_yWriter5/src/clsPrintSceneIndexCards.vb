@@ -389,8 +389,11 @@ Public Class clsPrintSceneIndexCards
             G.MeasureString(CardText, F, New SizeF(CardW - 3, CardH - 3), SF, _
                  Ch, Cp)
 
-            ' Print the string
-            G.DrawString(CardText, F, Brushes.Black, RectF, SF)
+            ' Print the string, with the card's corner moved to the origin: Mono scales text
+            ' positions on a printed page, but not the page's transform.
+            G.TranslateTransform(RectF.X, RectF.Y)
+            G.DrawString(CardText, F, Brushes.Black, New RectangleF(0, 0, RectF.Width, RectF.Height), SF)
+            G.ResetTransform()
 
             Col += 1
 
