@@ -363,13 +363,14 @@ Public Class AppProjectTests
         For Each f In files
             IO.File.WriteAllText(f, IO.File.ReadAllText(f).Replace("</PROJECT>", $"<Collab>True</Collab><CollabFolder>{collab}</CollabFolder></PROJECT>"))
         Next
-        ' Ann's copy saves scene 1's new text, as the scene editor's Save does.
+        ' Ann's copy saves scene 1's new text, as the scene editor's Save does, then the project, as closing the editor does.
         SJVars.clsShared.cSettings.sSet("CollabUser", "Ann")
         Dim ann As New yW5Lib.clsProject
         ann.Load(files(0), True)
         yW5Lib.modShared.cCollab = New yW5Lib.clsCollab(files(0)) With {.CollabProject = True, .CollabFolder = collab}
         ann.SceneByID(1).TextRTF = "{\rtf1 Ann wrote these five words\par}"
         ann.SceneByID(1).SaveRTF(ann.ProjectPath)
+        ann.QuickSaveYW5()
         Using main = StartMain(files(1), "CollabUser=Bob")
             main.tsbApplyCollabChanges.PerformClick()
             Assert.Equal("Ann wrote these five words", Proj(main).SceneByID(1).ConvertedToPlainText.Trim)

@@ -452,6 +452,9 @@ Public Class clsCollab
             For Each Filename In ContentFiles
                 Filename = Path.Combine(CollabFolder, Filename)
                 If ApplyDiff(Filename, cProject) = True Then clsShared.cFile.EraseFile(Filename)
+                ' Applied scene text is saved at once: a later change that carries no text reads it
+                ' back from this project's files.
+                cProject.Scenes.SaveScenesText(cProject.ProjectPath)
             Next
             UpdateStored(cProject.FileWithPath)
         End If
