@@ -31,19 +31,6 @@ Public Class AppEditTests
             Assert.True(p.ChapterByID(2).Unused)
             Assert.True(p.SceneByID(3).Unused)
             Assert.Equal(yW5Lib.ChapterTypes.ChapterNotes, p.ChapterByID(2).Type)
-            SelectRows(main.ListChapters, 0, 1)
-            Answering(Sub() main.CombineSelectedChaptersToolStripMenuItem.PerformClick())
-            Assert.Equal(1, Saved(main).ChapterCount)
-            Assert.Equal(3, Saved(main).ChapterByID(1).SceneCount)
-            SelectRows(main.ListChapters, 0)
-            Answering(Sub() main.mnuRemoveChapter.PerformClick())
-            Assert.Equal(0, Saved(main).ChapterCount)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub CombineThreeChapters()
-        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
             Answering(Sub() main.mnuChapterNew.PerformClick(), Filling("txtTitle=Return", "cmdOK"))
             SelectRows(main.ListChapters, 2)
             Answering(Sub() main.mnuAddMultiScenes.PerformClick(), "1")
@@ -51,6 +38,9 @@ Public Class AppEditTests
             Answering(Sub() main.CombineSelectedChaptersToolStripMenuItem.PerformClick())
             Assert.Equal(1, Saved(main).ChapterCount)
             Assert.Equal({"The door", "The kettle", "The key", "New Scene 1"}, SceneTitles(Saved(main), 1))
+            SelectRows(main.ListChapters, 0)
+            Answering(Sub() main.mnuRemoveChapter.PerformClick())
+            Assert.Equal(0, Saved(main).ChapterCount)
         End Using
     End Sub
 
@@ -99,21 +89,11 @@ Public Class AppEditTests
             Dim p = Proj(main)
             Assert.Equal(4, p.SceneByID(1).Status)
             Assert.True(p.SceneByID(1).Unused)
-            SelectRows(main.ListScenes, 1)
+            SelectRows(main.ListScenes, 1, 2)
             Answering(Sub() main.mnuRemoveScene.PerformClick())
-            Assert.Equal({"The door", "Scene 3", "New Scene 1", "New Scene 2"}, SceneTitles(Proj(main), 1))
-            Assert.Equal(5, Saved(main).SceneCount)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub RemoveTwoSelectedScenes()
-        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
-            SelectRows(main.ListChapters, 0)
-            SelectRows(main.ListScenes, 0, 1)
-            Answering(Sub() main.mnuRemoveScene.PerformClick())
-            Assert.Empty(Titles(main.ListScenes))
-            Assert.Equal({"The key"}, Saved(main).Scenes.Cast(Of yW5Lib.clsScene).Select(Function(x) x.Title).ToArray)
+            Assert.Equal({"The door", "New Scene 1", "New Scene 2"}, SceneTitles(Proj(main), 1))
+            Assert.Equal({"The door", "New Scene 1", "New Scene 2"}, Titles(main.ListScenes, 2))
+            Assert.Equal(4, Saved(main).SceneCount)
         End Using
     End Sub
 

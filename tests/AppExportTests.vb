@@ -35,8 +35,9 @@ Public Class AppExportTests
         OnSample(Sub(main, dir)
                      Run(main.mnuExportHTML, Path.Combine(dir, "p.html"))
                      Run(main.mnuCombineFiles, Path.Combine(dir, "p.txt"))
+                     ' What the chapters export opens is what it wrote (before the whole-book export writes Sample.html).
+                     Assert.All(Opened(Sub() Run(main.ToEbooktoChaptersToolStripMenuItem), 2), Sub(l) Assert.True(Directory.Exists(l) OrElse File.Exists(l), l))
                      Run(main.ToEbookToolStripMenuItem)
-                     Run(main.ToEbooktoChaptersToolStripMenuItem)
                      Dim html = File.ReadAllText(Path.Combine(dir, "p.html"))
                      Assert.Contains("<center><b>Departure</b></center>", html)
                      Assert.Contains("<p>Ann opened the door.</p>", html)
@@ -134,14 +135,6 @@ Public Class AppExportTests
                      Assert.Contains("<Title><![CDATA[Kitchen]]></Title>", File.ReadAllText(Path.Combine(ex, "ExportedLocations.xml")))
                      Assert.Contains("<Title><![CDATA[Key]]></Title>", File.ReadAllText(Path.Combine(ex, "ExportedItems.xml")))
                      Assert.True(File.Exists(Path.Combine(ex, "auto_project_notes.txt")))
-                 End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub EbookChaptersExportOpensWhatItWrote()
-        OnSample(Sub(main, dir)
-                     Dim lines = Opened(Sub() Run(main.ToEbooktoChaptersToolStripMenuItem), 2)
-                     Assert.All(lines, Sub(l) Assert.True(Directory.Exists(l) OrElse File.Exists(l), l))
                  End Sub)
     End Sub
 

@@ -101,7 +101,9 @@ Public Class AppProjectTests
             Assert.False(IO.File.Exists(wipProject))
             Answering(Sub() main.mnuImportProject.PerformClick(), Filling("txtWipFile=" & wip, "cmdOK"), wipProject)
             Assert.Equal({"Prologue", "Chapter 1", "Chapter 2"}, Titles(main.ListChapters))
-            Assert.Equal(4, Proj(main).Scenes.Count)
+            ' Each chapter's scenes, in order, without their heading line.
+            Dim p = Proj(main)
+            Assert.Equal({"", "Tom ran.|Tom sat.", "The end."}, p.Chapters.Cast(Of yW5Lib.clsChapter).Select(Function(c) String.Join("|", Enumerable.Range(1, c.SceneCount).Select(Function(i) p.SceneByID(c.SceneIDByIndex(i)).ConvertedToPlainText.Trim))).ToArray)
             Assert.True(IO.File.Exists(wipProject))
             ' A heading at the very start, and a last chapter that ends without a line break.
             IO.File.WriteAllText(wip, "Chapter 1" & vbCrLf & "Tom ran." & vbCrLf & "Chapter 2" & vbCrLf & "The end.")
@@ -118,20 +120,6 @@ Public Class AppProjectTests
             Answering(Sub() main.mnuImportSceneFile.PerformClick(), outline, outlineProject)
             Assert.Equal({"Chapter 1", "Chapter 2"}, Titles(main.ListChapters))
             Assert.Contains("<![CDATA[Ann wakes.]]>", IO.File.ReadAllText(outlineProject))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ImportWorkInProgressKeepsEachChaptersText()
-        Dim dir = CopySample()
-        Using main = StartMain(Path.Combine(dir, "Sample.yw5"))
-            Dim wip = Path.Combine(dir, "wip.txt")
-            IO.File.WriteAllText(wip, String.Join(vbCrLf, "My Novel by Me", "Chapter 1", "Morning came early.", "* * *", "The cows were waiting.", "Chapter 2", "Night fell on the hills."))
-            Directory.CreateDirectory(Path.Combine(dir, "Wip"))
-            Answering(Sub() main.mnuImportProject.PerformClick(), Filling("txtWipFile=" & wip, "cmdOK"), Path.Combine(dir, "Wip", "Wip.yw5"))
-            Dim p = Proj(main)
-            Dim texts = Enumerable.Range(2, 2).Select(Function(c) String.Join("|", Enumerable.Range(1, p.ChapterByID(c).SceneCount).Select(Function(i) p.SceneByID(p.ChapterByID(c).SceneIDByIndex(i)).ConvertedToPlainText.Trim))).ToArray
-            Assert.Equal({"Morning came early.|The cows were waiting.", "Night fell on the hills."}, texts)
         End Using
     End Sub
 
@@ -212,24 +200,17 @@ Public Class AppProjectTests
     End Sub
 
     <Fact>
-    Public Sub ImportProofedChapterReplacesSceneText()
-        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
-            Answering(Sub() main.ImportChapterToolStripMenuItem.PerformClick(), Path.Combine(CopySample("appproject"), "Proofed.rtf"))
-            Dim text As New RichTextBox With {.Rtf = Proj(main).SceneByID(1).TextRTF}
-            Assert.Equal("Ann opened the red door.", text.Text.Trim)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ProofedChapterExportedAndImportedKeepsSceneText()
+    Public Sub ProofedChapterExportedEditedAndImportedReplacesSceneText()
         Dim dir = CopySample()
         Using main = StartMain(Path.Combine(dir, "Sample.yw5"))
             Dim text = Function() New RichTextBox With {.Rtf = Proj(main).SceneByID(1).TextRTF}.Text
             Dim before = text()
+            Dim proof = Path.Combine(dir, "proof.rtf")
             SelectRows(main.ListChapters, 0)
-            Answering(Sub() main.ExportChapterToolStripMenuItem.PerformClick(), Path.Combine(dir, "proof.rtf"))
-            Answering(Sub() main.ImportChapterToolStripMenuItem.PerformClick(), Path.Combine(dir, "proof.rtf"))
-            Assert.Equal(before, text())
+            Answering(Sub() main.ExportChapterToolStripMenuItem.PerformClick(), proof)
+            File.WriteAllText(proof, File.ReadAllText(proof).Replace("opened the door", "opened the red door"))
+            Answering(Sub() main.ImportChapterToolStripMenuItem.PerformClick(), proof)
+            Assert.Equal(before.Replace("opened the door", "opened the red door"), text())
         End Using
     End Sub
 
