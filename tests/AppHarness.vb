@@ -176,6 +176,11 @@ Friend Module AppHarness
                           End Function)
     End Sub
 
+    ''' <summary>The text a message box shows (Mono's MessageBoxForm keeps it in a private field).</summary>
+    Function MessageText(f As Form) As String
+        Return CStr(f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
+    End Function
+
     Function AllControls(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
     End Function

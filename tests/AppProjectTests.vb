@@ -299,7 +299,7 @@ Public Class AppProjectTests
             Answering(Sub() main.BackupToEmailToolStripMenuItem.PerformClick(),
                       Function(f)
                           If f.GetType.Name <> "MessageBoxForm" Then Return False
-                          told = CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))
+                          told = MessageText(f)
                           Return Press(f, "OK")
                       End Function)
             Assert.Equal("Unable to connect to mail server", told)
@@ -364,7 +364,7 @@ Public Class AppProjectTests
     Public Sub ConnectToServerJoinsTheHostOrSaysItCannot()
         Dim said As New List(Of String)
         Dim note = Function(f As Form)
-                       said.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)))
+                       said.Add(MessageText(f))
                        Return False
                    End Function
         Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"), "ServerIP=127.0.0.1", "ServerPort=" & FreePort())

@@ -31,7 +31,7 @@ Public Class clsChapters
 
     Public Function AddChapter(ByRef Chapter As clsChapter) As Boolean
         ' A chapter without a place goes last.
-        If Chapter.SortOrder = 0 Then Chapter.SortOrder = Me.Cast(Of clsChapter).Select(Function(c) c.SortOrder).DefaultIfEmpty().Max() + 1
+        If Chapter.SortOrder = 0 Then Chapter.SortOrder = NextSortOrder()
         If Added(Chapter) Then
             Chapter.AddedToProject = True
             AddHandler Chapter.Saved, AddressOf Chapter_Saved

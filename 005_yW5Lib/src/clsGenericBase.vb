@@ -210,6 +210,11 @@ Public Class clsGenericBase(Of t As {New, clsBaseIface})
         Return intMaxID + 1
     End Function
 
+    ''' <summary>The sort order that places a new object after every one held.</summary>
+    Protected Function NextSortOrder() As Integer
+        Return colData.Cast(Of t).Select(Function(o) o.SortOrder).DefaultIfEmpty().Max() + 1
+    End Function
+
 #End Region
 
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator

@@ -77,7 +77,7 @@ Public Class clsNotes
 
         ' The handler is attached only when the add succeeds, so a rejected note never forwards
         ' Saved. A note without a place goes last.
-        If Note.SortOrder = 0 Then Note.SortOrder = Me.Cast(Of clsNote).Select(Function(n) n.SortOrder).DefaultIfEmpty().Max() + 1
+        If Note.SortOrder = 0 Then Note.SortOrder = NextSortOrder()
         If Added(Note) = True Then
             Note.AddedToProject = True
             Retval = True

@@ -548,8 +548,9 @@ RawMessage_Error:
         sbRawMessage.Append("--" & Boundary & vbCrLf & "Content-Type: text/plain" & vbCrLf & vbCrLf & MessageBody & vbCrLf)
         If mvarAttachmentNames IsNot Nothing Then
             For Each sFilename As String In mvarAttachmentNames
-                sbRawMessage.Append("--" & Boundary & vbCrLf & "Content-Type: application/octet-stream; name=""" & cFile.FileOnly(sFilename) & """" & vbCrLf)
-                sbRawMessage.Append("Content-Transfer-Encoding: base64" & vbCrLf & "Content-Disposition: attachment; filename=""" & cFile.FileOnly(sFilename) & """" & vbCrLf & vbCrLf)
+                Dim sName As String = cFile.FileOnly(sFilename)
+                sbRawMessage.Append("--" & Boundary & vbCrLf & "Content-Type: application/octet-stream; name=""" & sName & """" & vbCrLf)
+                sbRawMessage.Append("Content-Transfer-Encoding: base64" & vbCrLf & "Content-Disposition: attachment; filename=""" & sName & """" & vbCrLf & vbCrLf)
                 sbRawMessage.Append(Convert.ToBase64String(IO.File.ReadAllBytes(sFilename), Base64FormattingOptions.InsertLineBreaks) & vbCrLf)
             Next
         End If
