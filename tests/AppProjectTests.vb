@@ -341,23 +341,35 @@ Public Class AppProjectTests
     Public Sub SceneTextSavedByOneWriterIsAppliedByTheOther()
         Dim collab = NewTempDir()
         Dim files = {CopySample(), CopySample()}.Select(Function(d) Path.Combine(d, "Sample.yw5")).ToArray
-        For Each f In files
-            IO.File.WriteAllText(f, IO.File.ReadAllText(f).Replace("</PROJECT>", $"<Collab>True</Collab><CollabFolder>{collab}</CollabFolder></PROJECT>"))
-        Next
+        IO.File.WriteAllText(files(0), IO.File.ReadAllText(files(0)).Replace("</PROJECT>", $"<Collab>True</Collab><CollabFolder>{collab}</CollabFolder></PROJECT>"))
         ' Ann's copy saves scene 1's new text, as the scene editor's Save does, then the project, as closing the editor does.
         SJVars.clsShared.cSettings.sSet("CollabUser", "Ann")
         Dim ann As New yW5Lib.clsProject
         ann.Load(files(0), True)
         yW5Lib.modShared.cCollab = New yW5Lib.clsCollab(files(0)) With {.CollabProject = True, .CollabFolder = collab}
+        ' Bob's copy is the project as the program wrote it.
+        ann.QuickSaveYW5()
+        IO.File.Copy(files(0), files(1), True)
         ann.SceneByID(1).TextRTF = "{\rtf1 Ann wrote these five words\par}"
         ann.SceneByID(1).SaveRTF(ann.ProjectPath)
+        ann.QuickSaveYW5()
+        ' Then she retitles the scene and moves its status on, and saves again.
+        ann.SceneByID(1).Title = "The brass key"
+        ann.SceneByID(1).Status = 3
         ann.QuickSaveYW5()
         Using main = StartMain(files(1), "CollabUser=Bob")
             main.tsbApplyCollabChanges.PerformClick()
             Assert.Equal("Ann wrote these five words", Proj(main).SceneByID(1).ConvertedToPlainText.Trim)
             Assert.Equal(5, Proj(main).SceneByID(1).Wordcount)
             Assert.Empty(Directory.GetFiles(collab, "*Ann*.xml"))
+            ' Bob's Apply, and his save after it, send none of the scene changes he applied back to Ann.
+            Proj(main).QuickSaveYW5()
+            Assert.DoesNotContain(Directory.GetFiles(collab, "*Bob*.xml"), Function(f) IO.File.ReadAllText(f).Contains("<SCENES>"))
+            Assert.Contains("Ann wrote these five words", SceneRtf(main, 1))
         End Using
+        Dim bob As New yW5Lib.clsProject
+        bob.Load(files(1), True)
+        Assert.Equal(("The brass key", 3), (bob.SceneByID(1).Title, bob.SceneByID(1).Status))
     End Sub
 
     <Fact>
@@ -371,6 +383,8 @@ Public Class AppProjectTests
             Answering(Sub() main.ConnectToServerToolStripMenuItem.PerformClick(), note)
             main.StartServerToolStripMenuItem.PerformClick()
             Answering(Sub() main.ConnectToServerToolStripMenuItem.PerformClick(), note)
+            ' Once joined, Connect is not offered again: the host takes one client, and a second join would wait on it forever.
+            Assert.False(main.ConnectToServerToolStripMenuItem.Enabled)
             main.StopServerToolStripMenuItem.PerformClick()
         End Using
         Assert.StartsWith("Unable to connect", said(0))

@@ -453,9 +453,14 @@ Public Class clsCollab
                 Filename = Path.Combine(CollabFolder, Filename)
                 If ApplyDiff(Filename, cProject) = True Then clsShared.cFile.EraseFile(Filename)
                 ' Applied scene text is saved at once: a later change that carries no text reads it
-                ' back from this project's files.
+                ' back from this project's files. It is not written out as this writer's change.
+                CollabProject = False
                 cProject.Scenes.SaveScenesText(cProject.ProjectPath)
+                CollabProject = True
             Next
+            ' The applied project is saved and made the baseline, so CreateDiff does not send the
+            ' applied changes back out as this writer's own edits.
+            cProject.QuickSaveYW5(True)
             UpdateStored(cProject.FileWithPath)
         End If
     End Function
