@@ -215,6 +215,18 @@ Public Class AppEditorTests
             Next
             Assert.Equal("Ann opened the door.", New RichTextBox With {.Rtf = SceneRtf(main, 1)}.Text)
             Assert.Equal(4, Saved(main).SceneByID(1).Wordcount)
+            ' The editor's own copy gains no empty paragraph at its open, its saves or a toggle of the name marks.
+            Dim ed = OpenScene(main)
+            Assert.Equal("Ann opened the door.", ed.txtMain.Text)
+            For i = 1 To 3
+                ed.mnuSave.PerformClick()
+            Next
+            ed.mnuMarkKnownChar.PerformClick()
+            Assert.Equal("Ann opened the door.", ed.txtMain.Text)
+            ed.txtMain.Select(ed.txtMain.TextLength, 0)
+            ed.txtMain.SelectedText = vbLf & "Typed at the end."
+            ed.mnuSaveAndExit.PerformClick()
+            Assert.Equal("Ann opened the door." & vbLf & "Typed at the end.", New RichTextBox With {.Rtf = SceneRtf(main, 1)}.Text)
         End Using
     End Sub
 

@@ -444,6 +444,9 @@ Partial Class frmEditor
             txtMain.SuspendLayout()
             StorePos()
 
+            ' Empty paragraphs at the end are dropped: Mono's box adds one at each RTF round trip.
+            RTF.Select(RTF.Text.TrimEnd(CChar(vbLf)).Length, RTF.TextLength)
+            RTF.SelectedText = ""
             txtMain.Rtf = RTF.Rtf
             ' Clearing the undo history stops Undo from bringing back the text that was just
             ' replaced.
