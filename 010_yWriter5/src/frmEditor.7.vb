@@ -252,9 +252,7 @@ Partial Class frmEditor
             End If
 
             TBHidden.Rtf = strRTF
-            ' Empty paragraphs at the end are dropped: Mono's box adds one at each RTF round trip.
-            TBHidden.Select(TBHidden.Text.TrimEnd(CChar(vbLf)).Length, TBHidden.TextLength)
-            TBHidden.SelectedText = ""
+            DropTrailingEmptyParagraphs(TBHidden)
             ResetFontColour(TBHidden)
             SetIndent(TBHidden)
             strRTF = TBHidden.Rtf
@@ -265,6 +263,14 @@ Partial Class frmEditor
 
         Return strRTF
     End Function
+
+    ''' <summary>
+    ''' Empty paragraphs at the end are dropped: Mono's box adds one at each RTF round trip.
+    ''' </summary>
+    Private Sub DropTrailingEmptyParagraphs(RTFBox As RichTextBox)
+        RTFBox.Select(RTFBox.Text.TrimEnd(CChar(vbLf)).Length, RTFBox.TextLength)
+        RTFBox.SelectedText = ""
+    End Sub
 
     Private Sub SetFont(ByRef RTFBox As RichTextBox, Fontname As String, FontSize As Single)
         Dim intSelStart As Integer
@@ -444,9 +450,7 @@ Partial Class frmEditor
             txtMain.SuspendLayout()
             StorePos()
 
-            ' Empty paragraphs at the end are dropped: Mono's box adds one at each RTF round trip.
-            RTF.Select(RTF.Text.TrimEnd(CChar(vbLf)).Length, RTF.TextLength)
-            RTF.SelectedText = ""
+            DropTrailingEmptyParagraphs(RTF)
             txtMain.Rtf = RTF.Rtf
             ' Clearing the undo history stops Undo from bringing back the text that was just
             ' replaced.
