@@ -383,12 +383,12 @@ Public Class AppProjectTests
             Answering(Sub() main.ConnectToServerToolStripMenuItem.PerformClick(), note)
             main.StartServerToolStripMenuItem.PerformClick()
             Answering(Sub() main.ConnectToServerToolStripMenuItem.PerformClick(), note)
-            ' Once joined, Connect is not offered again: the host takes one client, and a second join would wait on it forever.
-            Assert.False(main.ConnectToServerToolStripMenuItem.Enabled)
+            ' A second join, as after a restart of the joining program, is taken by the same running host.
+            Answering(Sub() main.ConnectToServerToolStripMenuItem.PerformClick(), note)
             main.StopServerToolStripMenuItem.PerformClick()
         End Using
         Assert.StartsWith("Unable to connect", said(0))
-        Assert.Equal("Connected to the server", said(1))
+        Assert.Equal({"Connected to the server", "Connected to the server"}, said.Skip(1))
     End Sub
 
 End Class

@@ -19,6 +19,11 @@ Public Class NetTests
             Assert.Equal("PING", host.GetString())
             host.SendString("PONG")
             Assert.Equal("PONG", client.GetString())
+
+            ' A second client, as after the first one's program restarts, is taken by the same running host.
+            Dim again = Task.Run(Function() New clsNetClient("127.0.0.1", port).JoinServer())
+            Assert.True(again.Wait(5000))
+            Assert.True(again.Result)
         Finally
             host.StopServer()
         End Try

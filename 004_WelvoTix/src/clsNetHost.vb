@@ -66,7 +66,7 @@ Public Class clsNetHost
 
             ' Accept an incoming connection asynchronously
             TCP1.BeginAcceptTcpClient(AddressOf DoAcceptClientCallback, TCP1)
-            ' Only one accept is posted, so each StartServer call accepts at most one client.
+            ' Each accepted client posts the next accept, so every client that comes is taken.
             Return True
         Catch ex As Exception
             Throw New Exception("Unable to start server")
@@ -81,6 +81,7 @@ Public Class clsNetHost
         Try
             ' Save the connection
             RC = listen.EndAcceptTcpClient(ar)
+            listen.BeginAcceptTcpClient(AddressOf DoAcceptClientCallback, listen)
             ' Get the client stream
             m_socket = RC.GetStream()
             Reader = New StreamReader(m_socket, Encoding.ASCII)

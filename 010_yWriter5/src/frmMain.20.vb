@@ -170,8 +170,7 @@ Partial Friend Class frmMain
         ' The address and port come from the ServerIP and ServerPort settings.
         Try
             Client = New clsNetClient
-            ' Connect is disabled once joined, as Start is while a host runs: the host takes one client.
-            If Client.JoinServer() Then ConnectToServerToolStripMenuItem.Enabled = False : MsgBox("Connected to the server")
+            If Client.JoinServer() Then MsgBox("Connected to the server")
         Catch ex As Exception
             MsgBox("Unable to connect to the server: " & ex.Message)
         End Try
