@@ -124,6 +124,14 @@ Friend Class frmUpload
                     Else
                         MsgBox("Could not change directory to " & DestFolder & " (" & FTPErrorMessage & ")")
                     End If
+                    Try
+                        cFTP.CloseConnection()
+                    Catch ex2 As Exception
+                    End Try
+                    Try
+                        RemoveHandler cFTP.TransferProgress, AddressOf cFTP_TransferProgress
+                    Catch ex2 As Exception
+                    End Try
                     Me.Hide()
                     Exit Function
                 End Try
@@ -145,6 +153,10 @@ Friend Class frmUpload
                 Else
                     MsgBox("Could not set FTP mode")
                 End If
+                Try
+                    cFTP.CloseConnection()
+                Catch ex2 As Exception
+                End Try
                 Me.Hide()
                 Exit Function
             End Try
