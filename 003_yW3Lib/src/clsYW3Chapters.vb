@@ -182,7 +182,8 @@ Public Class clsYW3Chapters
         Try
             RemoveByIndex(Index)
         Catch E As Exception
-
+            clsShared.cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod)
+            Throw
         End Try
 
     End Sub
