@@ -331,6 +331,7 @@ Public Class clsYW3Project
     Public Function ImportYW3(ByVal ProjectFilename As String, Optional ByVal WithSplash As Boolean = False) As Boolean
         On Error GoTo errout
 
+        ImportYW3 = True
         Call Me.Clear()
         cSubs.BusyMouse()
 
@@ -366,7 +367,7 @@ Public Class clsYW3Project
 
         cSubs.NormalMouse()
 
-        ImportYW3 = bResults
+        ImportYW3 = ImportYW3 And bResults
 
         Exit Function
 errout:
