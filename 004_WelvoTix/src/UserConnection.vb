@@ -64,6 +64,7 @@ Public Class UserConnection
         f2 = New FileInfo(sFilename)
         fs = New FileStream(sFilename, FileMode.Open, FileAccess.Read)
         bw = New BinaryReader(fs)
+        Try
 
         'Changed to Count < f2.Length as some data are not sent especially with large data. 
         While Count < (f2.Length)
@@ -79,8 +80,10 @@ Public Class UserConnection
             mstream.Flush()
         End While
         mstream.Flush()
+        Finally
         fs.Close()
         bw.Close()
+        End Try
     End Sub
 
     Private Sub StreamReceiver(ByVal ar As IAsyncResult)
@@ -109,6 +112,7 @@ Public Class UserConnection
             End SyncLock
 
         Catch ex As Exception
+            RaiseEvent ClientClose(Me)
         End Try
 
     End Sub
