@@ -104,6 +104,7 @@ Public Class clsSocket
             End If
         End While
         mSocket.Flush()
+        Return True
     End Function
 
     Public Function ReadLine() As String
