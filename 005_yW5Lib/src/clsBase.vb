@@ -290,6 +290,7 @@ Public MustInherit Class clsBase
             End Try
             mvarImageFile = cFile.FileOnly(cHtml.ExtractCData(XMLData, "<ImageFile>", "</ImageFile>"))
             mvarNotes = cHtml.ExtractCData(XMLData, "<Notes>", "</Notes>")
+            mvarSortOrder = cHtml.ExtractInt(XMLData, "<SortOrder>", "</SortOrder>")
 
             BaseCreateFromXML = True
 
