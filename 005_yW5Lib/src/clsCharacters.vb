@@ -134,7 +134,10 @@ ErrHandler:
             ' Load in the values
             If InStr(1, sXML(I), "<Character>", CompareMethod.Text) > 0 Then
                 oChar = New clsCharacter
-                oChar.CreateFromXML(sXML(I))
+                If oChar.CreateFromXML(sXML(I)) = False Then
+                    clsShared.cLog.AddAction("Unable to load character from XML.", "", "")
+                    Return False
+                End If
                 ' A missing saved order falls back to the fragment's position, e.g. the third
                 ' fragment gets 3.
                 If oChar.SortOrder = 0 Then oChar.SortOrder = I + 1
@@ -187,7 +190,7 @@ ErrHandler:
                         bResorted = False
                         RemoveByID(oCU2.ID)
                         If Inserted(oCU2, I) = False Then
-                            AddChar(oCU2)
+                            MyBase.Added(oCU2)
                             clsShared.cLog.AddAction("Error while sorting characters - could not put " & oCU2.Title & " back.", "", "")
                             Exit Function
                         End If
@@ -261,7 +264,7 @@ ErrHandler:
                         bResorted = False
                         RemoveByID(oCU2.ID)
                         If Inserted(oCU2, I) = False Then
-                            AddChar(oCU2)
+                            MyBase.Added(oCU2)
                             clsShared.cLog.AddAction("Error while sorting characters - could not put " & oCU2.Title & " back.", "", "")
                             Exit Function
                         End If
