@@ -114,10 +114,11 @@ Public Class clsCollab
         OldXML = clsShared.cHtml.ExtractBetweenTags(OldXML, OpenTag, CloseTag)
 
         Dim AnyThere As Boolean
-        ' The PROJECT section has no child records, so it is sent whole whenever any part of it
-        ' differs.
+        ' The PROJECT section has no child records, so it is sent as one block, with the private
+        ' elements stripped, whenever any part of it differs.
         If Tag = "PROJECT" Then
             If NewXML <> OldXML Then
+                FilterUnwanted(NewXML)
                 SB.AppendLine(OpenTag)
                 SB.Append(NewXML)
                 SB.AppendLine(CloseTag)
@@ -207,9 +208,9 @@ Public Class clsCollab
             Dim Filename$
             For Each Filename In ContentFiles
                 Filename = Path.Combine(CollabFolder, Filename)
-                ' A file is erased only when its handler returns True. ApplyResponse always
-                ' returns True, so every response file is erased once handled, including names
-                ' without "Full Backup of".
+                ' A file is erased only when its handler returns True. ApplyResponse returns True
+                ' unless a full backup fails to unpack, so other response files are erased once
+                ' handled, including names without "Full Backup of".
                 If ApplyResponse(Filename, cProject) = True Then clsShared.cFile.EraseFile(Filename)
             Next
             ' The baseline is reread after applying other writers' changes, so CreateDiff does not
@@ -231,8 +232,8 @@ Public Class clsCollab
             clsShared.cFile.MkMissingDir(TempWorkFolder)
             clsShared.cSubs.BusyMouse()
             cUnz = New clsUnZip(Filename)
-            ' If unpacking fails nothing is replaced, but True is still returned and the caller
-            ' erases the response file.
+            ' If unpacking fails nothing is replaced and False is returned, so the caller keeps
+            ' the response file.
             If cUnz.UnPackAll(TempWorkFolder) Then
                 cUnz = Nothing
 
@@ -259,6 +260,9 @@ Public Class clsCollab
                 clsShared.cSubs.NormalMouse()
                 clsShared.cFile.EraseFolder(TempWorkFolder, False)
                 clsShared.cFile.EraseFile(Filename)
+            Else
+                clsShared.cSubs.NormalMouse()
+                Return False
             End If
         End If
         Return True
@@ -342,7 +346,7 @@ Public Class clsCollab
         For i% = 0 To RecordLines.Length - 1
             ' Each line has the form "Command:What[:ID[:Title]]". Lines with fewer than two fields
             ' are skipped.
-            Dim Part() As String = Split(RecordLines(i), ":")
+            Dim Part() As String = Split(RecordLines(i), ":", 4)
             If Part.Length < 2 Then Continue For
             Dim Command$ = Part(0).Trim
             Dim What$ = Part(1).Trim
@@ -638,7 +642,7 @@ Public Class clsCollab
     Private Sub DeleteSomething(What$, ID As Integer, Title$)
         If CollabProject = True Then
             ' The line is written as "Delete:What:ID:Title", the form ApplyReq parses. The title
-            ' is not escaped, so a ":" inside it shifts the fields when read back.
+            ' is not escaped; ApplyReq keeps any ":" inside it as part of the title.
             If CollabFolder <> "" Then clsShared.cFile.WriteTextFile(GenCollabDelFile(), "Delete:" & What & ":" & ID & ":" & Title, False)
         End If
     End Sub
