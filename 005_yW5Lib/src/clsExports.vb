@@ -70,10 +70,12 @@ ErrHandler:
 		For lLoop = 0 To sData.Length - 1
 			If InStr(1, sData(lLoop), "<PROJECTEXP>", CompareMethod.Text) > 0 Then
 				oCE = New clsExport
-				oCE.CreateFromXML(sData(lLoop))
-				' An export that cannot be added is logged and the result becomes False, but the
+				' An export that cannot be read or added is logged and the result becomes False, but the
 				' remaining fragments are still loaded.
-				If Not Me.Added(oCE) Then
+				If Not oCE.CreateFromXML(sData(lLoop)) Then
+					cLog.AddAction("Unable to read Export data for project.")
+					CreateFromXML = False
+				ElseIf Not Me.Added(oCE) Then
 
 					cLog.AddAction("Unable to add Export " & oCE.Title & " to project.")
 					CreateFromXML = False
