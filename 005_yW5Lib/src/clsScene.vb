@@ -435,7 +435,7 @@ Public Class clsScene
                 UpdateCount = True
                 ' ConvertToPlainIfNec and ConvertToMarkupIfNec compare this stamp to decide
                 ' whether to reconvert.
-                LastChangedRTF = Now
+                LastChangedRTF = If(Now > LastChangedRTF, Now, LastChangedRTF.AddTicks(1))
                 RTFNeedsSaving = True
             End If
         End Set
@@ -620,6 +620,7 @@ ErrHand:
                 tmpRTB.Text = mvarTextRTF
             End Try
             mvarPlainText = tmpRTB.Text
+            tmpRTB.Dispose()
             ContainsYW2Code = mvarPlainText.Contains("<@@@>")
             LastConvertedToPlain = LastChangedRTF
         End If
@@ -634,6 +635,7 @@ ErrHand:
                 tmpRTB.Text = mvarTextRTF
             End Try
             mvarMarkupText = tmpRTB.Text
+            tmpRTB.Dispose()
             LastConvertedToMarkup = LastChangedRTF
         End If
     End Sub
@@ -757,12 +759,12 @@ ErrHand:
         OneTag = vbTab & vbTab & clsShared.cHtml.EncloseInt(mvarStatus, "<Status>", "</Status>")
         tmpStr.AppendLine(OneTag)
 
-        ' The cached counts are written as they stand; a recount pending after a text change is
-        ' not run here.
-        OneTag = vbTab & vbTab & clsShared.cHtml.EncloseInt(mvarWordCount, "<WordCount>", "</WordCount>")
+        ' The counts are read through their properties, so a recount pending after a text change
+        ' runs first.
+        OneTag = vbTab & vbTab & clsShared.cHtml.EncloseInt(Wordcount, "<WordCount>", "</WordCount>")
         tmpStr.AppendLine(OneTag)
 
-        OneTag = vbTab & vbTab & clsShared.cHtml.EncloseInt(mvarLetterCount, "<LetterCount>", "</LetterCount>")
+        OneTag = vbTab & vbTab & clsShared.cHtml.EncloseInt(Lettercount, "<LetterCount>", "</LetterCount>")
         tmpStr.AppendLine(OneTag)
 
         ' Characters, locations & items
@@ -861,6 +863,7 @@ ErrHand:
             End If
         Catch ex As Exception
             clsShared.cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+            Success = False
         End Try
         ' The guard is released before the plain and markup copies, so failures there never block
         ' the next RTF save.
@@ -980,10 +983,9 @@ ErrHand:
                 For Cnt = 0 To UBound(XMLArray)
                     If InStr(1, XMLArray(Cnt), "<CharID>", vbTextCompare) > 0 Then
                         CharID = clsShared.cHtml.ExtractInt(XMLArray(Cnt), "<CharID>", "</CharID>")
-                        ' Add has no Contains check. An ID already in the list, from a repeated
-                        ' tag or from before this call, raises; the Catch logs it and the method
-                        ' returns False with the scene only partly updated.
-                        CharIDs.Add(CharID, CharID)
+                        ' AddCharByID skips an ID already in the list, from a repeated tag or
+                        ' from before this call.
+                        AddCharByID(CharID)
                     End If
                 Next Cnt
 
@@ -992,7 +994,7 @@ ErrHand:
                 For Cnt = 0 To UBound(XMLArray)
                     If InStr(1, XMLArray(Cnt), "<LocID>", vbTextCompare) > 0 Then
                         LocID = clsShared.cHtml.ExtractInt(XMLArray(Cnt), "<LocID>", "</LocID>")
-                        LocIDs.Add(LocID, LocID)
+                        AddLocationByID(LocID)
                     End If
                 Next Cnt
 
@@ -1001,7 +1003,7 @@ ErrHand:
                 For Cnt = 0 To UBound(XMLArray)
                     If InStr(1, XMLArray(Cnt), "<ItemID>", vbTextCompare) > 0 Then
                         ItemID = clsShared.cHtml.ExtractInt(XMLArray(Cnt), "<ItemID>", "</ItemID>")
-                        ItemIDs.Add(ItemID, ItemID)
+                        AddItemByID(ItemID)
                     End If
                 Next Cnt
 
@@ -1057,7 +1059,7 @@ ErrHand:
                 Success = True
                 ' The text goes straight into the field, bypassing TextRTF, so it is not marked as
                 ' needing saving. The new stamp still forces a fresh plain-text conversion.
-                LastChangedRTF = Now
+                LastChangedRTF = If(Now > LastChangedRTF, Now, LastChangedRTF.AddTicks(1))
                 MarkUpdated(clsShared.cFile.FileDate(Filename))
                 ContainsYW2Code = mvarTextRTF.Contains("<@@@>")
                 ' The count stored in the project XML is kept unless it is 0. A missing file sets
@@ -1205,10 +1207,14 @@ ErrHand:
     ''' </summary>
     Public Function CloneTo(ByRef NewScene As clsScene) As Boolean
         Try
-            ' MemberwiseClone copies field references, so the clone shares the CharIDs, LocIDs and
-            ' ItemIDs collections and the mvarField array with this scene. Adding or removing a
-            ' character on one scene changes both.
+            ' MemberwiseClone copies field references, so the CharIDs, LocIDs and ItemIDs
+            ' collections and the mvarField array are copied again below to keep the two scenes
+            ' apart.
             NewScene = Me.MemberwiseClone
+            NewScene.CharIDs = CopyIDs(CharIDs)
+            NewScene.LocIDs = CopyIDs(LocIDs)
+            NewScene.ItemIDs = CopyIDs(ItemIDs)
+            NewScene.mvarField = CType(mvarField.Clone(), Integer())
             ' Without this the clone keeps the same RTF file name, and both scenes would save over
             ' one file.
             NewScene.ForceNewRTFFile()
@@ -1218,6 +1224,15 @@ ErrHand:
             NewScene = Nothing
             clsShared.cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
         End Try
+    End Function
+
+    ' Copy an ID collection, keeping order and string keys
+    Private Shared Function CopyIDs(ByVal Source As Collection) As Collection
+        Dim Result As New Collection
+        For Each OneID As Object In Source
+            Result.Add(OneID, CStr(OneID))
+        Next
+        Return Result
     End Function
 #End Region
 
