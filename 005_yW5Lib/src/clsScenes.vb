@@ -97,6 +97,16 @@ Handler:
         End If
     End Sub
 
+    ''' <summary>
+    ''' The scenes' Saved handlers are detached before they are dropped.
+    ''' </summary>
+    Public Shadows Sub Clear()
+        For Each OldScene As clsScene In Me
+            RemoveHandlers(OldScene)
+        Next
+        MyBase.Clear()
+    End Sub
+
     Public Function CreateFromXML(ByVal Projectpath As String, ByVal XMLData As String, ByVal RTFIncluded As Boolean) As Boolean
         ' Clearing first makes this a full replace. A load never raises save events.
         Clear()
