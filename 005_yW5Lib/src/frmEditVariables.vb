@@ -133,6 +133,8 @@ Public Class frmEditVariables
             ' Items are removed from cVars by ID rather than from the list while looping over
             ' SelectedItems, then the list is rebuilt from cVars.
             cVars.RemoveByID(cActualVar.ID)
+            txtVariable.Text = ""
+            txtValue.Clear()
         Next
         FillList()
 
