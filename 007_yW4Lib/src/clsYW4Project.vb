@@ -512,6 +512,7 @@ ERROR_HANDLER:
         cLocations.Clear()
         cScenes.Clear()
         cItems.Clear()
+        cNotes = New clsYW4Notes
 
         Exit Sub
 ERROR_HANDLER:
