@@ -459,7 +459,7 @@ Public Class clsYW4Scene
         ' A SCENERTF section means the text is embedded, and the CDATA payload is decoded. Without
         ' that section TextRTF stays empty and must be loaded from the scene's RTF file.
         If SceneRTF <> "" Then
-            SceneRTF = SJVars.clsShared.cHtml.ExtractBetweenTags(XMLData, "<![CDATA[", "]]>")
+            SceneRTF = SJVars.clsShared.cHtml.ExtractBetweenTags(SceneRTF, "<![CDATA[", "]]>")
             ' Assigning through the property rather than the field sets the recount and
             ' needs-saving flags.
             TextRTF = SJVars.clsShared.cHtml.DecodeMime64String(SceneRTF)
