@@ -7,7 +7,7 @@ Friend Module modConstXML
     Public Const XMLCloseNoteTag As String = "</PROJECTNOTE>"
     Public Const XMLOpenNoteSetTag As String = "<PROJECTNOTES>"
     Public Const XMLCloseNoteSetTag As String = "</PROJECTNOTES>"
-    Public Const XMLOpenWCTag As String = ">:>"
+    Public Const XMLOpenWCTag As String = "<WC>"
     Public Const XMLCloseWCTag As String = "</WC>"
     Public Const XMLOpenWCSetTag As String = "<WCLog>"
     Public Const XMLCloseWCSetTag As String = "</WCLog>"
