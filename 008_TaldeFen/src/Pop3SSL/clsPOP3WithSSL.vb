@@ -260,6 +260,8 @@ Public Class clsPOP3WithSSL
             End If
         Catch ex As Exception
             m_socket = Nothing
+            If TCP1 IsNot Nothing Then TCP1.Close()
+            TCP1 = Nothing
             Throw New Exception(ex.Message)
         End Try
         ' Reached with m_socket still Nothing when the client reports it is not connected.
@@ -341,6 +343,15 @@ Public Class clsPOP3WithSSL
         Catch ex As Exception
             'Ignore errors
         End Try
+        Try
+            If Reader IsNot Nothing Then Reader.Close()
+            If m_socket IsNot Nothing Then m_socket.Close()
+            If TCP1 IsNot Nothing Then TCP1.Close()
+        Catch ex As Exception
+            'Ignore errors
+        End Try
+        Reader = Nothing
+        TCP1 = Nothing
         m_socket = Nothing
     End Sub
     Public Function DeleteEmail() As Boolean
@@ -419,6 +430,7 @@ Public Class clsPOP3WithSSL
         Send("list " & tmpInboxPosition.ToString)
         Do
             Dim strResponse As String = GetPop3String()
+            If strResponse Is Nothing Then Throw New Exception("Connection to POP3 server is closed")
             If strResponse.StartsWith("-ERR", StringComparison.CurrentCultureIgnoreCase) Then
                 Return False
             ElseIf strResponse.StartsWith("+OK", StringComparison.CurrentCultureIgnoreCase) Then
