@@ -80,6 +80,7 @@ Public Class clsSMTPWithSSL
         Try
             Dim m_iphost As IPHostEntry = Nothing
             m_iphost = Dns.GetHostEntry(m_credential.Server)
+            If TCP1 IsNot Nothing Then TCP1.Close()
             TCP1 = New System.Net.Sockets.TcpClient(m_credential.Server, m_credential.Port)
             If TCP1.Connected Then
                 If m_credential.SSL Then
@@ -99,6 +100,7 @@ Public Class clsSMTPWithSSL
             End If
         Catch ex As Exception
             m_socket = Nothing
+            If TCP1 IsNot Nothing Then TCP1.Close()
             Throw New Exception(ex.Message)
 
         End Try
@@ -185,6 +187,9 @@ Public Class clsSMTPWithSSL
                 ' Finds the colon of the next header after the Bcc value; the + 5 steps past
                 ' "Bcc:".
                 deleteUntil = InStr(deleteFrom + 5, mvarRawMessage, ":")
+                ' The headers end at the first blank line; a colon past it belongs to the body.
+                Dim headerEnd As Integer = InStr(deleteFrom, mvarRawMessage, vbCrLf & vbCrLf)
+                If headerEnd > 0 AndAlso (deleteUntil = 0 OrElse deleteUntil > headerEnd) Then deleteUntil = headerEnd + 1
                 If deleteUntil > 0 Then
                     ' Backs up to the CRLF ending the Bcc header. The + 2 keeps the next header
                     ' whole, so "Bcc: b" + CRLF + "Subject: x" leaves "Subject: x".
@@ -204,6 +209,9 @@ Public Class clsSMTPWithSSL
         Try
 
             'send email addresses
+            ' An earlier send may have left a transaction open, so it is reset first.
+            SendData("RSET")
+            GetSMTPString()
             If Not SendFROM(mvarFrom) Then Return False
             If Not SendTO(mvarRecipient) Then Return False
             If Not SendCC(mvarCCRecipient) Then Return False
@@ -293,6 +301,16 @@ Public Class clsSMTPWithSSL
             If Not m_socket Is Nothing Then SendQUIT()
         Catch ex As Exception
         End Try
+        Try
+            If Reader IsNot Nothing Then Reader.Close()
+        Catch ex As Exception
+        End Try
+        Try
+            If TCP1 IsNot Nothing Then TCP1.Close()
+        Catch ex As Exception
+        End Try
+        Reader = Nothing
+        TCP1 = Nothing
         m_socket = Nothing
     End Sub
     Private Class clsSMTPCredential
@@ -568,9 +586,10 @@ Public Class clsSMTPWithSSL
             RaiseEvent Status("Sending BODY")
             ' The Date header goes first, with the offset worked out when the class was created,
             ' such as "+1000".
-            SendData("Date: " & Format(Now(), "ddd, d MMM yyyy HH:mm:ss ") & strTimeZoneBias)
+            SendData("Date: " & Now().ToString("ddd, d MMM yyyy HH:mm:ss ", System.Globalization.CultureInfo.InvariantCulture) & strTimeZoneBias)
             ' SendData adds the last CRLF, making the CRLF "." CRLF sequence that ends DATA.
-            SendData(mvarRawMessage & vbCrLf & vbCrLf & ".")
+            ' Lines starting with "." get the dot doubled so the server keeps them as content.
+            SendData(Mid$(Replace(vbCrLf & mvarRawMessage, vbCrLf & ".", vbCrLf & ".."), 3) & vbCrLf & vbCrLf & ".")
             strReply = GetSMTPString()
             If strReply.StartsWith("250") Then
                 Success = True
