@@ -163,6 +163,7 @@ Public Class clsAccounts
                 End If
             Next
             Items = Nothing
+            LoadAccounts = True
 
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
