@@ -139,10 +139,10 @@ Public Class clsMessage
         ' Every stored part is attached, including text body parts and any multipart container.
         For Each mime As clsMimeType In Me.MimeParts
             attachment = System.Net.Mail.Attachment.CreateAttachmentFromString(mime.Content, mime.SectionName, System.Text.Encoding.[Default], mime.ContentType)
-            Dim ms As System.IO.Stream = New System.IO.MemoryStream(System.Text.Encoding.[Default].GetBytes(mime.Content))
+            Dim ms As System.IO.Stream = New System.IO.MemoryStream(If(mime.Encoding = "base64", System.Convert.FromBase64String(mime.Content), System.Text.Encoding.[Default].GetBytes(mime.Content)))
             ' The stream belongs to the attachment and is disposed with it when the MailMessage is
             ' disposed.
-            msg.Attachments.Add(New System.Net.Mail.Attachment(ms, mime.ContentType))
+            msg.Attachments.Add(New System.Net.Mail.Attachment(ms, mime.Filename, mime.ContentType))
         Next
 
         'Finally return the message
@@ -156,7 +156,7 @@ Public Class clsMessage
 
     Public Sub CreateFromText(ByRef strMessage As String, ByVal vHeaderOnly As Boolean)
         Dim lngLoop As Integer
-        Dim lCRLFLoc As Short
+        Dim lCRLFLoc As Integer
         Dim strPrevField As String = ""
         Dim strFromLine As String
 
@@ -249,6 +249,7 @@ Public Class clsMessage
                         ' raw value goes to mvarEncodedTo_Email. AsMail splits this form again.
                         m_To = ExtractName(strRealValue) + " <" & ExtractEmail(strRealValue) & ">"
                         mvarEncodedTo_Email = strRealValue
+                        m_strMessageTo = strRealValue
                     Case "return-path"
                         m_strReturnPath = strRealValue
                     Case "delivered-to"
@@ -396,12 +397,16 @@ CreateFromText_Error:
     End Sub
 
     ''' <summary>
-    ''' The check reads the parsed Headers, but Replace rewrites every "Subject: " in the raw text,
-    ''' body included.
+    ''' Only the first "Subject: " in the raw header block is prefixed, and only when it does not
+    ''' already start with "SPAM:".
     ''' </summary>
     Sub TagAsSpam()
-        If InStr(Headers, "Subject: SPAM:") = 0 Then
-            m_RawMessage = Replace(m_RawMessage, "Subject: ", "Subject: SPAM: ")
+        Dim lSubjPos As Integer = InStr(m_RawMessage, "Subject: ")
+        Dim lBodyPos As Integer = InStr(m_RawMessage, vbCrLf & vbCrLf)
+        If lSubjPos > 0 And (lBodyPos = 0 Or lSubjPos < lBodyPos) Then
+            If Mid(m_RawMessage, lSubjPos, 14) <> "Subject: SPAM:" Then
+                m_RawMessage = Left(m_RawMessage, lSubjPos + 8) & "SPAM: " & Mid(m_RawMessage, lSubjPos + 9)
+            End If
         End If
     End Sub
     Sub ReplaceRawMessage(NewRawMessage As String)
@@ -1234,10 +1239,10 @@ AddMimePart_Error:
                             sBody = Replace(sBody, "=" & vbCrLf, "")
                             sBody = Replace(sBody, "=" & vbCr, "")
                             sBody = Replace(sBody, Chr(10), "")
-                            ' "?=" inside the body is split so it cannot close the wrapping
-                            ' encoded-word early. The whole body is then decoded as one Q-encoded
-                            ' word in the part's charset.
-                            sBody = Replace(sBody, "?=", "? =")
+                            ' A "?" before an escape is written as =3F so it cannot close the
+                            ' wrapping encoded-word early. The whole body is then decoded as one
+                            ' Q-encoded word in the part's charset.
+                            sBody = Replace(sBody, "?=", "=3F=")
                             sBody = DecodeMime("=?" + sCharSet.ToUpper() + "?Q?" + sBody + "?=")
 
                             ' The encoding is cleared so the stored part records content that is
