@@ -64,21 +64,25 @@ Public Class clsTimezone
         DateString = Trim(DateString)
         strZoneBias = Trim(strZoneBias)
 
-        ' The last two characters are minutes, and Val keeps the sign of the hours: "-0530" gives
-        ' -5 and 30. With no offset the text is empty, and converting it throws.
-        mins = Right$(strZoneBias, 2)
-        hrs = Val(Left$(strZoneBias, Len(strZoneBias) - 2))
+        ' The last two characters are minutes, and Val keeps the sign of the hours; the minutes
+        ' take the same sign: "-0530" gives -5 and -30. With no offset both stay zero.
+        If Len(strZoneBias) >= 2 Then
+            mins = Right$(strZoneBias, 2)
+            If Left$(strZoneBias, 1) = "-" Then mins = -mins
+            hrs = Val(Left$(strZoneBias, Len(strZoneBias) - 2))
+        End If
 
         dteTemp = DateValue(DateString)
-        dteTemp = dteTemp & TimeValue(DateString)
-        dteTemp.Subtract(TimeSerial(hrs, mins, 0))
+        dteTemp = dteTemp.Add(TimeValue(DateString).TimeOfDay)
+        dteTemp = dteTemp.AddHours(-hrs).AddMinutes(-mins)
 
         strZoneBias = GetTimezoneBias()
 
         mins = Right$(strZoneBias, 2)
+        If Left$(strZoneBias, 1) = "-" Then mins = -mins
         hrs = Val(Left$(strZoneBias, Len(strZoneBias) - 2))
 
-        ConvertToLocalTimeZone = dteTemp & TimeSerial(hrs, mins, 0)
+        ConvertToLocalTimeZone = dteTemp.AddHours(hrs).AddMinutes(mins)
 
     End Function
 
