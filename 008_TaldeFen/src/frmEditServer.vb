@@ -55,10 +55,17 @@ Public Class frmEditServer
 
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
 
+        Dim intPort As Integer
+        If Not Integer.TryParse(txtPort.Text, intPort) Then
+            MessageBox.Show("Please enter a whole number for the port.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            txtPort.Focus()
+            Return
+        End If
+
         cServer.Address = txtAddress.Text
         cServer.AuthorisationRqd = chkAuth.Checked
         cServer.Password = txtPassword.Text
-        cServer.Port = txtPort.Text
+        cServer.Port = intPort
         cServer.SSLRqd = chkSSL.Checked
         cServer.Title = txtTitle.Text
         cServer.Username = txtUsername.Text
