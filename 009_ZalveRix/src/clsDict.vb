@@ -82,6 +82,7 @@ Public Class clsDict
             If LastWord > 0 Then
                 clsShared.cLog.AddAction("Loaded dictionary '" & Filename & "' with " & CStr(LastWord) & " words.", "", "")
                 Available = True
+                LoadDict = True
             End If
         End If
 
