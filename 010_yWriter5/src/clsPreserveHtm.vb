@@ -51,6 +51,7 @@ Public Class clsPreserveHTM
         Loop
 
         RTF = rtfControl.Rtf
+        rtfControl.Dispose()
         Exit Sub
 
     End Sub
