@@ -62,12 +62,12 @@ Public Class clsPrintFullSynopsis
                                     ' The header is written only before the first scene that
                                     ' passes the filters. Chapters whose scenes all fail the
                                     ' filters are left out entirely.
-                                    If strHolder <> cChapter.Title Then
+                                    If strHolder <> CStr(cChapter.ID) Then
                                         Report.OpenRow()
                                         Report.AddCell(cChapter.ShortTitle)
                                         Report.AddCell(cProject.ChapterWordcount(cChapter.ID, False) & " words<br />" & cChapter.Notes)
                                         Report.AddCell("")
-                                        strHolder = cChapter.Title
+                                        strHolder = CStr(cChapter.ID)
                                         Report.CloseRow()
                                     End If
                                     Report.OpenRow()
