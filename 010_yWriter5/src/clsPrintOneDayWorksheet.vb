@@ -31,7 +31,7 @@ Public Class clsPrintOneDayWorksheet
 
 		End Try
 
-		If iPerHour = 0 Then Exit Sub
+		If iPerHour <= 0 Then Exit Sub
 
 		' This is floating division. For example, 3000 / 500 = 6 hours passes, while 13000 / 500 =
 		' 26 hours is rejected.
@@ -69,7 +69,7 @@ Public Class clsPrintOneDayWorksheet
 			cRpt.AddCell("Net +/-")
 			cRpt.CloseRow()
 
-			'Create a row for each hour until the target is passed
+			'Create a row for each hour until the target is reached
 			dTmpTime = dTime
 			Do
 				dTmpTime = dTmpTime.AddHours(1)
@@ -84,7 +84,7 @@ Public Class clsPrintOneDayWorksheet
 				cRpt.AddCell("")
 				cRpt.CloseRow()
 
-			Loop Until iRun > iTotal
+			Loop Until iRun >= iTotal
 
 			cRpt.CloseTable()
 			cRpt.AddFooter(App.Title)
