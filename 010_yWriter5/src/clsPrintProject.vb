@@ -74,6 +74,7 @@ Public Class clsPrintProject
 			RemoveHandler cChap.PrintProgress, AddressOf Progress
 
 		End If
+		frmPick.Dispose()
 
 	End Sub
 
