@@ -281,8 +281,10 @@ PrintSceneError:
         ' RTFWithParsedVars together with the RTF.
         Dim EditorFontName As String = cSettings.sGet("EditorFontName", "Arial")
         Dim EditorFontSize As Single = cSettings.sGet("EditorFontSize", 10.0F)
-        Dim ParsedRTF As String = RTFWithParsedVars(cProject, cScene.TextRTF, _
-                        New Font(EditorFontName, EditorFontSize))
+        Dim ParsedRTF As String
+        Using EditorFont As New Font(EditorFontName, EditorFontSize)
+            ParsedRTF = RTFWithParsedVars(cProject, cScene.TextRTF, EditorFont)
+        End Using
         Dim SceneHTML As String = RTFToText.RtfToHTML(ParsedRTF, False)
 
         ' Trailing line breaks and spaces are dropped so consecutive scenes in one report are not
