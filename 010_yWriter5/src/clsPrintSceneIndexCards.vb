@@ -117,6 +117,7 @@ Public Class clsPrintSceneIndexCards
         Catch ex As Exception
 
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
+            Exit Sub
         End Try
 
         Try
@@ -144,6 +145,8 @@ Public Class clsPrintSceneIndexCards
     End Sub
 
     Private Sub PrintDoc_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDoc.BeginPrint
+
+        ResetVariables()
 
     End Sub
 
@@ -432,7 +435,9 @@ Public Class clsPrintSceneIndexCards
 
         Try
 
-            F = New Font(FontName, FontSize)
+            Dim NewFont As New Font(FontName, FontSize)
+            If F IsNot Nothing Then F.Dispose()
+            F = NewFont
             TopMargin = CInt(FontSize * 2)
             If TopMargin < 20 Then TopMargin = 20
 
