@@ -91,8 +91,6 @@ Public Class clsPrintSceneList
                 Next
             Next
 
-            RList.CloseCell()
-            RList.CloseRow()
             RList.CloseTable()
             RList.AddFooter(Lorbeto.App.Title)
 
@@ -106,6 +104,8 @@ Public Class clsPrintSceneList
 
             cSubs.NormalMouse()
         End If
+
+        PickChapters.Dispose()
 
         Exit Sub
 
