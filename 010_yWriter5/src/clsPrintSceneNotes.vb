@@ -108,9 +108,6 @@ Public Class clsPrintSceneNotes
             End If
         Next 'ChID
 
-        repNotes.CloseCell()
-        repNotes.CloseRow()
-
         repNotes.CloseTable()
 
         repNotes.AddFooter(Lorbeto.App.Title)
