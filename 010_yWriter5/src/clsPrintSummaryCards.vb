@@ -60,6 +60,9 @@ Namespace yWriter5
 					Next j
 				End If
 			Next i
+			If sc = 1 Then
+				Rep.CloseRow()
+			End If
 			Rep.CloseTable()
 			Rep.AddFooter("yWriter 5")
 			cSubs.NormalMouse()
