@@ -33,6 +33,7 @@ Public Class clsPrintWorkSchedule
         Dim CurrentCalcDate As Date
         Dim ExtraTab As Boolean
         Dim CurrentDate As Date
+        Dim StageDeadline As Date
         Dim PrintedCount As Integer
         Dim cScene As yW5Lib.clsScene
 
@@ -163,14 +164,14 @@ Public Class clsPrintWorkSchedule
                 CurrentCalcDate = cProject.DeadlineStartDate(ScNum)
             End If
 
-            ' CurrentDate now holds this stage's deadline unless that deadline is past. The next
-            ' stage's date checks therefore compare against it, not the starting date.
+            ' StageDeadline holds this stage's deadline unless that deadline is past. The next
+            ' stage's date checks still compare against the starting date.
             If cProject.DeadlineDate(ScNum) < CurrentDate Then
-                'abatement step is outside our window, just set currentDate to
+                'abatement step is outside our window, just set the stage deadline to
                 'the current date which was selected
-                CurrentDate = CurrentDate
+                StageDeadline = CurrentDate
             Else
-                CurrentDate = cProject.DeadlineDate(ScNum)
+                StageDeadline = cProject.DeadlineDate(ScNum)
             End If
 
             'loop through all used scenes and output details of those
@@ -195,7 +196,7 @@ Public Class clsPrintWorkSchedule
                                 'We've found a sceneStatus which needs printing
                                 'start printing the start of the report
                                 cReport.OpenRow("")
-                                cReport.AddCell(cReport.Center(cReport.H2("You need to turn the following scenes into '" & cReport.FontColour(StatusNames(ScNum), StatusColours(ScNum)) & "' by " & CurrentDate)), "colspan=2")
+                                cReport.AddCell(cReport.Center(cReport.H2("You need to turn the following scenes into '" & cReport.FontColour(StatusNames(ScNum), StatusColours(ScNum)) & "' by " & StageDeadline)), "colspan=2")
                                 cReport.CloseRow()
                                 UnusedSceneFound = True
                             End If
