@@ -41,6 +41,9 @@ Friend Class frmBackupViewer
             cLang.TranslateForm(Me)
         End If
 
+        cFormFont.SetFormFont(Me, cSettings.sGet("FormFont", DefaultUIFont.Name), _
+                              cSettings.sGet("UIFontSize", DefaultUIFont.Size))
+
         Dim tmpCollection As New Collection, Folder As String
         cFile.FillFolders(cProject.AutobackupsFolder, tmpCollection)
         ' With no backup folders the tree stays empty.
@@ -50,9 +53,6 @@ Friend Class frmBackupViewer
             TreeView1.Nodes(0).Nodes.Add(Folder)
         Next
         TreeView1.Nodes(0).Expand()
-
-        cFormFont.SetFormFont(Me, cSettings.sGet("FormFont", DefaultUIFont.Name), _
-                              cSettings.sGet("UIFontSize", DefaultUIFont.Size))
 
         Exit Sub
 ErrorTrap:
