@@ -46,7 +46,7 @@ Partial Friend Class frmChart
             Dim Legend As System.Windows.Forms.Label = lblLegend(FieldIndex - 1)
             Legend.Text = cProject.FieldTitle(FieldIndex)
             Legend.ForeColor = LineColour
-            Dim Pen1 As System.Drawing.Pen = New System.Drawing.Pen(LineColour)
+            Using Pen1 As System.Drawing.Pen = New System.Drawing.Pen(LineColour)
 
             Dim MaxX As Integer = cProject.UsedSceneCount
             ' With no used scenes XPer would divide by zero, so the legend is labelled but no line
@@ -83,7 +83,7 @@ Partial Friend Class frmChart
                         Y = PicChart.Height - 10 - (YPer * Scene.Field(FieldIndex))
                         ' On the first scene LastX and LastY are still zero, so the segment starts
                         ' at the point itself.
-                        If LastY = 0 Then
+                        If XPos = 1 Then
                             LastY = Y
                         End If
                         If LastX = 0 Then
@@ -96,6 +96,7 @@ Partial Friend Class frmChart
                 ' last used scene.
                 G.DrawLine(Pen1, X, PicChart.Height - 10 + 1, X, PicChart.Height - 10 + 3)
             Next Chapter
+            End Using
         Catch ex As Exception
 
         End Try
@@ -146,7 +147,9 @@ Partial Friend Class frmChart
             Else
                 lblLegend(3).Text = "---"
             End If
+            Dim OldImage As System.Drawing.Image = PicChart.Image
             PicChart.Image = Bitmap
+            If OldImage IsNot Nothing Then OldImage.Dispose()
             G.Dispose()
         Catch ex As Exception
 
