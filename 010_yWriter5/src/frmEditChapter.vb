@@ -156,8 +156,9 @@ Friend Class frmEditChapter
     End Sub
 
     Private Sub cmdSetupBooks_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetupBooks.Click
-        Dim frmEditBooks As New frmEditBooksParts(cProject)
-        frmEditBooks.ShowDialog()
+        Using frmEditBooks As New frmEditBooksParts(cProject)
+            frmEditBooks.ShowDialog()
+        End Using
         Call FillCombos()
     End Sub
 
