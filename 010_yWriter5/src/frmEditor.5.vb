@@ -68,6 +68,8 @@ Partial Friend Class frmEditor
     End Sub
 
     Private Sub SpellCheck(ByVal Force As Boolean)
+        ' This stops a nested call from starting a second check while one is running.
+        If AlreadySpellChecking = True Then Exit Sub
         Try
             SuppressSnapshot = True
             ' With spelling off and no Force, only the name highlighting is refreshed.
@@ -77,8 +79,6 @@ Partial Friend Class frmEditor
                     Exit Sub
                 End If
             End If
-            ' This stops a nested call from starting a second check while one is running.
-            If AlreadySpellChecking = True Then Exit Sub
             AlreadySpellChecking = True
             ' The work is done on the hidden copy and copied back in one step. Colours are reset
             ' first so marks from an earlier check do not remain.
@@ -106,7 +106,7 @@ Partial Friend Class frmEditor
         Me.txtMain.ClearUndo()
         ' After an undo, every snapshot beyond iUndo is dropped, so a new edit discards the redo
         ' branch.
-        If iUndo > 0 Then
+        If iUndo < colUndo.Count Then
             Do Until colUndo.Count <= iUndo
                 colUndo.Remove(colUndo.Count)
             Loop
@@ -406,7 +406,11 @@ Partial Friend Class frmEditor
             For i = 1 To 4
                 ' Scene fields are 1-based while combo indices are 0-based. An out-of-range value
                 ' falls back to the first entry.
-                cmbFieldVal(i - 1).SelectedIndex = Scn.Field(i) - 1
+                If Scn.Field(i) - 1 < cmbFieldVal(i - 1).Items.Count Then
+                    cmbFieldVal(i - 1).SelectedIndex = Scn.Field(i) - 1
+                Else
+                    cmbFieldVal(i - 1).SelectedIndex = -1
+                End If
                 If cmbFieldVal(i - 1).SelectedIndex = -1 Then cmbFieldVal(i - 1).SelectedIndex = 0
             Next
         Catch e As Exception
