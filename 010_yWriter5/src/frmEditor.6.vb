@@ -16,9 +16,12 @@ Partial Friend Class frmEditor
 
         Try
             ' SelectedText holds plain text only. Writing it back replaces the selection with
-            ' unformatted text, which strips bold, italic and similar runs inside it.
+            ' text in one uniform format, which is then reset to a regular style to strip bold,
+            ' italic and similar runs inside it.
             PrevChar = Me.txtMain.SelectedText
             Me.txtMain.SelectedText = PrevChar
+            Me.txtMain.Select(Me.txtMain.SelectionStart - PrevChar.Length, PrevChar.Length)
+            Me.txtMain.SelectionFont = New Font(Me.txtMain.SelectionFont, FontStyle.Regular)
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
         End Try
