@@ -399,6 +399,7 @@ Partial Friend Class frmEditor
         Try
             cHelp.ShowHelp()
         Catch e1 As Exception
+            cLog.AddAction(e1, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
     End Sub
 
@@ -447,6 +448,7 @@ Partial Friend Class frmEditor
             cHtml.StripBetweenTags(sText, "<TEX ", " /TEX>")
             cHtml.StripBetweenTags(sText, "<HTM ", " /HTM>")
             CurrentSpeech.StoreTextFile(sText)
+            RemoveHandler CurrentSpeech.SpeakCompleted, AddressOf TempSpch_SpeakCompleted
             AddHandler CurrentSpeech.SpeakCompleted, AddressOf TempSpch_SpeakCompleted
             CurrentSpeech.Start()
 
@@ -501,6 +503,8 @@ Partial Friend Class frmEditor
 
             AddHandler ConfigForm.ChangedVoice, AddressOf TempSpch_ChangedVoice
             ConfigForm.ShowDialog()
+            RemoveHandler ConfigForm.ChangedVoice, AddressOf TempSpch_ChangedVoice
+            ConfigForm.Dispose()
 
         Catch e1 As Exception
             cLog.AddAction(e1, System.Reflection.MethodBase.GetCurrentMethod())
@@ -580,7 +584,7 @@ Partial Friend Class frmEditor
         Try
             Dim D As Date
             D = cProject.MRUSpecificDate
-            If D.Year = 0 Then
+            If D = Date.MinValue Then
                 D = VB.Now()
             End If
 
@@ -673,6 +677,7 @@ Partial Friend Class frmEditor
     Private Sub SetHighlightColourToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SetHighlightColourToolStripMenuItem.Click
         Dim f As New frmHighlightColours
         f.ShowDialog()
+        f.Dispose()
         FillHighlightMenu()
         RaiseEvent SettingsChanged(LocalScID)
     End Sub
