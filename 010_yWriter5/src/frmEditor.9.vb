@@ -298,6 +298,7 @@ Partial Friend Class frmEditor
         Catch ex As Exception
             cLog.AddAction(ex, MethodBase.GetCurrentMethod())
         End Try
+        tempRTB.Dispose()
 
     End Sub
 
@@ -346,6 +347,7 @@ Partial Friend Class frmEditor
         Catch ex As Exception
             cLog.AddAction(ex, MethodBase.GetCurrentMethod())
         End Try
+        tempRTB.Dispose()
 
     End Sub
 
@@ -745,10 +747,10 @@ Partial Friend Class frmEditor
         ' Take a snapshot for undo
         StoreSnap(True)
         Try
-            ' Remove selected text and put it on the clipboard
-            txtMain.SelectedText = ""
+            ' Put selected text on the clipboard, then remove it
             Clipboard.Clear()
             Clipboard.SetText(selectionRTF)
+            txtMain.SelectedText = ""
         Catch ex As Exception
         End Try
     End Sub
