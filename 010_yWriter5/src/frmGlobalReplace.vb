@@ -36,24 +36,32 @@ Friend Class frmGlobalReplace
         Dim cRTF As New Lorbeto.clsRTF(clsShared.cLog)
 
         For Each LocalScene In cProject.Scenes
-            ' Scenes earlier in the loop have already been changed and saved when this exits, so a
-            ' cancel can leave the project partly replaced.
+            If LocalScene.Locked Then
+                clsShared.cSubs.NormalMouse()
+                clsShared.cLang.TransMsgBox("Global search/replace cancelled. One or more scenes are open in edit windows.")
+                Exit Sub
+            End If
+        Next LocalScene
+
+        For Each LocalScene In cProject.Scenes
+            ' Every scene is checked before this loop; a scene opened during the loop still exits
+            ' here after earlier scenes were changed and saved.
             If LocalScene.Locked Then
                 clsShared.cSubs.NormalMouse()
                 clsShared.cLang.TransMsgBox("Global search/replace cancelled. One or more scenes are open in edit windows.")
                 Exit Sub
             End If
             'Replace All in memo 1 RTF.
-            If InStr(1, LocalScene.ConvertedToPlainText(), txtLookfor.Text, CompareMethod.Text) > 0 Then
+            If InStr(1, LocalScene.ConvertedToPlainText(), txtLookfor.Text, CompareMethod.Text) > 0 OrElse InStr(1, LocalScene.DescText, txtLookfor.Text, CompareMethod.Text) > 0 OrElse InStr(1, LocalScene.Title, txtLookfor.Text, CompareMethod.Text) > 0 Then
                 ' The test above ignores case even when Sensitive is set, so it only limits which
-                ' scenes are rewritten. Descriptions and titles change only in scenes whose text
+                ' scenes are rewritten. A scene is rewritten when its text, description or title
                 ' holds a match.
                 cRTF.SetRTF(LocalScene.TextRTF)
                 cRTF.ReplaceAll(txtLookfor.Text, txtReplaceWith.Text, Sensitive)
                 LocalScene.TextRTF = cRTF.GetRTF()
-                ' Only matches in the scene text are counted; description and title replacements
-                ' are not added.
+                ' Matches in the scene text, description and title are all counted.
                 ReplaceCount = ReplaceCount + cRTF.ReplaceCount
+                ReplaceCount = ReplaceCount + CountMatches(LocalScene.DescText, txtLookfor.Text) + CountMatches(LocalScene.Title, txtLookfor.Text)
                 'Replace All on other fields in the scene.
                 If Sensitive Then
                     LocalScene.DescText = Replace(LocalScene.DescText, txtLookfor.Text, txtReplaceWith.Text, 1, -1, CompareMethod.Binary)
@@ -72,9 +80,10 @@ Friend Class frmGlobalReplace
         Me.Hide()
         Exit Sub
 ErrHandler:
-        ' Logs the error and resumes, so one failing scene does not stop the rest.
+        ' Logs the error and stops, so no scene is written with text it did not load.
         clsShared.cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod())
-        Resume Next
+        clsShared.cSubs.NormalMouse()
+        Exit Sub
     End Sub
 	
 	Private Sub frmGlobalReplace_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -110,5 +119,17 @@ ErrHandler:
 			Sensitive = False
 		End If
 	End Sub
+	
+	Private Function CountMatches(ByVal Source As String, ByVal Find As String) As Integer
+		Dim Pos As Integer
+		Dim Method As CompareMethod
+		If Sensitive Then Method = CompareMethod.Binary Else Method = CompareMethod.Text
+		If Len(Find) = 0 Then Return 0
+		Pos = InStr(1, Source, Find, Method)
+		Do While Pos > 0
+			CountMatches = CountMatches + 1
+			Pos = InStr(Pos + Len(Find), Source, Find, Method)
+		Loop
+	End Function
 End Class
 End Namespace
