@@ -80,11 +80,11 @@ Public Class frmHighlightColours
         End If
         ColorDialog1.Color = ListView1.FocusedItem.BackColor
         If ColorDialog1.ShowDialog = DialogResult.OK Then
-            ' remove old
-            ListView1.Items.RemoveAt(ListView1.FocusedItem.Index)
+            ' update in place
             Dim NewColour As Color
             NewColour = ColorDialog1.Color
-            AddColourToList(NewColour)
+            ListView1.FocusedItem.BackColor = NewColour
+            ListView1.FocusedItem.Tag = NewColour.ToArgb
         End If
     End Sub
 
