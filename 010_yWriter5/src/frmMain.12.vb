@@ -129,6 +129,7 @@ Err_Renamed:
         Try
             If Not DraggingItems Then
                 e.Effect = DragDropEffects.None
+                Exit Sub
             End If
             If e.Data.GetDataPresent(DataFormats.StringFormat, False) Then
                 e.Effect = DragDropEffects.Move
