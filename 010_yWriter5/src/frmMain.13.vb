@@ -153,8 +153,8 @@ PROC_ERR:
         Try
             CH = cProject.CharByID(ID)
             sKey = CStr(ID)
-            ListCharAll.Items.Item(sKey).Text = CH.Title
-            ListCharAll.Items.Item(sKey).SubItems.Item(1).Text = CH.FullName
+            If ListCharAll.Items.ContainsKey(sKey) Then ListCharAll.Items.Item(sKey).Text = CH.Title
+            If ListCharAll.Items.ContainsKey(sKey) Then ListCharAll.Items.Item(sKey).SubItems.Item(1).Text = CH.FullName
             If ListCharUsed.Items.ContainsKey(sKey) Then
                 ListCharUsed.Items.Item(sKey).Text = CH.Title
             End If
@@ -238,7 +238,7 @@ PROC_ERR:
         Try
             CH = cProject.LocationByID(ID)
             sKey = CStr(ID)
-            ListLocAll.Items.Item(sKey).Text = CH.Title
+            If ListLocAll.Items.ContainsKey(sKey) Then ListLocAll.Items.Item(sKey).Text = CH.Title
             If ListLocUsed.Items.ContainsKey(sKey) Then
                 ListLocUsed.Items.Item(sKey).Text = CH.Title
             End If
