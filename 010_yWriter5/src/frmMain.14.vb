@@ -31,18 +31,16 @@ Partial Friend Class frmMain
 
         Try
             If cProject.WordTarget > 0 Then
-                If cProject.WordTargetEndDate.Day > 0 Then
-                    If cProject.WordTargetStartDate.Day > 0 Then
-                        ' The daily target report needs a word target above zero and both an end
-                        ' date and a start date.
-                        mnuDailyWritingTargetToolStripMenuItem.Enabled = True
-                        mnuDailyWritingTargetToolStripMenuItem.ToolTipText = ""
-                    Else
-                        ' When the start date check fails, the item stays disabled and its tooltip
-                        ' tells the user where to set it up.
-                        mnuDailyWritingTargetToolStripMenuItem.ToolTipText = _
-                            "Please click Tools - Daily Word Target to set up this item."
-                    End If
+                If cProject.WordTargetEndDate <> Date.MinValue AndAlso cProject.WordTargetStartDate <> Date.MinValue Then
+                    ' The daily target report needs a word target above zero and both an end
+                    ' date and a start date.
+                    mnuDailyWritingTargetToolStripMenuItem.Enabled = True
+                    mnuDailyWritingTargetToolStripMenuItem.ToolTipText = ""
+                Else
+                    ' When either date check fails, the item stays disabled and its tooltip
+                    ' tells the user where to set it up.
+                    mnuDailyWritingTargetToolStripMenuItem.ToolTipText = _
+                        "Please click Tools - Daily Word Target to set up this item."
                 End If
             End If
 
@@ -560,10 +558,13 @@ Partial Friend Class frmMain
 
         ' Create the file name
         Randomize(Now.ToOADate)
-        ' Int(Rnd() * 100) gives 0 to 99, and Format pads it to three digits. For example, Rnd() =
-        ' 0.4271 gives 42, so the name is "ExportedScenes_042.ywc5". Only 100 names are possible,
-        ' and the time seed changes between runs.
-        exportedScenesFilename = Path.Combine(newDir, "ExportedScenes_" & Format(Int(Rnd() * 100.0F), "000") & ".ywc5")
+        ' The first number not already used in the export folder is taken, and Format pads it to
+        ' at least three digits, for example "ExportedScenes_042.ywc5".
+        Dim fileNum As Integer = 0
+        Do
+            exportedScenesFilename = Path.Combine(newDir, "ExportedScenes_" & Format(fileNum, "000") & ".ywc5")
+            fileNum += 1
+        Loop While File.Exists(exportedScenesFilename)
 
         ' Add the scenes to a collection
         colScenes = New Collection
