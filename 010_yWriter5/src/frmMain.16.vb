@@ -361,6 +361,8 @@ L0:
         Catch ex As Exception
             EditScene = False
 
+            ' Release the scene lock unless an editor for the scene is still held.
+            If Not colEditors.Contains(CStr(ScID)) Then FinishedEdit(ScID)
             cLang.TransMsgBox("Couldn't open any more scene windows")
             cLog.AddAction("Couldn't create editor for ScID: " & CStr(ScID))
             cLog.AddAction(ex, Reflection.MethodInfo.GetCurrentMethod)
