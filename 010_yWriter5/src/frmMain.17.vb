@@ -30,6 +30,7 @@ Partial Friend Class frmMain
 
         If SearchString = "" Then
             ShowFind()
+            tempRTB.Dispose()
             Exit Sub
         End If
 
@@ -55,7 +56,7 @@ Partial Friend Class frmMain
             End If
         End If
 
-        ' Reset only at the end of the Try block below.
+        ' Reset in the Finally block below.
         SuppressUpdate = True
 
         Try
@@ -95,13 +96,13 @@ Partial Friend Class frmMain
                             If UseRegex Then
 
                                 ' The pattern follows the 7-character "@Regex " prefix.
-                                ' RightToLeft makes Match scan leftward from SearchLoc, so the
+                                ' RightToLeft makes Match scan leftward from SearchLoc - 1, so the
                                 ' match found is the nearest one before the previous hit.
                                 Dim rx As New System.Text.RegularExpressions.Regex(SearchString.Substring(7), System.Text.RegularExpressions.RegexOptions.RightToLeft)
-                                Dim m As System.Text.RegularExpressions.Match = rx.Match(Buffer, SearchLoc)
+                                Dim m As System.Text.RegularExpressions.Match = rx.Match(Buffer, SearchLoc - 1)
 
                                 If m.Success Then
-                                    SearchLoc = m.Index - 1
+                                    SearchLoc = m.Index + 1
                                     SearchRegexFound = m.Value
                                 Else
                                     SearchLoc = 0
@@ -213,6 +214,9 @@ Partial Friend Class frmMain
 
         Catch ex As Exception
             clsShared.cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
+        Finally
+            SuppressUpdate = False
+            tempRTB.Dispose()
         End Try
 
 
@@ -357,8 +361,13 @@ Partial Friend Class frmMain
         Randomize(Now.ToOADate)
 
         ' Int(Rnd() * 100) is 0 to 99 and is padded to three digits. For example, 42 gives
-        ' "ExportedChapters_042.ywc5", so only 100 distinct names exist.
+        ' "ExportedChapters_042.ywc5". A name already in the folder gets a numeric suffix.
         NewFileName = IO.Path.Combine(ExportFolder, "ExportedChapters_" & Format(Int(Rnd() * 100), "000") & ".ywc5")
+        Dim NameSuffix As Integer = 0
+        Do While IO.File.Exists(NewFileName)
+            NameSuffix += 1
+            NewFileName = IO.Path.Combine(ExportFolder, "ExportedChapters_" & Format(Int(Rnd() * 100), "000") & "_" & NameSuffix & ".ywc5")
+        Loop
 
         ChapterIDs = New Collection
         SceneIDs = New Collection
@@ -511,7 +520,9 @@ Partial Friend Class frmMain
                         TempRTB.SelectionAlignment = HorizontalAlignment.Center
                         ' Chapter headings are bold and 2 points above the editor font, so a size
                         ' of 10 gives 12.
-                        TempRTB.SelectionFont = New Drawing.Font(FontName, FontSize + 2, FontStyle.Bold)
+                        Using HeadFont As New Drawing.Font(FontName, FontSize + 2, FontStyle.Bold)
+                            TempRTB.SelectionFont = HeadFont
+                        End Using
                         If DocRTB.TextLength > 0 Then DocRTB.Select(DocRTB.TextLength - 1, 0)
                         DocRTB.SelectedRtf = TempRTB.Rtf
                         For j = 1 To ChapObj.SceneCount
@@ -531,11 +542,15 @@ Partial Friend Class frmMain
                                             TempRTB.Text = vbCrLf & "* * *" & vbCrLf & vbCrLf
                                             TempRTB.SelectAll()
                                             TempRTB.SelectionAlignment = HorizontalAlignment.Center
-                                            TempRTB.SelectionFont = New Drawing.Font(FontName, FontSize)
+                                            Using SepFont As New Drawing.Font(FontName, FontSize)
+                                                TempRTB.SelectionFont = SepFont
+                                            End Using
                                             DocRTB.SelectedRtf = TempRTB.Rtf
                                         End If
                                     End If
-                                    ReportText = modSubs.RTFWithParsedVars(cProject, SceneObj.TextRTF, New Drawing.Font(FontName, FontSize))
+                                    Using SceneFont As New Drawing.Font(FontName, FontSize)
+                                        ReportText = modSubs.RTFWithParsedVars(cProject, SceneObj.TextRTF, SceneFont)
+                                    End Using
                                     ReformatRTFPara(ReportText)
                                     DocRTB.SelectedRtf = ReportText
                                     i += 1
@@ -554,6 +569,9 @@ Partial Friend Class frmMain
             End Try
 
         End If
+
+        DocRTB.Dispose()
+        TempRTB.Dispose()
 
     End Sub
 
