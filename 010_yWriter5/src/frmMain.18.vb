@@ -126,18 +126,21 @@ Partial Friend Class frmMain
         Dim lSize As Single = SJVars.clsShared.cSettings.sGet("EditorFontSize", 10)
 
         rtfConverter = New System.Windows.Forms.RichTextBox
+        Dim oFont As New Font(sFont, lSize)
         SJVars.clsShared.cSubs.BusyMouse()
 
         For Each oScene As yW5Lib.clsScene In cProject.Scenes
             rtfConverter.Clear()
             ' Setting Text after applying the font makes the whole scene take one plain font.
             ' Defaults are Arial, 10 when the settings are missing.
-            rtfConverter.Font = New Font(sFont, lSize)
+            rtfConverter.Font = oFont
             rtfConverter.Text = oScene.ConvertedToPlainText
             oScene.TextRTF = rtfConverter.Rtf
             oScene.Save()
         Next
 
+        rtfConverter.Dispose()
+        oFont.Dispose()
         SJVars.clsShared.cSubs.NormalMouse()
 
         Exit Sub
@@ -394,6 +397,9 @@ L0:
 
         ' The first selected scene is the target and keeps its own viewpoint. The others are
         ' appended to it in selection order and are not deleted.
+        If cScenes.Count = 0 Then
+            Exit Sub
+        End If
         iSrc = cScenes(1)
         oTarScene = cProject.SceneByID(iSrc)
 
