@@ -190,7 +190,7 @@ SayErr:
     Private Sub ListScenes_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles ListScenes.MouseDown
         'Stop the ListScenes timer while shift is down and a realocation is under way
         Try
-            If eventArgs.Button = MouseButtons.Left AndAlso (System.Windows.Forms.Control.ModifierKeys And Keys.ShiftKey Or System.Windows.Forms.Control.ModifierKeys And Keys.LControlKey) <> 0 Then SuppressUpdate = True
+            If eventArgs.Button = MouseButtons.Left AndAlso (System.Windows.Forms.Control.ModifierKeys And Keys.Shift Or System.Windows.Forms.Control.ModifierKeys And Keys.Control) <> 0 Then SuppressUpdate = True
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
         End Try
