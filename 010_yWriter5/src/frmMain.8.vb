@@ -314,12 +314,15 @@ ErrHand:
             ' C:\Books\Novel.yw5 with export folder C:\Books\Export is written as
             ' C:\Books\Export\Novel.ywc5.
             cProject.FileWithPath = Path.Combine(cProject.ExportFolder, cFile.FileOnly(cFile.FileWithoutExt(cProject.FileWithPath) & ".ywc5"))
-            cFile.MkMissingDir(cProject.ExportFolder)
-            If cProject.FullSaveYWCompacted5() Then
-                cLang.TransMsgBox("File saved to @1@", MsgBoxStyle.OkOnly, "", cProject.FileWithPath)
-            End If
-            ' Restore the real project path so later saves go back to the .yw5 file.
-            cProject.FileWithPath = oldFile
+            Try
+                cFile.MkMissingDir(cProject.ExportFolder)
+                If cProject.FullSaveYWCompacted5() Then
+                    cLang.TransMsgBox("File saved to @1@", MsgBoxStyle.OkOnly, "", cProject.FileWithPath)
+                End If
+            Finally
+                ' Restore the real project path so later saves go back to the .yw5 file.
+                cProject.FileWithPath = oldFile
+            End Try
         Catch ex As Exception
             SJVars.clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
@@ -359,17 +362,17 @@ ErrHand:
 #Region "Project"
 
     Sub mnuSettings_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSettings.Click
-        ' Collaboration polling is paused while the settings dialog is open. It is restarted after
-        ' OK only if the project still uses collaboration.
+        ' Collaboration polling is paused while the settings dialog is open. It is restarted when
+        ' the dialog closes only if the project still uses collaboration.
         TimerCollab.Stop()
         Try
             Dim cForm As New frmProjectSettings(cProject)
             If cForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 SaveProject(False)
                 UpdateWindowTitle()
-                If cProject.Collab Then
-                    TimerCollab.Start()
-                End If
+            End If
+            If cProject.Collab Then
+                TimerCollab.Start()
             End If
             Me.BringToFront()
         Catch ex As Exception
@@ -428,7 +431,7 @@ ErrHand:
                 Storyboard = New frmStoryBoard(cProject)
                 Storyboard.Show()
             Catch ex2 As Exception
-                SJVars.clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+                SJVars.clsShared.cLog.AddAction(ex2, System.Reflection.MethodBase.GetCurrentMethod())
             End Try
         End Try
     End Sub
@@ -449,6 +452,7 @@ ErrHand:
             ResetFind()
             FindNext()
         Catch ex As Exception
+            SJVars.clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
     End Sub
 
@@ -545,8 +549,11 @@ ErrHand:
             ' done.
             If ForceRTFSave Then
                 CreateProjectSplash()
-                ok = cProject.FullSaveYW5()
-                HideProjectSplash()
+                Try
+                    ok = cProject.FullSaveYW5()
+                Finally
+                    HideProjectSplash()
+                End Try
             Else
                 ok = cProject.QuickSaveYW5(False)
             End If
