@@ -114,8 +114,10 @@ EndProgramErr:
         CurrentChapterID = SelectedChapterID()
         ' A SetToScID of 0 means keep the scene currently displayed.
         If SetToScID = 0 Then SetToScID = DisplayedSceneID()
-        ' With no chapter ID of 0, the list is left as it is and only the hint tooltip is set.
-        If CurrentChapterID = 0 Then
+        ' With no chapter (an ID of 0 or less), the list and the scene panels are emptied and the hint tooltip is set.
+        If CurrentChapterID <= 0 Then
+            ListScenes.Items.Clear()
+            ClearSceneDetails(True)
             ToolTip1.SetToolTip(ListScenes, "Use the Scene menu to add a scene." & vbCrLf & "If the menu is greyed out, add one or more chapters to your project first.")
             Exit Sub
         Else
@@ -575,7 +577,7 @@ UpdateRecentErr:
         Dim ChID As Integer
         Try
             ChID = SelectedChapterID()
-            If ChID = 0 Then Exit Sub
+            If ChID <= 0 Then Exit Sub
             If EditChapter(cProject, ChID, 0) Then
                 ' The book list is refilled only when EditChapter reports a change, and
                 ' SuppressUpdate is held on while it is refilled.
