@@ -55,6 +55,8 @@ Public Class frmNewSB
     Private CardXOffset As Integer
     Private CardYOffset As Integer
 
+    Private DragCursor As Cursor
+
     ''' <summary>
     ''' The order matters: the font and colours come first, then the row and column lists, then the
     ''' visible counts, and finally the scrollbars, which need both the lists and the counts.
@@ -110,7 +112,9 @@ Public Class frmNewSB
 
             DrawStoryboard(DrawingBitmap, DrawingCanvasTemp, RowsVisible, ColsVisible, TopRow, LeftCol)
 
+            Dim OldImage As Image = picSB.Image
             picSB.Image = DrawingBitmap
+            If OldImage IsNot Nothing Then OldImage.Dispose()
             DrawingCanvasTemp.Dispose()
 
             cDelay.DoEvents()
@@ -184,6 +188,7 @@ Public Class frmNewSB
                 ' margin.
                 y = CSng(r * RowHeight - 65 + TopMargin - CardFont.Height / 2)
                 G.DrawString(VPTitle, CardFont, BGBrush, x, y)
+                BGBrush.Dispose()
 
             Next
 
@@ -243,9 +248,8 @@ Public Class frmNewSB
                         ' RowsVisible. The card is then drawn outside the bitmap and clipped.
                         SceneRow = VP - TopRow + 1
                     Else
-                        ' Scenes with no viewpoint are drawn in the first visible row whatever
-                        ' TopRow is.
-                        SceneRow = 1
+                        ' Scenes with no viewpoint belong to board row 1 and scroll with it.
+                        SceneRow = 1 - TopRow + 1
                     End If
                     x = (c - 1) * ColWidth + ColGap + LeftMargin
                     ' This gives the card top: 40 for row 1, 170 for row 2. MouseDown relies on
@@ -254,6 +258,7 @@ Public Class frmNewSB
                     DrawCard(G, CInt(x), CInt(y), Scene)
                 End If
             Next
+            ChapterPen.Dispose()
 
 
         Catch ex As Exception
@@ -344,6 +349,8 @@ Public Class frmNewSB
             G.DrawImage(SceneDrawingBitmap, X + 1, Y + 1)
 
             SceneDrawingCanvasTemp.Dispose()
+            SceneDrawingBitmap.Dispose()
+            sf.Dispose()
 
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
@@ -568,8 +575,8 @@ Public Class frmNewSB
 
             ' The 11-colour palette is repeated until there are more entries than characters, so
             ' there is one per row including the no-viewpoint row. For example, 15 characters give
-            ' 22 entries. With zero characters the loop never runs and the list stays empty.
-            For ch = 1 To cProject.CharCount
+            ' 22 entries. With zero characters one set of 11 is still added for the no-viewpoint row.
+            For ch = 0 To cProject.CharCount
                 colColours.Add(cColours.BlueInk)
                 colColours.Add(cColours.DarkRedInk)
                 colColours.Add(cColours.PurpleInk)
@@ -645,8 +652,10 @@ Public Class frmNewSB
                 g = Graphics.FromImage(bmp)
                 DrawCard(g, 0, 0, cProject.SceneByID(DraggingID))
                 CardCursor = New Cursor(bmp.GetHicon())
+                DragCursor = CardCursor
                 picSB.Cursor = CardCursor
                 g.Dispose()
+                bmp.Dispose()
 
                 ' This matches the card top used in DrawStoryboard (10 + TopMargin). RectCard
                 ' keeps the 150 x 120 size set by the DrawCard call above; only X and Y are moved.
@@ -773,6 +782,10 @@ Public Class frmNewSB
             If DraggingCard Then
                 DraggingCard = False
                 picSB.Cursor = System.Windows.Forms.Cursors.Default
+                If DragCursor IsNot Nothing Then
+                    DragCursor.Dispose()
+                    DragCursor = Nothing
+                End If
                 NewRow = MouseRow + TopRow - 1
                 NewCol = MouseCol + LeftCol - 1
                 ' A drop outside the board just redraws, which also clears the shadow placeholder.
@@ -887,12 +900,12 @@ Public Class frmNewSB
         Dim DrawingCanvasTemp As Graphics
         Try
 
-            PrinterHeight = e.PageBounds.Height
-            PrinterWidth = e.PageBounds.Width
+            PrinterHeight = e.MarginBounds.Height
+            PrinterWidth = e.MarginBounds.Width
 
-            ' Integer division keeps only whole columns and rows per page. PageBounds is in
-            ' hundredths of an inch, so a landscape 1100 x 850 page gives (1020 \ 164) = 6 columns
-            ' and (820 \ 130) = 6 rows.
+            ' Integer division keeps only whole columns and rows per page. MarginBounds is in
+            ' hundredths of an inch, so a landscape 1100 x 850 page with 1 inch margins gives
+            ' 900 x 650, which is (820 \ 164) = 5 columns and (620 \ 130) = 4 rows.
             PrinterColsVisible = CInt((PrinterWidth - LeftMargin) \ ColWidth)  'how many columns fit on this page
             PrinterRowsVisible = CInt((PrinterHeight - TopMargin) \ RowHeight) 'how many rows fit
 
@@ -907,6 +920,7 @@ Public Class frmNewSB
 
             DrawingCanvasTemp.Dispose()
             e.Graphics.DrawImage(DrawingBitmap, 0, 0)
+            DrawingBitmap.Dispose()
 
             ' Pages run left to right across one band of rows, then move down a band. With 20
             ' scenes and 6 columns, LeftCol goes 1, 7, 13, 19, which makes 4 pages per band.
