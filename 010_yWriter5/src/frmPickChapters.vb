@@ -127,7 +127,7 @@ Friend Class frmPickChapters
 
         ' In preset modes FirstFile and LastFile are not set here, so they keep whatever values
         ' they last held.
-        If LastFile < FirstFile Then
+        If Not UsePreset AndAlso LastFile < FirstFile Then
             clsShared.cLang.TransMsgBox("Last file must come after first file. Please change one or the other.")
             Exit Sub
         End If
