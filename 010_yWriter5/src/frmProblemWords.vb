@@ -33,6 +33,8 @@ Friend Class frmProblemWords
             End If
         Catch ex As Exception
             SJVars.clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+        Finally
+            If frmPW IsNot Nothing Then frmPW.Dispose()
         End Try
 
     End Sub
@@ -79,6 +81,8 @@ Friend Class frmProblemWords
             End If
         Catch ex As Exception
             SJVars.clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+        Finally
+            frmPW.Dispose()
         End Try
 
     End Sub
