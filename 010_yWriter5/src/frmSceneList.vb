@@ -414,6 +414,7 @@ LogError:
 						i = cProject.SceneByID(OriginID).BelongsToChID
 						
 						cProject.ChapterByID(i).RemoveSceneByID(OriginID)
+						cProject.ChapterByID(i).Save()
 						
 						cProject.ChapterByID(DestChID).InsertSceneBeforeID(OriginID, DestID)
 						
@@ -468,6 +469,8 @@ LogError:
 		' Shows a warning when any scene is locked by an open editor.
 		If cProject.AnyScenesLocked Then
 			MsgBox("You can't move scenes around unless all editor windows are closed (including external)")
+		Else
+			DragStart()
 		End If
 	End Sub
 	
@@ -488,8 +491,8 @@ LogError:
 				i = i + 1
 			Next lvi
 			
-			Me.DoDragDrop(New DataObject(DataFormats.StringFormat, vwScenes), Effect)
 			DraggingScenes = True
+			Me.DoDragDrop(New DataObject(DataFormats.StringFormat, vwScenes), Effect)
 		Catch excep As Exception
 			SJVars.clsShared.cLog.AddAction(excep, Reflection.MethodBase.GetCurrentMethod())
 		End Try
