@@ -118,11 +118,11 @@ frmWordTarget_Load_Error:
 		Dim sngPercent As Single
 		
 		lngBase = CInt(Val(txtStartCount.Text))
-		' Once the start date has passed, days are counted from today to the end date; before
-		' that, both the start and end days are included. Example: a start on the 1st and an end
+		' Once the start date has arrived, days are counted from today to the end date; before
+		' that, from the start date. Both the first and end days are included. Example: a start on the 1st and an end
 		' on the 30th of a month gives 30.
 		If Now > DateValue(lblStartDate.Text) Then
-			NumDays = CInt(DateValue(lblEndDate.Text).ToOADate() - CInt(Fix(Now.ToOADate())))
+			NumDays = CInt(DateValue(lblEndDate.Text).ToOADate() - CInt(Fix(Now.ToOADate())) + 1)
 		Else
 			NumDays = CInt(DateValue(lblEndDate.Text).ToOADate() - DateValue(lblStartDate.Text).ToOADate() + 1)
 		End If
