@@ -39,6 +39,7 @@ Public Module modEditChapter
             RemoveHandler frm.PrevChapter, AddressOf PrevChapter
             RemoveHandler frm.NextChapter, AddressOf NextChapter
 
+            frm.Dispose()
             frm = Nothing
 
             If EnableCollab Then
