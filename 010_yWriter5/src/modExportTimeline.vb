@@ -97,9 +97,9 @@ Friend Module modExportTimeline
                         'Write the scene title in this character's cell
                         'But if description set then write that as the character's cell
                         If cProject.SceneByChID(cChapter.ID, SceneRow).DescText = vbNullString Then
-                            SW.Write("<td>" & cScene.Title & "</td>")
+                            SW.Write("<td>" & System.Net.WebUtility.HtmlEncode(cScene.Title) & "</td>")
                         Else
-                            SW.Write("<td>" & cScene.DescText & "</td>")
+                            SW.Write("<td>" & System.Net.WebUtility.HtmlEncode(cScene.DescText) & "</td>")
                         End If
 
                         'Write blank cells for the rest of the chosen characters
