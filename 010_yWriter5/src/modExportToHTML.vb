@@ -218,7 +218,9 @@ Public Class clsExportToEbook
                                 Try
                                     ' If the parsed RTF cannot be loaded, the raw scene RTF is
                                     ' taken as plain text instead.
-                                    rtbWork.Rtf = modSubs.RTFWithParsedVars(cProject, cScene.TextRTF, New Font(EdFontName, EdFontSize))
+                                    Using sceneFont As New Font(EdFontName, EdFontSize)
+                                        rtbWork.Rtf = modSubs.RTFWithParsedVars(cProject, cScene.TextRTF, sceneFont)
+                                    End Using
                                 Catch ex As Exception
                                     rtbWork.Text = cScene.TextRTF
                                 End Try
@@ -484,7 +486,7 @@ Public Class clsExportToHTML
                                         Scene = cProject.SceneByID(cChapter.SceneIDByIndex(i + 1))
                                         'Insert scene divider
                                         If (Scene.Unused = False) Or (frmPickChapters.WithUnused = True) Then
-                                            If (cScene.ExportCondSpecific = False) Or (Scene.ExportWhenHTML = True) Then
+                                            If (Scene.ExportCondSpecific = False) Or (Scene.ExportWhenHTML = True) Then
                                                 sOut.AppendLine(NonFilterCondSceneDivider)
                                                 sOut.AppendLine("")
                                             End If
