@@ -70,7 +70,11 @@ Friend Module modExportToNano
 Err_Handler:
 
         cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod)
-        Resume Next
+        Resume Err_Exit
+Err_Exit:
+        On Error Resume Next
+        If SW IsNot Nothing Then SW.Close()
+        cSubs.NormalMouse()
 
     End Sub
 End Module
