@@ -46,13 +46,14 @@ Module modImportOutlineToScenes
 
         Try
             If cFile.ExtOnly(InFile).ToLower() = "rtf" Then
-                Dim rtxWork As New RichTextBox
+                Using rtxWork As New RichTextBox
                 Try
                     rtxWork.Rtf = Text
                 Catch ex As Exception
                     rtxWork.Text = Text
                 End Try
                 Text = rtxWork.Text
+                End Using
                 Text = Text.Replace(vbCr & vbLf, vbCrLf)
                 Text = Text.Replace(vbLf, vbCrLf)
             End If
