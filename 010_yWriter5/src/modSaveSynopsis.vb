@@ -22,7 +22,10 @@ Module modSaveSynopsis
         With ObjFrm
             .ShowDialog()
             ' Cancelling the picker returns before the output file is opened.
-            If .Cancelled = True Then Exit Sub
+            If .Cancelled = True Then
+                .Dispose()
+                Exit Sub
+            End If
             colIDs = .PickedIDs
         End With
 
@@ -62,6 +65,7 @@ Module modSaveSynopsis
 
         Next
         txtOut.Close()
+        ObjFrm.Dispose()
         cLang.TransMsgBox("Synopsis saved to @1@", MsgBoxStyle.OkOnly, "", Filename)
 
     End Sub
