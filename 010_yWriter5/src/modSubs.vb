@@ -84,6 +84,7 @@ Module modSubs
 
         Dim Ratio As Single
 
+        If Image2.Image IsNot Nothing Then Image2.Image.Dispose()
         Image2.Image = Nothing
         ' Clearing the image first means a blank or missing file leaves nothing shown.
         If cFile.FileOnly(Filename) = "" Then Exit Sub
@@ -143,7 +144,7 @@ Err_Handler:
         'No idea about the possibilities of RTF embeded commands etc
         'So, load into a RichText to extract text
         Try
-            Dim rtfIn As New RichTextBox
+            Using rtfIn As New RichTextBox
             Try
                 ' Content that is not valid RTF is counted as plain text.
                 rtfIn.Rtf = RTFContent
@@ -152,6 +153,7 @@ Err_Handler:
             End Try
 
             Return cText.Wordcount(rtfIn.Text)
+            End Using
 
         Catch ex As Exception
             ' After a logged exception the function returns 0.
@@ -247,7 +249,7 @@ Err_Handler:
         ' When the whole text starts with an include tag, the content is replaced by that file.
         ' The path is the text between the first "=" and the first "]", so "[include=notes.rtf]"
         ' gives "notes.rtf".
-        If rtxWork.Text.ToLower.StartsWith("[include=") Then
+        If rtxWork.Text.ToLower.StartsWith("[include=") AndAlso rtxWork.Text.Contains("]") Then
             'Get the Data from the file and replace RTF with this
             Dim S1 As String = rtxWork.Text
             Dim Filedata As String = ""
@@ -270,9 +272,7 @@ Err_Handler:
                 i = rtxWork.Find("[" & cVar.Title & "]", RichTextBoxFinds.None)
                 If i >= 0 Then
                     rtxWork.Select(i, cVar.Title.Length + 2)
-                    If rtxWork.SelectionAlignment = HorizontalAlignment.Center Then
-                        SetCentre = True
-                    End If
+                    SetCentre = (rtxWork.SelectionAlignment = HorizontalAlignment.Center)
                     ' Values that contain \rtf are inserted as rich text and all others as plain
                     ' text.
                     If cVar.DescText.ToLower.Contains("\rtf") = True Then
@@ -295,9 +295,7 @@ Err_Handler:
                 i = rtxWork.Find("[" & cVar.Title & "]", RichTextBoxFinds.None)
                 If i >= 0 Then
                     rtxWork.Select(i, cVar.Title.Length + 2)
-                    If rtxWork.SelectionAlignment = HorizontalAlignment.Center Then
-                        SetCentre = True
-                    End If
+                    SetCentre = (rtxWork.SelectionAlignment = HorizontalAlignment.Center)
                     If cVar.DescText.ToLower.Contains("\rtf") = True Then
                         rtxWork.SelectedRtf = cVar.DescText
                     Else
@@ -320,7 +318,9 @@ Err_Handler:
         End If
 
         ' Past the "[" check the result is always RTF, even when the input was plain text.
-        Return rtxWork.Rtf
+        Dim Result As String = rtxWork.Rtf
+        rtxWork.Dispose()
+        Return Result
 
     End Function
 
