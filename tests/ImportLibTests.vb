@@ -30,6 +30,10 @@ Public Class ImportLibTests
         Assert.Equal("Likes <tea>", p.CharByID(2).Bio)
         Assert.Equal("Home", p.LocationByID(1).Title)
         Assert.Equal("Key", p.ItemByID(1).Title)
+        ' A scene that cannot be read fails the import rather than leaving the scene out.
+        Dim dir = CopySample("yw3")
+        File.WriteAllText(Path.Combine(dir, "Data", "Scenes.dat"), "Scenes_1=sc1.dat" & vbCrLf & "Scenes_2=" & vbCrLf)
+        Assert.False(New clsYW3Project().ImportYW3(Path.Combine(dir, "Novel.yw3")))
     End Sub
 
     <Fact>
@@ -62,6 +66,13 @@ Public Class ImportLibTests
         Assert.Equal(2, p.SceneCount)
         Assert.Equal("{\rtf1 Embedded arrival.}", p.SceneByID(1).TextRTF)
         Assert.Equal("{\rtf1 Embedded departure.}", p.SceneByID(2).TextRTF)
+        ' A description stored as CDATA ahead of the embedded text does not replace it.
+        Dim ywc4 = Path.Combine(CopySample("yw4"), "Novel.ywc4")
+        File.WriteAllText(ywc4, File.ReadAllText(ywc4).Replace("<Title>Arrival</Title>", "<Title>Arrival</Title><Desc><![CDATA[Jane arrives]]></Desc>"))
+        p = New clsYW4Project
+        Assert.True(p.ImportYW4(ywc4))
+        Assert.Equal("Jane arrives", p.SceneByID(1).DescText)
+        Assert.Equal("{\rtf1 Embedded arrival.}", p.SceneByID(1).TextRTF)
     End Sub
 
     <Fact>
