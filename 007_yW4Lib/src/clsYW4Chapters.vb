@@ -194,7 +194,8 @@ Public Class clsYW4Chapters
         Try
             MyBase.RemoveByIndex(Index)
         Catch ex As Exception
-
+            clsShared.cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod())
+            Throw
         End Try
     End Sub
     Public Function ChapterID(ByVal Index As Integer) As Integer
