@@ -105,6 +105,16 @@ ErrHandler:
 
     End Function
 
+    ''' <summary>
+    ''' The characters' Saved handlers are detached before they are dropped.
+    ''' </summary>
+    Public Shadows Sub Clear()
+        For Each oChar As clsCharacter In Me
+            RemoveHandler oChar.Saved, AddressOf Char_Saved
+        Next
+        MyBase.Clear()
+    End Sub
+
     Public Overloads Function CreateFromXML(ByVal XMLData As String) As Boolean
 
         ' Replaces the whole contents. IDs are kept and no save events fire.
