@@ -185,7 +185,7 @@ ErrHandler:
 						' If reinsertion fails, the item is appended again and the function
 						' returns False without renumbering.
 						If Not Me.Inserted(oItNext, lIndex) Then
-							Me.AddItem(oItNext)
+							Me.Added(oItNext)
 							cLog.AddAction("Error while sorting Items - could not put " & oItNext.Title & " back.")
 							Exit Function
 
@@ -229,7 +229,7 @@ ErrHandler:
 					bSortSuccess = False
 					Me.RemoveByID(oItNext.ID)
 					If Not Me.Inserted(oItNext, lIndex) Then
-						Me.AddItem(oItNext)
+						Me.Added(oItNext)
 						cLog.AddAction("Error while sorting - could not put " & oItNext.Title & " back.")
 						Exit Sub
 

@@ -209,7 +209,7 @@ ErrHandler:
 						bSortSuccess = False
 						Me.RemoveByID(oLocNext.ID)
 						If Not Me.Inserted(oLocNext, lIndex) Then
-							Me.AddLocation(oLocNext)
+							Me.Added(oLocNext)
 							cLog.AddAction("Error while sorting Locs - could not put " & oLocNext.Title & " back.")
 							Exit Function
 
@@ -252,7 +252,7 @@ ErrHandler:
 					bSortSuccess = False
 					Me.RemoveByID(oLocNext.ID)
 					If Not Me.Inserted(oLocNext, lIndex) Then
-						Me.AddLocation(oLocNext)
+						Me.Added(oLocNext)
 						cLog.AddAction("Error while sorting Locations - could not put " & oLocNext.Title & " back.")
 						Exit Sub
 

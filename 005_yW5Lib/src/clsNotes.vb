@@ -215,7 +215,7 @@ WriteXMLErr:
                     If Inserted(cN, idx) = False Then
                         ' If the insert fails, the note is added back and sorting stops, so the
                         ' order may be only partly sorted.
-                        AddNote(cN)
+                        Added(cN)
                         clsShared.cLog.AddAction("Error while sorting Notes - could not put " & cN.Title & " back.", "", "")
                         Exit Sub
                     End If
