@@ -113,6 +113,9 @@ Public Class AppEditTests
             SelectRows(main.ListChapters, 0)
             SelectRows(main.ListScenes, 0)
             main.DuplicateThisSceneToolStripMenuItem.PerformClick()
+            ' The copy has its own characters: one removed from it stays with the original.
+            Proj(main).Scenes.Cast(Of yW5Lib.clsScene).OrderBy(Function(x) x.ID).Last.RemoveCharByID(1)
+            Assert.Equal(1, Proj(main).SceneByID(2).CharCount)
             SelectRows(main.ListChapters, 1)
             SelectRows(main.ListChapters, 0)
             SelectRows(main.ListScenes, 0, 1)

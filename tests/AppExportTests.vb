@@ -85,6 +85,15 @@ Public Class AppExportTests
                      Run(main.mnuExportToRTF, Path.Combine(dir, "p.rtf"))
                      Dim box As New RichTextBox With {.Rtf = File.ReadAllText(Path.Combine(dir, "p.rtf"))}
                      Assert.Contains("Tom meets Max in Leeds.", box.Text)
+                     ' A deleted variable stays deleted when the window is closed with Okay.
+                     Answering(Sub() main.ProjectVariablesToolStripMenuItem.PerformClick(),
+                               Function(f)
+                                   Dim list = TryCast(Ctl(f, "ListVar"), ListBox)
+                                   If list Is Nothing Then Return False
+                                   list.SelectedIndex = list.FindStringExact("Villain")
+                                   Return Filling("cmdDelete", "cmdOkay")(f)
+                               End Function)
+                     Assert.Equal({"Hero"}, Proj(main).cVars.Cast(Of yW5Lib.clsVar).Select(Function(v) v.Title).ToArray)
                  End Sub)
     End Sub
 

@@ -324,6 +324,11 @@ Public Class AppProjectTests
             IO.File.WriteAllText(Path.Combine(collab, "[Bea] 002.del"), "Delete:Item:2:Lamp")
             main.tsbDeleteCollabChanges.PerformClick()
             Assert.False(IO.File.Exists(Path.Combine(collab, "[Bea] 002.del")))
+            ' A title holding ":" still matches the title of its delete line.
+            Proj(main).LocationByID(1).Title = "Kitchen: back"
+            IO.File.WriteAllText(Path.Combine(collab, "[Bea] 003.del"), "Delete:Loc:1:Kitchen: back")
+            main.tsbApplyCollabChanges.PerformClick()
+            Assert.False(Proj(main).Locations.IDUsed(1))
             Answering(Sub() main.RequestCopyOfProjectToolStripMenuItem.PerformClick())
             Assert.Equal("Send:Project", IO.File.ReadAllText(Directory.GetFiles(collab, "*.req").Single).Trim)
             Dim port = FreePort()
