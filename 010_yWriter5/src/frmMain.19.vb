@@ -646,6 +646,7 @@ Partial Friend Class frmMain
                 Else
                     MsgBox("Unable to connect to mail server")
                 End If
+                SMTP.CloseConnection()
             End If
         End If
     End Sub
