@@ -48,6 +48,20 @@ Public Class MailTests
     End Sub
 
     <Fact>
+    Public Sub CreateFromTextDecodesQuotedPrintableBodyAndSendDate()
+        Dim msg As New clsMessage
+        msg.CreateFromText("From: ann@example.test" & vbCrLf & "Subject: Dialogue" & vbCrLf & "Date: Mon, 2 Jun 2025 10:00:00 -0330" & vbCrLf &
+                           "Content-Type: text/plain; charset=iso-8859-1" & vbCrLf & "Content-Transfer-Encoding: quoted-printable" & vbCrLf & vbCrLf &
+                           "=ABQui?=BB demanda Ren=E9e_Martin." & vbCrLf, False)
+        Assert.Equal("«Qui?» demanda Renée_Martin.", msg.MimePart(1).Content.Trim())
+        Assert.Equal(New Date(2025, 6, 2, 13, 30, 0).Add(TimeZone.CurrentTimeZone.GetUtcOffset(Now)), msg.SendDateInLocalZone)
+        ' A part without a charset keeps its text as it is.
+        msg.CreateFromText("From: ann@example.test" & vbCrLf & "Content-Transfer-Encoding: quoted-printable" & vbCrLf & vbCrLf &
+                           "See chapter_one.txt?" & vbCrLf, False)
+        Assert.Equal("See chapter_one.txt?", msg.MimePart(1).Content.Trim())
+    End Sub
+
+    <Fact>
     Public Sub RawMessageOfAMessageBuiltFromItsParts()
         Dim zip = Path.Combine(NewTempDir(), "backup.zip")
         Dim bytes = Enumerable.Range(0, 300).Select(Function(i) CByte(i Mod 256)).ToArray
@@ -70,11 +84,18 @@ Public Class MailTests
         Try
             Dim msg As New clsMessage
             msg.CreateFromText("From: Ann Writer <ann@example.test>" & vbCrLf & "To: bob@example.test" & vbCrLf &
-                               "Subject: Backup of my novel" & vbCrLf & vbCrLf & "The backup is attached." & vbCrLf, False)
+                               "Subject: Backup of my novel" & vbCrLf & vbCrLf & "The backup is attached." & vbCrLf & "...and more to come." & vbCrLf, False)
             Dim smtp As New clsSMTPWithSSL
             Dim account As New clsServer("127.0.0.1", port, True) With {.Username = "tester", .Password = "pass word"}
             Assert.True(smtp.Connect(account))
-            Assert.True(smtp.SendEmail(msg))
+            ' The Date header is in English whatever the user's language.
+            Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
+            Try
+                Assert.True(smtp.SendEmail(msg))
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
             smtp.CloseConnection()
 
             WaitFor(Function() IO.File.Exists(received))
@@ -83,7 +104,8 @@ Public Class MailTests
             Assert.Contains("RCPT TO: bob@example.test", got)
             Assert.Contains("AUTH: True", got)
             Assert.Contains("Subject: Backup of my novel", got)
-            Assert.Contains("The backup is attached.", got)
+            Assert.Contains("The backup is attached." & vbCrLf & "...and more to come.", got)
+            Assert.Matches("Date: (Mon|Tue|Wed|Thu|Fri|Sat|Sun), \d{1,2} (Jan|Feb|Mar|Apr|May|Jun|Jul|Aug|Sep|Oct|Nov|Dec) \d{4} \d\d:\d\d:\d\d [+-]\d{4}", got)
         Finally
             StopServer(server)
         End Try
