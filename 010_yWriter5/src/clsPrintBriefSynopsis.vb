@@ -34,9 +34,8 @@ Public Class clsPrintBriefSynopsis
             colCh = frmPickBox.PickedIDs
 
             Dim Report As New clsReport(SJVars.clsShared.cLog, SJVars.clsShared.cSettings, "Synopsis of " & cProject.Title)
-            ' strHolder holds the last chapter title written. The title shows only on that
-            ' chapter's first printed scene, and later rows get a blank cell. The check compares
-            ' titles, so consecutive chapters sharing a title print it once.
+            ' strHolder holds the ID of the last chapter written. The title shows only on that
+            ' chapter's first printed scene, and later rows get a blank cell.
             strHolder = ""
 
             SJVars.clsShared.cSubs.BusyMouse()
@@ -69,11 +68,11 @@ Public Class clsPrintBriefSynopsis
                         If frmPickBox.VPID <= 0 Or frmPickBox.VPID = cScene.ViewPointID Then
                             If frmPickBox.Tags.Trim = "" Or cScene.PassesTagFilter(frmPickBox.Tags) Then
                                 Report.OpenRow()
-                                If strHolder = cChapter.Title Then
+                                If strHolder = CStr(cChapter.ID) Then
                                     Report.AddCell("&nbsp;")
                                 Else
                                     Report.AddGreyCell(cChapter.Title)
-                                    strHolder = cChapter.Title
+                                    strHolder = CStr(cChapter.ID)
                                 End If
                                 ' The number is the scene's position in the chapter, counted from
                                 ' 1, not among printed rows. If scene 1 is filtered out, the first

@@ -28,7 +28,7 @@ Public Class clsPrintSummary
         ' every earlier one. For example, days 1, 3, 2, 4 give markers for Day 3 and Day 4, and
         ' Day 1 never gets one.
         Dim Day As Integer = 1
-        Dim lastChapterTitle As String
+        Dim lastChapterID As String
         Dim frmPC As frmPickChapters
 
         If cProject.ChapterCount = 0 Then Exit Sub
@@ -44,7 +44,7 @@ Public Class clsPrintSummary
 
         Dim repMSum As New clsReport(clsShared.cLog, clsShared.cSettings, "Summary of " & cProject.Title)
 
-        lastChapterTitle = ""
+        lastChapterID = ""
 
         clsShared.cSubs.BusyMouse()
 
@@ -100,11 +100,11 @@ Public Class clsPrintSummary
 
                                 cViewPoint = cProject.CharByID(cScene.ViewPointID)
                                 'Chap short title if first scene, blank cell if not
-                                If lastChapterTitle = cChapter.Title Then
+                                If lastChapterID = CStr(cChapter.ID) Then
                                     repMSum.AddCell("&nbsp;", "")
                                 Else
                                     repMSum.AddCell(cChapter.ShortTitle, "maxwidth=20% valign='top'")
-                                    lastChapterTitle = cChapter.Title
+                                    lastChapterID = CStr(cChapter.ID)
                                 End If
                                 repMSum.AddCell("Sc " & i & "<br /><I>" & cViewPoint.Title & "</i>", "valign='top'")
                                 repMSum.AddCell(cScene.Title & "<br />&nbsp;", "") ' scene title, break line
