@@ -68,6 +68,11 @@ Public Class AppReportTests
             html = Report("Expanded Synopsis of Report Sample", Sub() main.mnuPrintFullSynopsis.PerformClick())
             Assert.Contains("<td>7 words<br /></td>", html)
             Assert.Contains("<td>The key<br /><b>Ann</b> (6 words)</td>", html)
+            ' A chapter titled like the one before it still gets its own chapter cell.
+            Proj(main).ChapterByID(2).Title = "Arrival"
+            Assert.Contains("<td>6 words<br /></td>", Report("Expanded Synopsis of Report Sample", Sub() main.mnuPrintFullSynopsis.PerformClick()))
+            Assert.Equal(2, Regex.Matches(Report("Synopsis of Report Sample", Sub() main.mnuPrintSynopsis.PerformClick()), ">Arrival</td>").Count)
+            Assert.Equal(2, Regex.Matches(Report("Summary of Report Sample", Sub() main.mnuPrintSummary.PerformClick()), ">Arrival</td>").Count)
         End Using
     End Sub
 
@@ -83,6 +88,8 @@ Public Class AppReportTests
             Assert.Matches("<td>4985</td>\s*<td>&nbsp;</td>\s*<td>&nbsp;</td>\s*</tr>\s*</table>", html)
             html = Report("One day writing worksheet", Sub() main.OneDayWritingWorksheetToolStripMenuItem.PerformClick(), "2000", "500", "")
             Assert.Contains("<td>13:00</td>" & NL & "<td>&nbsp;</td>" & NL & "<td>&nbsp;</td>" & NL & "<td>2000</td>", html)
+            ' The rows stop at the hour that reaches the target.
+            Assert.DoesNotContain("<td>14:00</td>", html)
         End Using
     End Sub
 
