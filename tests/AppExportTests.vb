@@ -49,6 +49,11 @@ Public Class AppExportTests
                      Assert.Contains("<p>Ann took the key and left.</p>", chapter)
                      Assert.DoesNotContain("kettle", chapter)
                      Assert.Equal("Export Done", main.tssPrintProgress.Text)
+                     ' A scene left out of HTML exports by its export conditions gets no divider before it.
+                     Proj(main).SceneByID(2).ExportCondSpecific = True
+                     Run(main.mnuExportHTML, Path.Combine(dir, "cond.html"))
+                     Assert.Contains("<p>Ann opened the door.</p>", File.ReadAllText(Path.Combine(dir, "cond.html")))
+                     Assert.DoesNotContain("* * *", File.ReadAllText(Path.Combine(dir, "cond.html")))
                      SelectRows(main.ListChapters, 1)
                      main.mnuMarkChaptersUnused.PerformClick()
                      SelectRows(main.ListChapters, 0)
