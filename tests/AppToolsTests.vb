@@ -46,9 +46,26 @@ Public Class AppToolsTests
     <Fact>
     Public Sub GlobalReplaceRewritesEveryScene()
         Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
-            Answering(Sub() main.mnuGlobalReplace.PerformClick(), Filling("txtLookfor=Ann", "txtReplaceWith=Bea", "cmdOK"))
+            ' The window stays open after a cancelled replace, so its second showing is closed.
+            Dim message = ""
+            Dim replaceAnn = Function(f As Form)
+                                 If f.GetType.Name = "MessageBoxForm" Then message = MessageText(f) : Return False
+                                 If message <> "" Then f.Close() : Return True
+                                 Return Filling("txtLookfor=Ann", "txtReplaceWith=Bea", "cmdOK")(f)
+                             End Function
+            ' A scene open elsewhere cancels the whole replace before any scene changes.
+            Proj(main).SceneByID(3).MarkExternalEditing()
+            Answering(Sub() main.mnuGlobalReplace.PerformClick(), replaceAnn)
+            Assert.Contains("Ann opened the door.", SceneRtf(main, 1))
+            Proj(main).SceneByID(3).MarkNotExternalEditing()
+            ' A match only in a scene's description is replaced and counted too.
+            Proj(main).SceneByID(2).DescText = "Ann waits."
+            message = ""
+            Answering(Sub() main.mnuGlobalReplace.PerformClick(), replaceAnn)
             Assert.Contains("Bea opened the door.", SceneRtf(main, 1))
             Assert.Contains("Bea took the key and left.", SceneRtf(main, 3))
+            Assert.Equal("Bea waits.", Proj(main).SceneByID(2).DescText)
+            Assert.Contains("3", message)
         End Using
     End Sub
 
