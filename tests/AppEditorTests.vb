@@ -145,8 +145,11 @@ Public Class AppEditorTests
 
     <Fact>
     Public Sub DateTimeDurationGoalsAndNotesAreSaved()
-        Dim ed As yWriter5.frmEditor = Nothing
-        Using main = OpenEditor(ed)
+        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
+            ' A field value past the combo's range falls back to 1 and leaves the later fields as they are.
+            Proj(main).SceneByID(1).Field(1) = 11
+            Proj(main).SceneByID(1).Field(2) = 3
+            Dim ed = OpenScene(main)
             ed.cmdSwitchDateMode1.PerformClick()
             Answering(Sub() CallPrivate(ed, "lblSpecificDate_Click", ed, EventArgs.Empty),
                       Accepting(Of MonthCalendar)(Sub(c) c.SetDate(New Date(2020, 5, 17))))
@@ -161,6 +164,7 @@ Public Class AppEditorTests
             Assert.True(sc.SpecificDateMode)
             Assert.Equal(New Date(2020, 5, 17, 14, 30, 0), sc.SpecificDateTime)
             Assert.Equal({"2", "Get in", "Check the lock"}, {CStr(sc.LastsDays), sc.Goal, sc.Notes})
+            Assert.Equal({1, 3}, {sc.Field(1), sc.Field(2)})
         End Using
     End Sub
 
