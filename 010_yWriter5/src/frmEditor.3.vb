@@ -486,6 +486,7 @@ KeyUpError:
     Public Sub mnuSettings_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSettings.Click
         Dim fes As New frmEditorSettings
         fes.ShowDialog()
+        fes.Dispose()
 
     End Sub
 
