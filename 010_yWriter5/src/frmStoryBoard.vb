@@ -154,7 +154,9 @@ Friend Class frmStoryBoard
 
             DrawStoryboard(NewBit, G, Me.RowsVisible, Me.ColsVisible, Me.TopRow, Me.LeftCol)
 
+            Dim OldImage As Image = Me.picStoryBoard.Image
             Me.picStoryBoard.Image = NewBit
+            If OldImage IsNot Nothing Then OldImage.Dispose()
             G.Dispose()
             cDelay.DoEvents()
         Catch ex As Exception
@@ -209,6 +211,7 @@ Friend Class frmStoryBoard
                 Dim TH As Single = (RC * RowHeight) - RowHeight \ 2 + TopMargin - (Me.CardFont.Height \ 2)
 
                 G.DrawString(VPName, CardFont, DrBr, S, TH)
+                DrBr.Dispose()
 
             Next
 
@@ -280,7 +283,7 @@ Friend Class frmStoryBoard
                         ' bitmap where it is clipped.
                         VR = VR - TopRow + 1             'Adjust for visible, based on TopRow
                     Else
-                        VR = 1
+                        VR = 1 - TopRow + 1              'The no-viewpoint row is board row 1
                     End If
 
                     X = (SC - 1) * ColWidth + ColGap + LeftMargin
@@ -290,6 +293,7 @@ Friend Class frmStoryBoard
                     DrawCard(G, CInt(X), CInt(Y), SCN)
                 End If
             Next
+            PLeftFrame.Dispose()
 
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
@@ -364,6 +368,8 @@ Friend Class frmStoryBoard
             'Dump offscreen bitmap to screen
             G.DrawImage(NewBit, X + 1, Y + 1)
             CardG.Dispose()
+            NewBit.Dispose()
+            CardText.Dispose()
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
@@ -529,7 +535,7 @@ Friend Class frmStoryBoard
     Private Sub SetupColours()
         colColours.Clear()
         Try
-            For i As Integer = 1 To cProject.CharCount
+            For i As Integer = 0 To cProject.CharCount
                 Me.colColours.Add(cColours.BlueInk, Nothing)
                 Me.colColours.Add(cColours.DarkRedInk, Nothing)
                 Me.colColours.Add(cColours.PurpleInk, Nothing)
@@ -543,8 +549,8 @@ Friend Class frmStoryBoard
                 Me.colColours.Add(cColours.RedInk, Nothing)
                 ' Colours repeat in blocks of 11, and the loop stops once there are more colours
                 ' than characters, so the NONE row and every character row get one. For example,
-                ' 12 characters give 22 colours for at most 13 rows. With no characters the loop
-                ' never runs and the collection stays empty.
+                ' 12 characters give 22 colours for at most 13 rows. With no characters one block
+                ' is still added for the NONE row.
                 If Me.colColours.Count > cProject.CharCount Then
                     Exit Sub
                 End If
@@ -852,12 +858,12 @@ Friend Class frmStoryBoard
         Dim ThisBit As Bitmap
         Dim ThisG As Graphics
         Try
-            PrinterHeight = e.PageBounds.Height
-            PrinterWidth = e.PageBounds.Width
+            PrinterHeight = e.MarginBounds.Height
+            PrinterWidth = e.MarginBounds.Width
             ' Integer division here, unlike the rounding on screen, means a page holds only whole
-            ' columns and rows. PageBounds is in hundredths of an inch and becomes the bitmap size
-            ' in pixels. Landscape Letter (1100 by 850) with medium cards gives (1100 - 80) \ 164
-            ' = 6 columns and (850 - 30) \ 130 = 6 rows.
+            ' columns and rows. MarginBounds is in hundredths of an inch and becomes the bitmap size
+            ' in pixels. Landscape Letter with 1 inch margins (900 by 650) with medium cards gives
+            ' (900 - 80) \ 164 = 5 columns and (650 - 30) \ 130 = 4 rows.
             PrinterColsVisible = (PrinterWidth - LeftMargin) \ ColWidth
             PrinterRowsVisible = (PrinterHeight - TopMargin) \ RowHeight
 
@@ -870,6 +876,7 @@ Friend Class frmStoryBoard
 
             ThisG.Dispose()
             e.Graphics.DrawImage(ThisBit, 0, 0)
+            ThisBit.Dispose()
 
             ' Pages run left to right across all scenes, then restart at column 1 for the next
             ' band of rows.
