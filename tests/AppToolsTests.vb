@@ -74,14 +74,18 @@ Public Class AppToolsTests
         Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
             main.mnuStoryboard.PerformClick()
             Dim sb = Application.OpenForms.OfType(Of yWriter5.frmStoryBoard).Single
-            Dim bmp = CType(sb.picStoryBoard.Image, Drawing.Bitmap)
-            Dim inks As New HashSet(Of Integer)
-            For x = 0 To bmp.Width - 1 Step 3
-                For y = 0 To bmp.Height - 1 Step 3
-                    inks.Add(bmp.GetPixel(x, y).ToArgb)
+            For Each removeChar In {False, True}
+                ' With the last character removed, the cards still show in the no-viewpoint row.
+                If removeChar Then Proj(main).RemoveCharByID(1)
+                Dim bmp = CType(sb.picStoryBoard.Image, Drawing.Bitmap)
+                Dim inks As New HashSet(Of Integer)
+                For x = 0 To bmp.Width - 1 Step 3
+                    For y = 0 To bmp.Height - 1 Step 3
+                        inks.Add(bmp.GetPixel(x, y).ToArgb)
+                    Next
                 Next
+                Assert.True(inks.Count > 4, "the storyboard draws its cards")
             Next
-            Assert.True(inks.Count > 4, "the storyboard draws its cards")
             main.mnuSceneList.PerformClick()
             Assert.Equal(3, Application.OpenForms.OfType(Of yWriter5.frmSceneList).Single.ListScenes.Items.Count)
             Proj(main).SceneByID(2).TextRTF = "{\rtf1\ansi\deff0 {\fonttbl {\f0 Times New Roman;}}\f0\fs24 The kettle boiled. 'sure,' said Tom's cat.\par}"
