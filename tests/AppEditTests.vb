@@ -182,6 +182,17 @@ Public Class AppEditTests
     End Sub
 
     <Fact>
+    Public Sub FindPreviousWithRegexFindsAMatchAtTheSceneStart()
+        Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
+            main.mnuFind.PerformClick()
+            Dim f = Application.OpenForms.OfType(Of Lorbeto.frmFind).Single
+            WithDialogsClosed(Sub() Filling("cmbFind=@Regex Ann t", "cmdPrevious")(f), f)
+            Assert.Equal("Ann took the key and left.", main.txtBody.Text.Trim)
+            Assert.Equal({0, 5}, {main.txtBody.SelectionStart, main.txtBody.SelectionLength})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ChaptersAndScenesDragDrop()
         Using main = StartMain(Path.Combine(CopySample(), "Sample.yw5"))
             Dim drop = Sub(flag As String, ids As String(), row As Integer)
