@@ -20,6 +20,8 @@ Public Class AppProjectTests
             Assert.Contains("<![CDATA[Renamed]]>", IO.File.ReadAllText(file))
             main.mnuCloseProject.PerformClick()
             Assert.True(Proj(main).IsEmpty)
+            ' The closed project's scenes are no longer listed.
+            Assert.Equal(0, main.ListScenes.Items.Count)
             Assert.False(IO.File.Exists(file & ".lock"))
         End Using
     End Sub
