@@ -115,6 +115,8 @@ Public Class clsPrintBriefSynopsis
 
         End If
 
+        frmPickBox.Dispose()
+
         Exit Sub
 
 L0:

@@ -65,6 +65,8 @@ Public Class clsPrintChapterNotes
 
         End If
 
+        frmPickBox.Dispose()
+
         Exit Sub
 
 L0:

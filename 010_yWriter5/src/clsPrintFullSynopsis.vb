@@ -104,6 +104,8 @@ Public Class clsPrintFullSynopsis
 
         End If
 
+        frmPickBox.Dispose()
+
         Exit Sub
 
 L0:

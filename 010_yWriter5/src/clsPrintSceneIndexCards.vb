@@ -81,7 +81,7 @@ Public Class clsPrintSceneIndexCards
 
         PickChapters.ShowDialog()
 
-        If PickChapters.Cancelled Then Exit Sub
+        If PickChapters.Cancelled Then PickChapters.Dispose() : Exit Sub
 
         PickedList = PickChapters.PickedIDs
 
@@ -111,12 +111,14 @@ Public Class clsPrintSceneIndexCards
 
             Else
 
+                PickChapters.Dispose()
                 Exit Sub
             End If
 
         Catch ex As Exception
 
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
+            PickChapters.Dispose()
             Exit Sub
         End Try
 
@@ -142,6 +144,7 @@ Public Class clsPrintSceneIndexCards
 
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
         End Try
+        PickChapters.Dispose()
     End Sub
 
     Private Sub PrintDoc_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDoc.BeginPrint

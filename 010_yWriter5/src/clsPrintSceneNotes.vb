@@ -40,7 +40,7 @@ Public Class clsPrintSceneNotes
         frmPC = New frmPickChapters(cProject)
         frmPC.ShowDialog()
 
-        If (frmPC.Cancelled) Then Exit Sub
+        If (frmPC.Cancelled) Then frmPC.Dispose() : Exit Sub
         colChapIDs = frmPC.PickedIDs
 
         clsShared.cSubs.BusyMouse()
@@ -120,6 +120,8 @@ Public Class clsPrintSceneNotes
         End If
 
         clsShared.cSubs.NormalMouse()
+
+        frmPC.Dispose()
 
         Exit Sub
 

@@ -39,7 +39,7 @@ Public Class clsPrintSummary
         frmPC.EnableVPFilter()
         frmPC.ShowDialog()
 
-        If (frmPC.Cancelled) Then Exit Sub
+        If (frmPC.Cancelled) Then frmPC.Dispose() : Exit Sub
         colChapIDs = frmPC.PickedIDs
 
         Dim repMSum As New clsReport(clsShared.cLog, clsShared.cSettings, "Summary of " & cProject.Title)
@@ -138,6 +138,8 @@ Public Class clsPrintSummary
         repMSum.Show()
 
         RaiseEvent PrintProgress("Printing Complete")
+
+        frmPC.Dispose()
 
         Exit Sub
 

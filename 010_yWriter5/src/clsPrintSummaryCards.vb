@@ -24,6 +24,7 @@ Namespace yWriter5
             Dim frmF As New frmPickChapters(cProject)
 			frmF.ShowDialog()
 			If frmF.Cancelled Then
+				frmF.Dispose()
 				Exit Sub
 			End If
 
@@ -68,6 +69,7 @@ Namespace yWriter5
 			cSubs.NormalMouse()
 			Rep.Show()
 			RaiseEvent PrintProgress("Printing Complete")
+			frmF.Dispose()
             Exit Sub
 
 ' The error is logged and execution continues after the failing statement, so the rest of the

@@ -31,7 +31,7 @@ Public Class clsExportToEbook
             frmPickChapters.EnableAllPresets()
             frmPickChapters.ShowDialog()
 
-            If frmPickChapters.Cancelled = True Then Exit Sub
+            If frmPickChapters.Cancelled = True Then frmPickChapters.Dispose() : Exit Sub
             AllPresets = frmPickChapters.optAllPresets.Checked
             If AllPresets Then
                 Dim exp As yW5Lib.clsExport
@@ -76,6 +76,7 @@ Public Class clsExportToEbook
                 End If
 
             End If
+            frmPickChapters.Dispose()
         Else
 
             ' Without the dialog every chapter is exported.
@@ -392,6 +393,7 @@ Public Class clsExportToHTML
             frmPickChapters = New frmPickChapters(cProject)
             frmPickChapters.ShowDialog()
             If frmPickChapters.Cancelled = True Then
+                frmPickChapters.Dispose()
                 Exit Sub
             End If
             ' Chapters are written in the order returned by the dialog, not in project order.
@@ -506,6 +508,7 @@ Public Class clsExportToHTML
                 cSubs.NormalMouse()
                 cFile.RunFile(Filename)
             End If
+            frmPickChapters.Dispose()
         Catch ex As Exception
             cLog.ShowMinorError(ex, Reflection.MethodBase.GetCurrentMethod)
         End Try
