@@ -157,7 +157,9 @@ Public Class clsExportToLaTeX
                                     End If
                                 End If
 
-                                scWork = RTFWithParsedVars(cProject, Sc.TextRTF, New Font(strText, sngSize))
+                                Using sceneFont As New Font(strText, sngSize)
+                                    scWork = RTFWithParsedVars(cProject, Sc.TextRTF, sceneFont)
+                                End Using
                                 rtfText.Rtf = scWork
                                 strT = rtfText.Text
                                 ' A scene that begins with "<TEX>" is raw LaTeX. It is written as

@@ -153,7 +153,9 @@ errout:
                             End If
                             Dim TextRTF As String
                             ' Variables are expanded before the scene is checked for content.
-                            TextRTF = RTFWithParsedVars(cProject, tScene.TextRTF, New System.Drawing.Font(DefaultFontName, DefaultFontSize))
+                            Using SceneFont As New System.Drawing.Font(DefaultFontName, DefaultFontSize)
+                                TextRTF = RTFWithParsedVars(cProject, tScene.TextRTF, SceneFont)
+                            End Using
 
                             ReformatRTFPara(TextRTF)
                             ' The scene is loaded into a scratch box only to read its plain text.

@@ -451,7 +451,9 @@ Public Class clsExportToHTML
                             ' with the next one.
                             Try
                                 If (cScene.ExportCondSpecific = False) Or (cScene.ExportWhenHTML = True) Then
-                                    TempText = RTFWithParsedVars(cProject, cScene.TextRTF, New Font(prefont, preSize))
+                                    Using sceneFont As New Font(prefont, preSize)
+                                        TempText = RTFWithParsedVars(cProject, cScene.TextRTF, sceneFont)
+                                    End Using
 
                                     ' Preserve html, also preserves rtf tags
                                     cPreserve.PreserveHtml(TempText)
