@@ -198,9 +198,9 @@ L0:
     End Sub
 
     Private Sub SetupBooksAndPartsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetupBooksAndPartsToolStripMenuItem.Click
-        Dim fEB As frmEditBooksParts
-        fEB = New frmEditBooksParts(cProject)
-        fEB.ShowDialog()
+        Using fEB As New frmEditBooksParts(cProject)
+            fEB.ShowDialog()
+        End Using
         ' SuppressUpdate is held True while the book list is refilled, so code that checks it
         ' treats the list changes as programmatic.
         SuppressUpdate = True

@@ -386,6 +386,7 @@ ErrHand:
     Sub mnuSetupAutobackup_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSetupAutobackup.Click
         Dim editorSettings As New frmEditorSettings
         editorSettings.ShowDialog()
+        editorSettings.Dispose()
     End Sub
 
     Sub mnuStatus_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
