@@ -62,6 +62,16 @@ Public Class clsChapters
         RaiseEvent Saved(ID)
     End Sub
 
+    ''' <summary>
+    ''' The chapters' Saved handlers are detached before they are dropped.
+    ''' </summary>
+    Public Shadows Sub Clear()
+        For Each cCh As clsChapter In Me
+            RemoveHandler cCh.Saved, AddressOf Chapter_Saved
+        Next
+        MyBase.Clear()
+    End Sub
+
     Public Function CreateFromXML(ByVal XMLData As String) As Boolean
         Clear()
         Return UpdateFromXML(XMLData, False)

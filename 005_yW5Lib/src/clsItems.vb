@@ -38,6 +38,16 @@ Public Class clsItems
 
 	End Function
 
+	''' <summary>
+	''' The items' Saved handlers are detached before they are dropped.
+	''' </summary>
+	Public Shadows Sub Clear()
+		For Each oIt As clsItem In Me
+			RemoveHandler oIt.Saved, AddressOf Item_Saved
+		Next
+		MyBase.Clear()
+	End Sub
+
 	Public Function CreateFromXML(ByVal XMLData As String) As Boolean
 
 		' populates list of items from string

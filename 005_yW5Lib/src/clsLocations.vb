@@ -122,6 +122,16 @@ ErrHandler:
 
 	End Function
 
+	''' <summary>
+	''' The locations' Saved handlers are detached before they are dropped.
+	''' </summary>
+	Public Shadows Sub Clear()
+		For Each oLoc As clsLocation In Me
+			RemoveHandler oLoc.Saved, AddressOf Location_Saved
+		Next
+		MyBase.Clear()
+	End Sub
+
 	Public Function CreateFromXML(ByVal XMLData As String) As Boolean
 
 		' populates list of locations from string

@@ -129,6 +129,16 @@ Public Class clsNotes
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The notes' Saved handlers are detached before they are dropped.
+    ''' </summary>
+    Public Shadows Sub Clear()
+        For Each cN As clsNote In Me
+            RemoveHandlers(cN)
+        Next
+        MyBase.Clear()
+    End Sub
+
     Public Function CreateFromXML(ByVal XMLData As String) As Boolean
         ' Clears first and raises no Saved events, unlike a call to UpdateFromXML with
         ' TriggerSaveEvent set.
