@@ -1,4 +1,4 @@
-' Tests of 001_FTPUpload: the saved site list, and uploads to a pyftpdlib server started on 127.0.0.1.
+' Tests of FTPUpload: the saved site list, and uploads to a pyftpdlib server started on 127.0.0.1.
 Imports FTPUpload
 
 Public Class FtpTests

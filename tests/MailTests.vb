@@ -1,4 +1,4 @@
-' Tests of 008_TaldeFen: the stored server list, parsing a message, and sending it to an aiosmtpd server on 127.0.0.1.
+' Tests of TaldeFen: the stored server list, parsing a message, and sending it to an aiosmtpd server on 127.0.0.1.
 Imports TaldeFen
 Imports TaldeFen.SMTPSSL
 
