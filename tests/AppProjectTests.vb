@@ -63,7 +63,7 @@ Public Class AppProjectTests
             Assert.Contains("<![CDATA[Set Title]]>", IO.File.ReadAllText(file))
             Assert.Contains("Set Title", main.Text)
             main.LoadPreviousProjectOnStartupToolStripMenuItem.PerformClick()
-            Assert.False(CBool(SJVars.clsShared.cSettings.sGet("LoadPreviousProjectOnStartup", True)))
+            Assert.False(SJVars.clsShared.cSettings.sGet("LoadPreviousProjectOnStartup", True))
         End Using
     End Sub
 
@@ -232,7 +232,7 @@ Public Class AppProjectTests
             End Using
             Assert.True(IO.File.Exists(Path.Combine(alt, zipName)))
             main.DailyBackupToolStripMenuItem.PerformClick()
-            Assert.False(CBool(SJVars.clsShared.cSettings.sGet("AlwaysFullBackup", True)))
+            Assert.False(SJVars.clsShared.cSettings.sGet("AlwaysFullBackup", True))
             Dim restored = Path.Combine(dir, "Restored")
             Directory.CreateDirectory(restored)
             Answering(Sub() main.RestoreAutobackupToolStripMenuItem.PerformClick(), Function(f) TypeOf f Is yWriter5.frmRestoreAutobackup AndAlso Press(f, "Restore"), restored)

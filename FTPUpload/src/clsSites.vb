@@ -32,7 +32,7 @@ Public Class clsSites
                 With clsShared.cHtml
                     site.Name = .ExtractString(item, "<Name>", "</Name>")
                     site.Address = .ExtractString(item, "<Address>", "</Address>")
-                    site.Port = CInt(.ExtractInt(item, "<Port>", "</Port>"))
+                    site.Port = .ExtractInt(item, "<Port>", "</Port>")
                     site.Login = .ExtractString(item, "<Login>", "</Login>")
                     site.Password = clsShared.cDecrypt.DecryptWithUnwrapW(.ExtractString(item, "<Password>", "</Password>"))
                     site.DefaultDest = .ExtractString(item, "<DefaultDest>", "</DefaultDest>")

@@ -5,7 +5,7 @@ Partial Class frmClientSettings
     Inherits System.Windows.Forms.Form
 
     Private Sub frmClientSettings_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        txtIP.Text = CStr(clsShared.cSettings.sGet("ServerIP", ""))
+        txtIP.Text = clsShared.cSettings.sGet("ServerIP", "")
         txtPort.Text = CStr(clsShared.cSettings.sGet("ServerPort", 6969))
     End Sub
 
