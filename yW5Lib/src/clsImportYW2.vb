@@ -28,7 +28,7 @@ Public Class clsImportYW2
 		cProject.WordTargetStartDate = YW2.WordTargetStartDate
 		cProject.WordTargetEndDate = YW2.WordTargetEndDate
 		Dim FieldTitles() As String = {YW2.Field1Title, YW2.Field2Title, YW2.Field3Title, YW2.Field4Title}
-		For f As Integer = 1 To 4
+		For f As Integer = 1 To MAX_FIELD_COUNT
 			If FieldTitles(f - 1) <> "" Then cProject.FieldTitle(f) = FieldTitles(f - 1)
 		Next
 

@@ -27,7 +27,7 @@ Public Class clsImportYW3
 		cProject.WordTargetEndDate = YW3.WordTargetEndDate
 		cProject.EndBeginningChID = YW3.EndBeginningChID
 		cProject.EndMiddleChID = YW3.EndMiddleChID
-		For i As Integer = 1 To 4
+		For i As Integer = 1 To MAX_FIELD_COUNT
 			If YW3.FieldTitle(i) <> "" Then cProject.FieldTitle(i) = YW3.FieldTitle(i)
 		Next
 
@@ -72,7 +72,7 @@ Public Class clsImportYW3
 			cScene.Outcome = YW3Scene.Outcome
 			cScene.Conflict = YW3Scene.Conflict
 			cScene.Goal = YW3Scene.Goal
-			For f As Integer = 1 To 4
+			For f As Integer = 1 To MAX_FIELD_COUNT
 				cScene.Field(f) = YW3Scene.Field(f)
 			Next
 			cScene.Status = YW3Scene.Status

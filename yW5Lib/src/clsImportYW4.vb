@@ -27,7 +27,7 @@ Public Class clsImportYW4
 		cProject.WordTargetEndDate = YW4.WordTargetEndDate
 		cProject.EndBeginningChID = YW4.EndBeginningChID
 		cProject.EndMiddleChID = YW4.EndMiddleChID
-		For i As Integer = 1 To 4
+		For i As Integer = 1 To MAX_FIELD_COUNT
 			If YW4.FieldTitle(i) <> "" Then cProject.FieldTitle(i) = YW4.FieldTitle(i)
 		Next
 
@@ -72,7 +72,7 @@ Public Class clsImportYW4
 			cScene.Outcome = YW4Scene.Outcome
 			cScene.Conflict = YW4Scene.Conflict
 			cScene.Goal = YW4Scene.Goal
-			For f As Integer = 1 To 4
+			For f As Integer = 1 To MAX_FIELD_COUNT
 				cScene.Field(f) = YW4Scene.Field(f)
 			Next
 			cScene.Status = YW4Scene.Status
