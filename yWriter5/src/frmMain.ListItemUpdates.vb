@@ -743,16 +743,16 @@ ErrorHandler:
 
 
     Private Sub ctxRemoveFromSel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ctxRemoveFromAllSel.Click
-        Dim oSelij As ListViewItem
+        Dim oItem As ListViewItem
         Dim oChar As ListViewItem
         Dim i, ScID As Integer
 
         If ListScenes.FocusedItem Is Nothing Then Exit Sub
         On Error GoTo ErrorHandler
 
-        For Each oSelij In ListScenes.SelectedItems
+        For Each oItem In ListScenes.SelectedItems
 
-            ScID = CInt(oSelij.Tag)
+            ScID = CInt(oItem.Tag)
 
             ' The rows selected in the clicked list are removed. Each scene is saved after its removals.
             For Each oChar In WhichListClicked(sender).SelectedItems

@@ -456,8 +456,8 @@ SayErr:
 #End Region
 
     Public Sub mnuCombineFiles_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCombineFiles.Click
-        Dim TRMD As New clsExportToText
-        TRMD.ExportToText(cProject)
+        Dim cExp As New clsExportToText
+        cExp.ExportToText(cProject)
 
     End Sub
 
