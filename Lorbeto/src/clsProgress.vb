@@ -1,4 +1,4 @@
-' clsProgress: a progress holder; the tree only creates it (frmWordTarget), so it has no members yet.
+' clsProgress: a progress holder; frmWordTarget only creates it, so it has no members.
 Namespace Lorbeto
 
     Public Class clsProgress
