@@ -66,7 +66,7 @@ Public Class clsExportToLaTeX
                 .HideTagFilter()
                 .HideVPFilter()
                 .ShowDialog()
-                If .Cancelled Then Exit Sub
+                If .Cancelled Then X.Dispose() : Exit Sub
                 colIDs = .PickedIDs
                 LatexFilename = .PickedFilename
                 If LatexFilename = "" Then
@@ -76,6 +76,7 @@ Public Class clsExportToLaTeX
                     LatexFilename = IO.Path.Combine(cProject.ProjectPath, LatexFilename & ".tex")
                 End If
             End With
+            X.Dispose()
         End If
 
         ' Blank header lines are dropped.

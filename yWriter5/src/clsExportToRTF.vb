@@ -41,7 +41,7 @@ Public Class clsExportToRTF
         Dim fPickChapters As New frmPickChapters(cProject)
         fPickChapters.EnableAllPresets()
         fPickChapters.ShowDialog()
-        If fPickChapters.Cancelled Then Exit Sub
+        If fPickChapters.Cancelled Then fPickChapters.Dispose() : Exit Sub
         cChapters = fPickChapters.PickedIDs
         SaveUnused = fPickChapters.WithUnused
         If ByChapter Then
@@ -69,11 +69,12 @@ Public Class clsExportToRTF
                 Filename = clsShared.cFileSel.GetOutputFilename("Specify an .rtf file to export to", _
                                                         cProject.ExportFolder, "Exported Project.rtf", _
                                                         "*.rtf", Not clsShared.cSettings.sGet("OverwriteExport", False))
-                If Filename = "" Then Exit Sub
+                If Filename = "" Then fPickChapters.Dispose() : Exit Sub
                 DoExport(Filename, ByChapter, cProject, cChapters, False, SaveSummaries)
                 clsShared.cFile.RunFile(clsShared.cFile.PathOnly(Filename))
             End If
         End If
+        fPickChapters.Dispose()
 
         Exit Sub
 errout:

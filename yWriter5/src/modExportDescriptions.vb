@@ -17,7 +17,7 @@ Friend Module modExportDescriptions
 
         Dim frm As frmPickChapters = New frmPickChapters(cProject)
         frm.ShowDialog()
-        If frm.Cancelled Then Exit Sub
+        If frm.Cancelled Then frm.Dispose() : Exit Sub
         ChIDs = frm.PickedIDs
 
         cSubs.BusyMouse()
@@ -50,6 +50,7 @@ Friend Module modExportDescriptions
         Next
 
         cSubs.NormalMouse()
+        frm.Dispose()
 
         cLang.TransMsgBox("Your summary was saved to @1@", MsgBoxStyle.OkOnly, , SavePath)
 
