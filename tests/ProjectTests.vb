@@ -70,6 +70,9 @@ Public Class ProjectTests
         Assert.Equal(1, q.LocationCount)
         Assert.Equal(1, q.ItemCount)
         Assert.Equal("Remember", q.Notes.NoteByIndex(1).Title)
+        q.AddNewScene(chID)
+        q.RemoveChapterANDScenesByID(chID)
+        Assert.Equal(0, q.SceneCount)
         q.Clear()
     End Sub
 

@@ -719,7 +719,7 @@ Public Class clsProject
     End Sub
     Public Sub RemoveChapterANDScenesByID(ByVal ChapterID As Integer)
         Dim i As Integer
-        For i = 1 To cChapters.ChapterByID(ChapterID).SceneCount
+        For i = cChapters.ChapterByID(ChapterID).SceneCount To 1 Step -1
             RemoveSceneByID(cChapters.ChapterByID(ChapterID).SceneID(i))
         Next
         cChapters.RemoveChapterByID(ChapterID)
