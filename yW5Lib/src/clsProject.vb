@@ -1082,8 +1082,8 @@ Public Class clsProject
 
 [Catch]:
         clsShared.cLog.AddAction(Err, MethodBase.GetCurrentMethod())
-        Resume Next
         LoadYW5 = False
+        Resume Next
     End Function
     Public Function QuickSaveYW5(Optional ByVal SkipCollabSave As Boolean = False) As Boolean
         'Standard save
