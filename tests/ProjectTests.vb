@@ -130,6 +130,7 @@ Public Class ProjectTests
             pA.Collab = True
             pA.CollabFolder = shared_
             pA.ChapterByID(1).Title = "Shared title"
+            pA.AddBook(New clsBook With {.ID = 1, .Title = "Book one"})
             Assert.True(pA.QuickSaveYW5())
             collabA.CreateSceneLock(1)
             Assert.False(collabA.SceneLocked(1))
@@ -143,6 +144,7 @@ Public Class ProjectTests
             collabB.ApplyDiffs(pB)
             Assert.Equal("Shared title", pB.ChapterByID(1).Title)
             Assert.Equal(1, pB.ChapterByID(1).SceneIDByIndex(1))
+            Assert.Equal("Book one", pB.BookByID(1).Title)
             pB.Clear()
         Finally
             modShared.cCollab = Nothing

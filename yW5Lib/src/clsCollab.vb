@@ -114,9 +114,10 @@ Public Class clsCollab
         OldXML = clsShared.cHtml.ExtractBetweenTags(OldXML, OpenTag, CloseTag)
 
         Dim AnyThere As Boolean
-        ' The PROJECT section has no child records, so it is sent as one block, with the private
-        ' elements stripped, whenever any part of it differs.
-        If Tag = "PROJECT" Then
+        ' The PROJECT section has no child records, and the expressions, books and parts are read
+        ' back only as whole lists, so each is sent as one block, with the private elements
+        ' stripped, whenever any part of it differs.
+        If Tag = "PROJECT" Or Tag = "PROJECTEXPS" Or Tag = "PROJECTBOOKS" Or Tag = "PROJECTPARTS" Then
             If NewXML <> OldXML Then
                 FilterUnwanted(NewXML)
                 SB.AppendLine(OpenTag)
@@ -515,6 +516,15 @@ Public Class clsCollab
         '
         Tag = "PROJECTVARS"     'should only be one, so no loop required
         If Proj.Contains(Tag) Then cProject.cVars.UpdateFromXML(Proj)
+        '
+        Tag = "<PROJECTEXPS>"
+        If Proj.Contains(Tag) Then cProject.cExports.CreateFromXML(Proj)
+        '
+        Tag = "<PROJECTBOOKS>"
+        If Proj.Contains(Tag) Then cProject.Books.CreateFromXML(Proj)
+        '
+        Tag = "<PROJECTPARTS>"
+        If Proj.Contains(Tag) Then cProject.Parts.CreateFromXML(Proj)
         '
         Tag = "<SCENES>"
         If Proj.Contains(Tag) Then cProject.Scenes.UpdateFromXML(cProject.ProjectPath, Proj, Proj.Contains("<EMBEDDEDRTF>"), True)
