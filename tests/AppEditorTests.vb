@@ -231,6 +231,16 @@ Public Class AppEditorTests
             ed.txtMain.SelectedText = vbLf & "Typed at the end."
             ed.mnuSaveAndExit.PerformClick()
             Assert.Equal("Ann opened the door." & vbLf & "Typed at the end.", New RichTextBox With {.Rtf = SceneRtf(main, 1)}.Text)
+            ' A scene file that cannot be written leaves the change unsaved.
+            Dim rtf = Path.Combine(Proj(main).ProjectPath, "RTF5", "RTF_00001.rtf")
+            ed = OpenScene(main)
+            File.Delete(rtf)
+            Directory.CreateDirectory(rtf)
+            ed.txtMain.SelectedText = "More. "
+            WithDialogsClosed(Sub() ed.mnuSave.PerformClick())
+            Assert.False(ed.Saved)
+            Directory.Delete(rtf)
+            ed.mnuSaveAndExit.PerformClick()
         End Using
     End Sub
 

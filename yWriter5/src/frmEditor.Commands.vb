@@ -685,10 +685,10 @@ mnuTop20Error:
     End Sub
 
     Private Sub SaveChanges(ByVal SpellCheckAfterIfOn As Boolean)
-        ' A failing step is logged and skipped. The remaining steps still run, including setting
-        ' Saved.
+        ' A failing step is logged and skipped. The remaining steps still run, but a failed save
+        ' leaves the scene dirty and not saved.
         On Error GoTo SaveChangesError
-        Dim thisScene As yW5Lib.clsScene
+        Dim thisScene As yW5Lib.clsScene, SaveFailed As Boolean
 
         ' Both timers are stopped so a backup or word-count tick cannot run during the save.
         StopBackupTimer()
@@ -704,15 +704,15 @@ mnuTop20Error:
             AutoBackup(False)
         End If
         FormToData(thisScene)
-        thisScene.SaveRTF(cProject.ProjectPath)
+        If Not thisScene.SaveRTF(cProject.ProjectPath) Then SaveFailed = True
         If SpellCheckAfterIfOn Then SpellCheck(False) '25/7/06 added to make spellcheck after save work
 
         ShowSceneWordCount()
         thisScene.Save()
-        Saved = True
-        ' Dirty is cleared again after the save steps have touched the form, so the saved scene
+        Saved = Not SaveFailed
+        ' Dirty is set again after the save steps have touched the form, so the saved scene
         ' ends as not dirty.
-        Dirty = False
+        Dirty = SaveFailed
 
         ' Timers restart only while editing goes on. A save made while closing leaves them
         ' stopped.
@@ -724,6 +724,7 @@ mnuTop20Error:
         Exit Sub
 SaveChangesError:
         cLog.AddAction(Err, System.Reflection.MethodInfo.GetCurrentMethod)
+        SaveFailed = True
         Resume Next
     End Sub
 
