@@ -116,6 +116,14 @@ Public Class AppEditorTests
             Assert.Equal("a rat, a Cat and a dog", ed.txtMain.Text)
             Filling("cmbFind=a", "cmbReplace=the", "chkCase=True", "cmdReplaceAll")(f)
             Assert.Equal("the rthet, the Cthet thend the dog", ed.txtMain.Text)
+            ' Past the last match, find and replace wrap to a match at the very start.
+            ed.txtMain.Text = "cat nap"
+            ed.txtMain.Select(4, 0)
+            Answering(Sub() Filling("cmbFind=cat", "cmdFindNext")(f))
+            Assert.Equal(0, ed.txtMain.SelectionStart)
+            ed.txtMain.Select(4, 0)
+            Answering(Sub() Filling("cmbReplace=rat", "cmdReplace")(f))
+            Assert.Equal("rat nap", ed.txtMain.Text)
         End Using
     End Sub
 

@@ -533,10 +533,10 @@ ErrHandler:
     Private Sub FindNext(ByVal SearchString As String, ByVal Sensitive As Boolean)
         On Error GoTo ErrHandler
         Dim pos As Integer
-        ' SelectionStart is 0-based and InStr is 1-based, so searching from SelectionStart + 2
-        ' skips the character at the caret and a match that is already selected isn't found again.
-        ' Example: a match selected at index 10 makes the search start at 1-based position 12.
-        Dim startPos As Integer = txtMain.SelectionStart + 1
+        ' SelectionStart is 0-based and InStr is 1-based, so with a selection the search skips its
+        ' first character and a match that is already selected isn't found again. Example: a match
+        ' selected at index 10 makes the search start at 1-based position 12.
+        Dim startPos As Integer = txtMain.SelectionStart + Math.Min(txtMain.SelectionLength, 1)
         CurrentSearchString = SearchString
         CurrentSensitive = Sensitive
         pos = startPos
@@ -549,11 +549,11 @@ ErrHandler:
             txtMain.Select(pos - 1, Len(SearchString))
             Exit Sub
         End If
-        ' The wrap sets SelectionStart to 1, so the repeated call has startPos 2 and reports "No
+        ' The wrap puts the caret at the start, so the repeated call has startPos 0 and reports "No
         ' more matches" instead of prompting again. This is what ends the recursion.
-        If startPos > 2 Then
+        If startPos > 0 Then
             If cLang.TransMsgBox("Search string not found. Start at top?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                txtMain.SelectionStart = 1
+                txtMain.Select(0, 0)
                 Find_DoFind(SearchString, Sensitive)
             End If
         Else
@@ -579,7 +579,7 @@ ErrHandler:
             txtMain.SelectedText = ReplaceWith
             Exit Sub
         End If
-        Dim pos As Integer = txtMain.SelectionStart + 1
+        Dim pos As Integer = txtMain.SelectionStart + Math.Min(txtMain.SelectionLength, 1)
         Dim startPos As Integer = pos
         If Sensitive Then
             pos = InStr(pos + 1, txtMain.Text, SearchString, CompareMethod.Binary)
@@ -590,11 +590,11 @@ ErrHandler:
             ReplaceAt(pos - 1, SearchString, ReplaceWith)
             Exit Sub
         End If
-        ' Same wrap as FindNext: the repeated call starts from SelectionStart 1, so it reports "No
-        ' more matches" instead of prompting again.
-        If startPos > 2 Then
+        ' Same wrap as FindNext: the repeated call starts from the caret at the start, so it reports
+        ' "No more matches" instead of prompting again.
+        If startPos > 0 Then
             If cLang.TransMsgBox("Search string not found. Start at top?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                txtMain.SelectionStart = 1
+                txtMain.Select(0, 0)
                 Find_DoReplace(SearchString, ReplaceWith, Sensitive)
             End If
         Else
