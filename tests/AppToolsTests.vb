@@ -86,6 +86,11 @@ Public Class AppToolsTests
                 Next
                 Assert.True(inks.Count > 4, "the storyboard draws its cards")
             Next
+            ' Pressing on a card to drag it leaves the board on screen.
+            Dim board = sb.picStoryBoard.Image.Size, onCard = New MouseEventArgs(MouseButtons.Left, 1, 170, 120, 0)
+            CallPrivate(sb, "picSB_MouseDown", sb.picStoryBoard, onCard)
+            Assert.Equal(board, sb.picStoryBoard.Image.Size)
+            CallPrivate(sb, "picSB_MouseUp", sb.picStoryBoard, onCard)
             main.mnuSceneList.PerformClick()
             Assert.Equal(3, Application.OpenForms.OfType(Of yWriter5.frmSceneList).Single.ListScenes.Items.Count)
             Proj(main).SceneByID(2).TextRTF = "{\rtf1\ansi\deff0 {\fonttbl {\f0 Times New Roman;}}\f0\fs24 The kettle boiled. 'sure,' said Tom's cat.\par}"

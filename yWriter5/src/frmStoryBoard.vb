@@ -630,7 +630,7 @@ Friend Class frmStoryBoard
                     RectCard.X = LX
                     RectCard.Y = LY
                     G.FillRectangle(Me.ShadowBrush, RectCard)
-                    picStoryBoard.Image = NewBit
+                    picStoryBoard.Image = I
                     G.Dispose()
 
                     CardXOffset = e.X
