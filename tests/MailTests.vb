@@ -50,10 +50,11 @@ Public Class MailTests
     <Fact>
     Public Sub CreateFromTextDecodesQuotedPrintableBodyAndSendDate()
         Dim msg As New clsMessage
-        msg.CreateFromText("From: ann@example.test" & vbCrLf & "Subject: Dialogue" & vbCrLf & "Date: Mon, 2 Jun 2025 10:00:00 -0330" & vbCrLf &
+        msg.CreateFromText("From: ann@example.test" & vbCrLf & "Subject: Re: =?utf-8?Q?Caf=C3=A9?=" & vbCrLf & "Date: Mon, 2 Jun 2025 10:00:00 -0330" & vbCrLf &
                            "Content-Type: text/plain; charset=iso-8859-1" & vbCrLf & "Content-Transfer-Encoding: quoted-printable" & vbCrLf & vbCrLf &
                            "=ABQui?=BB demanda Ren=E9e_Martin." & vbCrLf, False)
         Assert.Equal("«Qui?» demanda Renée_Martin.", msg.MimePart(1).Content.Trim())
+        Assert.Equal("Re: Café", msg.Subject)
         Assert.Equal(New Date(2025, 6, 2, 13, 30, 0).Add(TimeZone.CurrentTimeZone.GetUtcOffset(Now)), msg.SendDateInLocalZone)
         ' A part without a charset keeps its text as it is.
         msg.CreateFromText("From: ann@example.test" & vbCrLf & "Content-Transfer-Encoding: quoted-printable" & vbCrLf & vbCrLf &

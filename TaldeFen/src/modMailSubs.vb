@@ -105,9 +105,9 @@ ErrorHandler:
         End If
     End Function
     ''' <summary>
-    ''' Each pass removes the match length from the front and trims, so whitespace between adjacent
-    ''' words is dropped. "=?iso-8859-1?Q?Caf=E9?=" gives "Café". If any part holds no encoded word,
-    ''' the original input is returned whole.
+    ''' Each pass keeps any plain text before the encoded word, removes the text up to the match end
+    ''' and trims, so whitespace between adjacent words is dropped. "=?iso-8859-1?Q?Caf=E9?=" gives
+    ''' "Café". If any part holds no encoded word, the original input is returned whole.
     ''' </summary>
     Public Function DecodeMime(ByVal MimeString As String) As String
         Dim remainingString As String = MimeString
@@ -121,6 +121,7 @@ ErrorHandler:
                 charSet = result.Groups("charset").Value
                 Dim strEncoding As String = result.Groups("encoding").Value.ToUpper()
                 Dim strValue As String = result.Groups("value").Value
+                DecodeMime += remainingString.Substring(0, result.Index)
 
                 If (strEncoding.ToLower().Equals("b")) Then
                     ' A B word with an empty charset adds nothing.
@@ -131,8 +132,8 @@ ErrorHandler:
                         DecodeMime += Encoding.GetEncoding(charSet).GetString(buf)
                     End If
                 ElseIf (strEncoding.ToLower().Equals("q")) Then
-                    Dim regexQP As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex("(\=([0-9A-F][0-9A-F]))", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-                    ' Each =XX is decoded as a lone byte, so multi-byte sequences cannot form one
+                    Dim regexQP As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex("(\=([0-9A-F][0-9A-F]))+", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                    ' Each run of =XX is decoded together, so multi-byte sequences form one
                     ' character. These two are mapped to ASCII first.
                     strValue = Replace(strValue, "=E2=80=99", "'")
                     strValue = Replace(strValue, "=C2=A0", " ")
@@ -141,7 +142,7 @@ ErrorHandler:
                     Return MimeString ' Cannot recreate if decode fails. So leave as is.
                 End If
 
-                remainingString = remainingString.Substring(result.Length)
+                remainingString = remainingString.Substring(result.Index + result.Length)
                 remainingString = remainingString.Trim()
             Else
                 ' No encoded word found, so the string is not encoded.
@@ -150,24 +151,25 @@ ErrorHandler:
         End While
         Return DecodeMime
     End Function
-    ' Expects Quoted Printable decoding.
-    Public Function QuotedPrintableDecode(ByVal strContent As String) As String
+    ' Expects Quoted Printable decoding in the given character set.
+    Public Function QuotedPrintableDecode(ByVal strContent As String, ByVal strCharSet As String) As String
+        charSet = strCharSet
         Dim hexDecoderDelegate As New System.Text.RegularExpressions.MatchEvaluator(AddressOf HexDecoderEvaluator)
 
-        ' The regex "=([0-9A-F][0-9A-F])" means find all case insesitive substrings that
-        ' begin with an equals sign followed by a two digit hex value
-        Dim regexQP As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex("(\=([0-9A-F][0-9A-F]))", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+        ' The regex "(=([0-9A-F][0-9A-F]))+" means find all case insesitive runs of an equals sign
+        ' followed by a two digit hex value
+        Dim regexQP As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex("(\=([0-9A-F][0-9A-F]))+", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         strContent = Replace(strContent, "=E2=80=99", "'")
         strContent = Replace(strContent, "=C2=A0", " ")
         Return regexQP.Replace(strContent, hexDecoderDelegate)
     End Function
 
     ''' <summary>
-    ''' Decodes one byte in charSet: "=E9" in iso-8859-1 gives "é". On failure the match is logged
-    ''' and returned unchanged.
+    ''' Decodes a run of bytes in charSet: "=E9" in iso-8859-1 and "=C3=A9" in utf-8 give "é". On
+    ''' failure the match is logged and returned unchanged.
     ''' </summary>
     Private Function HexDecoderEvaluator(ByVal m As System.Text.RegularExpressions.Match) As String
-        ' m is a possible match of the regex "=([0-9A-F][0-9A-F])"
+        ' m is a possible match of the regex "(=([0-9A-F][0-9A-F]))+"
         ' Get the matching string.
         Dim hexNumber As String = m.Value
         ' Get the hex digits as text.
@@ -176,11 +178,11 @@ ErrorHandler:
             If charSet = "" Then
                 ' No character set known, so leave the match as is.
             Else
-                Dim hexDigits As String = m.Groups(2).Value
-                Dim decValue As Integer = System.Convert.ToInt32(hexDigits, 16)
-                Dim bytes(0) As Byte
-                ' Two hex digits keep decValue within 0 to 255, so ToByte cannot overflow.
-                bytes(0) = System.Convert.ToByte(decValue)
+                Dim bytes(m.Groups(2).Captures.Count - 1) As Byte
+                ' Two hex digits keep each value within 0 to 255, so ToByte cannot overflow.
+                For i As Integer = 0 To bytes.Length - 1
+                    bytes(i) = System.Convert.ToByte(m.Groups(2).Captures(i).Value, 16)
+                Next
                 hexNumber = Encoding.GetEncoding(charSet).GetString(bytes)
             End If
         Catch e As Exception
