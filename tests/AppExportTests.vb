@@ -115,9 +115,18 @@ Public Class AppExportTests
     <Fact>
     Public Sub LatexExportConvertsSceneRtfToPlainParagraphs()
         OnSample(Sub(main, dir)
+                     ' A third scene of the first chapter is appended to the second.
+                     Dim p = Proj(main)
+                     p.AuthorName = "Ann & Tom"
+                     Dim appended = p.SceneByID(p.AddNewScene(1))
+                     appended.TextRTF = "{\rtf1 Fran\'e7ois paused...and left.\par}"
+                     appended.AppendToPrevious = True
                      Run(main.tsbExportToLaTeX)
                      Dim tex = File.ReadAllText(Path.Combine(dir, "Sample.tex"))
                      Assert.Matches("\\chapter\{Arrival\}\r?\nAnn opened the door\.\\par\r?\n", tex)
+                     Assert.Single(Text.RegularExpressions.Regex.Matches(tex, "setsubsecheadstyle"))
+                     Assert.Contains("Fran\c{c}ois paused\ldots{}and left.", tex)
+                     Assert.Contains("\author{Ann \& Tom}", tex)
                      Assert.Contains("\title{Start Sample}", tex)
                      Assert.Single(Text.RegularExpressions.Regex.Matches(tex, "\\mainmatter"))
                      Assert.DoesNotContain("\{", tex)

@@ -85,8 +85,8 @@ Public Class clsExportToLaTeX
             If strLine.Trim <> "" Then SB.AppendLine(strLine)
         Next
 
-        SB.AppendLine("\author{" & cProject.AuthorName & "}")
-        SB.AppendLine("\title{" & cProject.Title & "}")
+        SB.AppendLine("\author{" & TexText(cProject.AuthorName) & "}")
+        SB.AppendLine("\title{" & TexText(cProject.Title) & "}")
         SB.AppendLine("\begin{document}")
 
         SB.AppendLine("\frontmatter")
@@ -131,7 +131,7 @@ Public Class clsExportToLaTeX
                                 If bDontUnderlineChapterTitles Then
                                     SB.AppendLine("\chapter{}")
                                 Else
-                                    SB.AppendLine("\chapter{" & Ch.Title & "}")
+                                    SB.AppendLine("\chapter{" & TexText(Ch.Title) & "}")
                                 End If
                             ElseIf isEmptySection And ChTitle.Contains("Chapter") Then
                                 SB.AppendLine("\chapter{}")
@@ -154,7 +154,7 @@ Public Class clsExportToLaTeX
                                     If bAppendToPrev Then
                                         ' A separator is due once an earlier scene in the chapter
                                         ' has been written and this scene does not append to it.
-                                        If Not Sc.AppendToPrevious Then blnWriteSceneBreak = True
+                                        blnWriteSceneBreak = Not Sc.AppendToPrevious
                                     End If
                                 End If
 
@@ -303,9 +303,9 @@ Err:    cLog.AddAction(Err, Reflection.MethodBase.GetCurrentMethod)
             RTF = Replace(RTF, "\lquote ", "`")
             RTF = Replace(RTF, "\lquote\", "`\")
             ' Hex escapes have to be decoded before the control-word regex, which would otherwise
-            ' delete them. For example, \'e9 becomes Chr(&HE9). Replace changes every copy of a
-            ' match, and the loop repeats until none is left.
-            objRE = New System.Text.RegularExpressions.Regex("\\'[0-9a-z][0-9a-z]")
+            ' delete them. For example, \'e9 (or \'E9, as Mono writes it) becomes Chr(&HE9). Replace
+            ' changes every copy of a match, and the loop repeats until none is left.
+            objRE = New System.Text.RegularExpressions.Regex("\\'[0-9a-z][0-9a-z]", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
             Do
                 strMatch = objRE.Match(RTF)
                 If strMatch.Value.Length = 4 Then
@@ -329,12 +329,12 @@ Err:    cLog.AddAction(Err, Reflection.MethodBase.GetCurrentMethod)
             RTF = Replace(RTF, "}", "\}")
             RTF = Replace(RTF, "«", "\og ")
             RTF = Replace(RTF, "»", "\fg{} ")
-            RTF = Replace(RTF, "ç", "\c ")
+            RTF = Replace(RTF, "ç", "\c{c}")
             RTF = Replace(RTF, "Œ", "\OE ")
             RTF = Replace(RTF, "œ", "\oe ")
             RTF = Replace(RTF, "ï", "\""i ")
 
-            RTF = Replace(RTF, "...", "\ldots")
+            RTF = Replace(RTF, "...", "\ldots{}")
             If RTF Is Nothing Then RTF = ""
             If RTF.Contains("@?") Or RTF.Contains("@!") Then
                 ConvertFormatting(RTF, "@?i", "@!i0", "\emph{", "}")
@@ -356,6 +356,11 @@ Err:    cLog.AddAction(Err, Reflection.MethodBase.GetCurrentMethod)
             If RTF Is Nothing Then RTF = ""
         End Try
     End Sub
+    ' Plain text, such as a title, gets the same escapes as scene text.
+    Private Function TexText(ByVal Text As String) As String
+        CleanRTF(Text)
+        Return Text
+    End Function
     Private Function DoReplace(ByVal RTF As String, ByVal RTFSeq As String) As String
         Dim objRE As System.Text.RegularExpressions.Regex
         ' "+" repeats only the last digit class, so "\lang1033\" reduces to "\". The second
