@@ -78,6 +78,9 @@ Public Class AppExportTests
                      box.Rtf = File.ReadAllText(Path.Combine(dir, "Export", "Arrival 12.rtf"))
                      Assert.Matches("(?s)Arrival.*Ann opened the door\..*The kettle boiled\.", box.Text)
                      Assert.DoesNotContain("key", box.Text)
+                     ' The next chapter's file starts on its first page, with no page break before its heading.
+                     box.Rtf = File.ReadAllText(Path.Combine(dir, "Export", "Departure.rtf"))
+                     Assert.StartsWith(vbLf & "Departure", box.Text)
                  End Sub)
     End Sub
 

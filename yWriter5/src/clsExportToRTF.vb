@@ -208,8 +208,8 @@ errout:
                     End If
                 Next
             End If
-            ' In per-chapter mode this chapter is post-processed and written, then the box is
-            ' cleared. A chapter whose text is blank writes no file.
+            ' In per-chapter mode this chapter is post-processed and written, then the box and the
+            ' chapter count are cleared. A chapter whose text is blank writes no file.
             If ByChapter Then
                 ReplaceBreaks(fRT)
                 ClearTex(fRT)
@@ -221,6 +221,7 @@ errout:
                     clsShared.cFile.WriteTextFile(Filename, fRT.Rtf, False)
                 End If
                 fRT.Clear()
+                ChapCount = 0
             End If
         Next
 
