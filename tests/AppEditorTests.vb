@@ -124,6 +124,9 @@ Public Class AppEditorTests
             ed.txtMain.Select(4, 0)
             Answering(Sub() Filling("cmbReplace=rat", "cmdReplace")(f))
             Assert.Equal("rat nap", ed.txtMain.Text)
+            ed.txtMain.Select(0, 0)
+            Answering(Sub() Filling("cmbFind=nap", "cmdPrevious")(f))
+            Assert.Equal(4, ed.txtMain.SelectionStart)
         End Using
     End Sub
 

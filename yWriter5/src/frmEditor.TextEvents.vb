@@ -502,11 +502,11 @@ ErrHandler:
         End If
         If pos > 1 Then
             If Sensitive Then
-                pos = InStrRev(txtMain.Text, SearchString, pos - 1, CompareMethod.Binary)
+                pos = InStrRev(txtMain.Text, SearchString, pos, CompareMethod.Binary)
             Else
                 ' Both sides are lower-cased and compared in binary, so the position found maps
                 ' straight back onto the original text, whose length is unchanged.
-                pos = InStrRev(LCase(txtMain.Text), LCase(SearchString), pos - 1, CompareMethod.Binary)
+                pos = InStrRev(LCase(txtMain.Text), LCase(SearchString), pos, CompareMethod.Binary)
             End If
         Else
             pos = 0
