@@ -115,7 +115,6 @@ ErrorHandler:
 
         While (remainingString.Length > 0)
             Dim result As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(remainingString, "=\?(?<charset>.*?)\?(?<encoding>[qQbB])\?(?<value>.*?)\?=")
-            Dim hexDecoderDelegate As New System.Text.RegularExpressions.MatchEvaluator(AddressOf HexDecoderEvaluator)
 
             If (result.Success) Then
                 charSet = result.Groups("charset").Value
@@ -132,12 +131,7 @@ ErrorHandler:
                         DecodeMime += Encoding.GetEncoding(charSet).GetString(buf)
                     End If
                 ElseIf (strEncoding.ToLower().Equals("q")) Then
-                    Dim regexQP As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex("(\=([0-9A-F][0-9A-F]))+", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-                    ' Each run of =XX is decoded together, so multi-byte sequences form one
-                    ' character. These two are mapped to ASCII first.
-                    strValue = Replace(strValue, "=E2=80=99", "'")
-                    strValue = Replace(strValue, "=C2=A0", " ")
-                    DecodeMime += regexQP.Replace(strValue, hexDecoderDelegate)
+                    DecodeMime += QuotedPrintableDecode(strValue, charSet)
                 Else
                     Return MimeString ' Cannot recreate if decode fails. So leave as is.
                 End If
@@ -159,6 +153,8 @@ ErrorHandler:
         ' The regex "(=([0-9A-F][0-9A-F]))+" means find all case insesitive runs of an equals sign
         ' followed by a two digit hex value
         Dim regexQP As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex("(\=([0-9A-F][0-9A-F]))+", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+        ' Each run of =XX is decoded together, so multi-byte sequences form one character. These
+        ' two are mapped to ASCII first.
         strContent = Replace(strContent, "=E2=80=99", "'")
         strContent = Replace(strContent, "=C2=A0", " ")
         Return regexQP.Replace(strContent, hexDecoderDelegate)
